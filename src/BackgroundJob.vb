@@ -1,0 +1,229 @@
+Imports System.Threading
+Imports System.ComponentModel
+
+''' <summary>
+''' Runs DoWork handlers on a thread-pool thread and sends progress and completion back through an
+''' AsyncOperation to the context that was current when the job was started.
+''' </summary>
+Public NotInheritable Class BackgroundJob
+    Inherits Component
+
+    Public Sub New()
+        MyBase.New()
+        Me.startDelegate = New WorkerDelegate(AddressOf Me.WorkerThreadStartMethod)
+        Me.operationCompleted = New SendOrPostCallback(AddressOf Me.AsyncOperationCompletedHandler)
+        Me.progressReporter = New SendOrPostCallback(AddressOf Me.ProgressReporterHandler)
+    End Sub
+
+    Public Sub AddDoWorkHandler(ByVal b As DoWorkEventHandler)
+        Events.AddHandler(doWorkKey, b)
+    End Sub
+
+    Public Sub RemoveDoWorkHandler(ByVal b As DoWorkEventHandler)
+        Events.RemoveHandler(doWorkKey, b)
+    End Sub
+
+    Private Sub RaiseDoWork(ByVal b As Object, ByVal e As DoWorkEventArgs)
+    End Sub
+
+    Public Sub AddProgressChangedHandler(ByVal b As ProgressChangedEventHandler)
+        Events.AddHandler(progressChangedKey, b)
+    End Sub
+
+    Public Sub RemoveProgressChangedHandler(ByVal b As ProgressChangedEventHandler)
+        Events.RemoveHandler(progressChangedKey, b)
+    End Sub
+
+    Private Sub RaiseProgressChanged(ByVal b As Object, ByVal e As ProgressChangedEventArgs)
+    End Sub
+
+    Public Sub AddRunWorkerCompletedHandler(ByVal b As RunWorkerCompletedEventHandler)
+        Events.AddHandler(runWorkerCompletedKey, b)
+    End Sub
+
+    Public Sub RemoveRunWorkerCompletedHandler(ByVal b As RunWorkerCompletedEventHandler)
+        Events.RemoveHandler(runWorkerCompletedKey, b)
+    End Sub
+
+    Private Sub RaiseRunWorkerCompleted(ByVal b As Object, ByVal e As RunWorkerCompletedEventArgs)
+    End Sub
+
+    Public Function GetProgressDelay() As Integer
+        Return Me.progressDelay
+    End Function
+
+    Public Sub SetProgressDelay(ByVal b As Integer)
+        Me.progressDelay = b
+    End Sub
+
+    Public Sub StopAsync()
+        If Not Me.IsBusy() Or workerThread Is Nothing Then
+            Return
+        End If
+        workerThread.Abort()
+        If isRunning AndAlso currentOperation IsNot Nothing Then
+            ' A stop is reported as cancelled, with no result and no error.
+            Dim args As RunWorkerCompletedEventArgs = New RunWorkerCompletedEventArgs(Nothing, Nothing, True)
+            currentOperation.PostOperationCompleted(operationCompleted, args)
+        End If
+    End Sub
+
+    Private Sub AsyncOperationCompletedHandler(ByVal b As Object)
+        ' This runs on the captured context, and the flags are cleared before the completed
+        ' handlers run so that a handler can start a new run.
+        isRunning = False
+        cancellationPending = False
+        Me.OnRunWorkerCompleted(DirectCast(b, RunWorkerCompletedEventArgs))
+    End Sub
+
+    Public Sub CancelAsync()
+        If Not Me.CanCancel() Then
+            Throw New InvalidOperationException(ResourceStrings.GetString(320273952))
+        End If
+        ' This only sets a flag; the DoWork handler has to poll IsCancellationPending and set
+        ' e.Cancel itself.
+        cancellationPending = True
+    End Sub
+
+    Protected Sub OnDoWork(ByVal b As DoWorkEventArgs)
+        ' Recorded so that StopAsync can abort this thread.
+        workerThread = Thread.CurrentThread
+        Dim workHandler As DoWorkEventHandler = DirectCast(Events(doWorkKey), DoWorkEventHandler)
+        If workHandler IsNot Nothing Then
+            Try
+                workHandler.Invoke(Me, b)
+            Catch ex As ThreadAbortException
+                ' ResetAbort cancels the abort that StopAsync requested, so this pool thread goes
+                ' on running after the handler instead of being torn down.
+                Thread.ResetAbort()
+            End Try
+        End If
+    End Sub
+
+    Protected Sub OnProgressChanged(ByVal b As ProgressChangedEventArgs)
+        Dim progressChangedHandler As ProgressChangedEventHandler = DirectCast(Events(progressChangedKey), ProgressChangedEventHandler)
+        If progressChangedHandler IsNot Nothing Then
+            progressChangedHandler.Invoke(Me, b)
+        End If
+    End Sub
+
+    Protected Sub OnRunWorkerCompleted(ByVal b As RunWorkerCompletedEventArgs)
+        Dim runWorkerCompletedHandler As RunWorkerCompletedEventHandler = DirectCast(Events(runWorkerCompletedKey), RunWorkerCompletedEventHandler)
+        If runWorkerCompletedHandler IsNot Nothing Then
+            runWorkerCompletedHandler.Invoke(Me, b)
+        End If
+    End Sub
+
+    Private Sub ProgressReporterHandler(ByVal b As Object)
+        Me.OnProgressChanged(DirectCast(b, ProgressChangedEventArgs))
+    End Sub
+
+    Public Sub ReportProgress(ByVal b As Integer)
+        ReportProgressWithState(b, Nothing)
+    End Sub
+
+    Public Sub ReportProgressWithState(ByVal b As Integer, ByVal e As Object)
+        If Not Me.CanReportProgress() Then
+            Throw New InvalidOperationException(ResourceStrings.GetString(320274155))
+        End If
+        Dim args As ProgressChangedEventArgs = New ProgressChangedEventArgs(b, e)
+        If currentOperation IsNot Nothing Then
+            currentOperation.Post(Me.progressReporter, args)
+        Else
+            Me.progressReporter.Invoke(args)
+        End If
+        ' This sleeps the reporting thread after every report to throttle updates, 10 ms by
+        ' default.
+        Thread.Sleep(Me.progressDelay)
+    End Sub
+
+    Public Sub StartWork()
+        StartWorkWithArgument(Nothing)
+    End Sub
+
+    Public Sub StartWorkWithArgument(ByVal b As Object)
+        If isRunning Then
+            Throw New InvalidOperationException(ResourceStrings.GetString(320274137))
+        End If
+        ' Set before the worker starts so a second start throws; it is cleared only after
+        ' completion has been posted back, not when DoWork returns.
+        isRunning = True
+        cancellationPending = False
+        ' CreateOperation captures the current SynchronizationContext, so start the job from the
+        ' UI thread if progress and completion handlers must run there.
+        currentOperation = AsyncOperationManager.CreateOperation(Nothing)
+        Me.startDelegate.BeginInvoke(b, Nothing, Nothing)
+    End Sub
+
+    Private Sub WorkerThreadStartMethod(ByVal b As Object)
+        Dim cancelled As Boolean
+        Dim workerError As Exception
+        Dim result As Object = Nothing
+        workerError = Nothing
+        cancelled = False
+        Try
+            Dim e As DoWorkEventArgs = New DoWorkEventArgs(b)
+            Me.OnDoWork(e)
+            ' A Cancel set by the DoWork handler wins, and e.Result is then dropped.
+            If e.Cancel Then
+                cancelled = True
+            Else
+                result = e.Result
+            End If
+        Catch ex As Exception
+            workerError = ex
+        End Try
+
+        Try
+            If currentOperation IsNot Nothing Then
+                Dim args As RunWorkerCompletedEventArgs = New RunWorkerCompletedEventArgs(result, workerError, cancelled)
+                currentOperation.PostOperationCompleted(Me.operationCompleted, args)
+            End If
+        Catch ex As Exception
+            workerError = ex
+        End Try
+    End Sub
+
+    Public Function IsCancellationPending() As Boolean
+        Return Me.cancellationPending
+    End Function
+
+    Public Function IsBusy() As Boolean
+        Return Me.isRunning
+    End Function
+
+    Public Function CanReportProgress() As Boolean
+        Return Me.reportsProgress
+    End Function
+
+    Public Sub SetCanReportProgress(ByVal b As Boolean)
+        Me.reportsProgress = b
+    End Sub
+
+    Public Function CanCancel() As Boolean
+        Return Me.supportsCancellation
+    End Function
+
+    Public Sub SetCanCancel(ByVal b As Boolean)
+        Me.supportsCancellation = b
+    End Sub
+
+    Private Delegate Sub WorkerDelegate(ByVal state As Object)
+
+    Private currentOperation As AsyncOperation
+    Private supportsCancellation As Boolean = True
+    Private cancellationPending As Boolean
+    ''' <summary>
+    ''' Each shared key selects one event's handler list in Component.Events.
+    ''' </summary>
+    Private Shared ReadOnly doWorkKey As Object = New Object()
+    Private isRunning As Boolean
+    Private ReadOnly operationCompleted As SendOrPostCallback
+    Private Shared ReadOnly progressChangedKey As Object = New Object()
+    Private ReadOnly progressReporter As SendOrPostCallback
+    Private Shared ReadOnly runWorkerCompletedKey As Object = New Object()
+    Private ReadOnly startDelegate As WorkerDelegate
+    Private reportsProgress As Boolean = True
+    Private workerThread As Thread
+    Private progressDelay As Integer = 10
+End Class

@@ -1,0 +1,149 @@
+Imports System.Threading
+Imports System.IO
+Imports System.Runtime.CompilerServices
+
+Public NotInheritable Class DirectoryPoller
+    Inherits FileSystemWatcher
+
+    Public ReadOnly MaxInterval As Integer = 60000
+    Private stateListeners As ItemEventHandler
+    Private _Exists As Boolean = True
+    Private SyncTime As Integer = 100
+    Private thExistsChecker As Thread = Nothing
+    Public ThreadName As String = ResourceStrings.GetString(320258052)
+    Private proceed As Boolean = False
+
+    Public Sub New()
+        MyBase.New()
+
+        Constructor()
+    End Sub
+
+    Public Sub New(ByVal path As String)
+        MyBase.New(path)
+
+        Constructor()
+    End Sub
+
+    Public Sub New(ByVal SyncTime As Integer)
+        MyBase.New()
+
+        Me.SyncTime = SyncTime
+
+        Constructor()
+    End Sub
+
+    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer)
+        MyBase.New(path)
+
+        Me.SyncTime = SynchronizingTime
+
+        Constructor()
+    End Sub
+
+    Public Sub New(ByVal SyncTime As Integer, ByVal ThreadName As String)
+        MyBase.New()
+
+        Me.SyncTime = SyncTime
+        Me.ThreadName = ThreadName
+
+        Constructor()
+    End Sub
+
+    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer, ByVal ThreadName As String)
+        MyBase.New(path)
+
+        Me.SyncTime = SynchronizingTime
+        Me.ThreadName = ThreadName
+
+        Constructor()
+    End Sub
+
+    ''' <summary>
+    ''' Synchronized locks on the instance, so concurrent adds and removes do not lose each other's
+    ''' update.
+    ''' </summary>
+    <MethodImpl(MethodImplOptions.Synchronized)>
+    Public Sub AddStateListener(ByVal listener As ItemEventHandler)
+        stateListeners = CType([Delegate].Combine(stateListeners, listener), ItemEventHandler)
+    End Sub
+
+    <MethodImpl(MethodImplOptions.Synchronized)>
+    Public Sub RemoveStateListener(ByVal listener As ItemEventHandler)
+        stateListeners = CType([Delegate].Remove(stateListeners, listener), ItemEventHandler)
+    End Sub
+
+    Private Sub Constructor()
+        ' Clamps SyncTime to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
+        If Me.SyncTime > Me.MaxInterval Then Me.SyncTime = Me.MaxInterval
+        If Me.SyncTime < 0 Then Me.SyncTime = 0
+
+        ' With SyncTime 0 no thread is made, so Start only sets the flag and nothing is polled.
+        If Me.SyncTime > 0 Then
+            thExistsChecker = New Thread(AddressOf PollDirectory)
+            thExistsChecker.Name = ThreadName
+            thExistsChecker.IsBackground = True
+        End If
+    End Sub
+
+    Public Sub Start()
+        proceed = True
+        If thExistsChecker IsNot Nothing Then thExistsChecker.Start()
+    End Sub
+
+    Public Sub [Stop]()
+        ' Only clears the flag; the loop ends after its current sleep finishes.
+        proceed = False
+    End Sub
+
+    Public Sub PollDirectory()
+
+        While proceed
+            ' _Exists starts True, so a folder missing at the first pass raises False, while a
+            ' present one raises nothing.
+            If _Exists Then
+                If Directory.Exists(Me.Path) = False Then
+                    _Exists = False
+                    _onExists()
+                End If
+            Else
+                If Directory.Exists(Me.Path) Then
+                    _Exists = True
+                    _onExists()
+                End If
+            End If
+
+            ' A change is noticed up to SyncTime milliseconds late.
+            Thread.Sleep(SyncTime)
+        End While
+    End Sub
+
+    Private Sub _onExists()
+        ' The local copy keeps a concurrent removal to Nothing from landing between the check and
+        ' the call.
+        Dim handler As ItemEventHandler = stateListeners
+        If handler IsNot Nothing Then
+            ' Listeners run on the polling thread, so a slow one delays the next check.
+            handler.Invoke(Me, New DirectoryStateEventArgs(_Exists))
+        End If
+    End Sub
+End Class
+
+Public NotInheritable Class DirectoryStateEventArgs
+    Inherits EventArgs
+
+    Private _Exists As Boolean
+
+    Public Sub New(ByVal Exists As Boolean)
+        SetExists(Exists)
+    End Sub
+
+    Public Function GetExists() As Boolean
+        Return _Exists
+    End Function
+
+    Public Sub SetExists(ByVal value As Boolean)
+        _Exists = value
+    End Sub
+
+End Class

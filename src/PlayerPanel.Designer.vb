@@ -1,0 +1,244 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class PlayerPanel
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PlayerPanel))
+        Me.LoadButton = New System.Windows.Forms.Button()
+        Me.PlayButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.PauseButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.StopButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
+        Me.WaveformBox = New System.Windows.Forms.PictureBox()
+        Me.CuePlayButton = New System.Windows.Forms.Button()
+        Me.SeekButton = New System.Windows.Forms.Button()
+        Me.ControlPanel = New System.Windows.Forms.Panel()
+        Me.ViewToggleButton = New System.Windows.Forms.Button()
+        Me.LeftLevelMeter = New PeakMeter()
+        Me.RightLevelMeter = New PeakMeter()
+        Me.VolumeSlider = New Global.VolumeSlider()
+        Me.GainMeterA = New PeakMeter()
+        Me.GainMeterB = New PeakMeter()
+        Me.GainMeterC = New PeakMeter()
+        Me.GainMeterD = New PeakMeter()
+        CType(Me.WaveformBox, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ControlPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'LoadButton
+        '
+        resources.ApplyResources(Me.LoadButton, "btnPlay")
+        Me.LoadButton.BackColor = System.Drawing.Color.Black
+        Me.LoadButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.LoadButton.Image = ImageResources.btn_play_black
+        Me.LoadButton.Name = "btnPlay"
+        Me.LoadButton.UseVisualStyleBackColor = False
+        '
+        'PlayButton
+        '
+        resources.ApplyResources(Me.PlayButton, "btnStop")
+        Me.PlayButton.Name = "btnStop"
+        Me.PlayButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.PlayButton.StateCommon.Back.Color1 = System.Drawing.Color.GreenYellow
+        Me.PlayButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.PlayButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.PlayButton.Values.Text = resources.GetString("btnStop.Values.Text")
+        '
+        'PauseButton
+        '
+        resources.ApplyResources(Me.PauseButton, "btnPause")
+        Me.PauseButton.Name = "btnPause"
+        Me.PauseButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.PauseButton.StateCommon.Back.Color1 = System.Drawing.Color.Aquamarine
+        Me.PauseButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.PauseButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.PauseButton.Values.Text = resources.GetString("btnPause.Values.Text")
+        '
+        'StopButton
+        '
+        resources.ApplyResources(Me.StopButton, "btnCue1")
+        Me.StopButton.Name = "btnCue1"
+        Me.StopButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.StopButton.StateCommon.Back.Color1 = System.Drawing.Color.Fuchsia
+        Me.StopButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.StopButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.StopButton.Values.Text = resources.GetString("btnCue1.Values.Text")
+        '
+        'ToolTipManager
+        '
+        Me.ToolTipManager.ContainingControl = Me
+        '
+        'WaveformBox
+        '
+        resources.ApplyResources(Me.WaveformBox, "btnSwitch")
+        Me.WaveformBox.BackColor = System.Drawing.Color.Black
+        Me.WaveformBox.Name = "btnSwitch"
+        Me.WaveformBox.TabStop = False
+        '
+        'CuePlayButton
+        '
+        resources.ApplyResources(Me.CuePlayButton, "btnEject")
+        Me.CuePlayButton.BackColor = System.Drawing.Color.Black
+        Me.CuePlayButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.CuePlayButton.Image = ImageResources.btn_eject_black
+        Me.CuePlayButton.Name = "btnEject"
+        Me.CuePlayButton.UseVisualStyleBackColor = False
+        '
+        'SeekButton
+        '
+        resources.ApplyResources(Me.SeekButton, "btnSync")
+        Me.SeekButton.BackColor = System.Drawing.Color.Black
+        Me.SeekButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.SeekButton.Image = ImageResources.btn_sync_black
+        Me.SeekButton.Name = "btnSync"
+        Me.SeekButton.UseVisualStyleBackColor = False
+        '
+        'ControlPanel
+        '
+        Me.ControlPanel.BackColor = System.Drawing.Color.Black
+        Me.ControlPanel.Controls.Add(Me.VolumeSlider)
+        resources.ApplyResources(Me.ControlPanel, "PictureBox2")
+        Me.ControlPanel.Name = "PictureBox2"
+        '
+        'ViewToggleButton
+        '
+        resources.ApplyResources(Me.ViewToggleButton, "btnFullScreen")
+        Me.ViewToggleButton.BackColor = System.Drawing.Color.Black
+        Me.ViewToggleButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.ViewToggleButton.Image = ImageResources.btn_full_screen_black
+        Me.ViewToggleButton.Name = "btnFullScreen"
+        Me.ViewToggleButton.UseVisualStyleBackColor = False
+        '
+        'LeftLevelMeter
+        '
+        resources.ApplyResources(Me.LeftLevelMeter, "Igrid_Level1")
+        Me.LeftLevelMeter.Name = "Igrid_Level1"
+        Me.LeftLevelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
+        Me.LeftLevelMeter.Preset = PeakMeter.PresetKind.Standard
+        Me.LeftLevelMeter.ValueDecibels = -999.0R
+        Me.LeftLevelMeter.Fraction = 0.0!
+        '
+        'RightLevelMeter
+        '
+        resources.ApplyResources(Me.RightLevelMeter, "Igrid_Level2")
+        Me.RightLevelMeter.Name = "Igrid_Level2"
+        Me.RightLevelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
+        Me.RightLevelMeter.Preset = PeakMeter.PresetKind.Standard
+        Me.RightLevelMeter.ValueDecibels = -999.0R
+        Me.RightLevelMeter.Fraction = 0.0!
+        '
+        'VolumeSlider
+        '
+        Me.VolumeSlider.BackColor = System.Drawing.Color.Transparent
+        Me.VolumeSlider.ColorB = System.Drawing.Color.Black
+        Me.VolumeSlider.ColorT = System.Drawing.Color.Gray
+        Me.VolumeSlider.ControlSize = New System.Drawing.Size(8, 8)
+        Me.VolumeSlider.CausesValidation = False
+        resources.ApplyResources(Me.VolumeSlider, "Vol")
+        Me.VolumeSlider.DrawGlare = False
+        Me.VolumeSlider.GlareColor = System.Drawing.Color.Black
+        Me.VolumeSlider.KnobColor = System.Drawing.Color.Gray
+        Me.VolumeSlider.KnobStep = 5UI
+        Me.VolumeSlider.MaximumValue = 40
+        Me.VolumeSlider.MinimumValue = -40
+        Me.VolumeSlider.ScaleRange = 80
+        Me.VolumeSlider.Name = "Vol"
+        Me.VolumeSlider.NotchesInside = System.Windows.Forms.Orientation.Vertical
+        Me.VolumeSlider.NotchesThickness = 1UI
+        Me.VolumeSlider.NotchesToolTip = Nothing
+        Me.VolumeSlider.NotchesVisibility = New System.Drawing.Size(8, 8)
+        Me.VolumeSlider.KnobValue = 0
+        '
+        'GainMeterA
+        '
+        resources.ApplyResources(Me.GainMeterA, "Igrid_Volume")
+        Me.GainMeterA.Name = "Igrid_Volume"
+        Me.GainMeterA.Preset = PeakMeter.PresetKind.Standard
+        Me.GainMeterA.ValueDecibels = -999.0R
+        Me.GainMeterA.Fraction = 0.0!
+        '
+        'GainMeterB
+        '
+        resources.ApplyResources(Me.GainMeterB, "Igrid_TrackNum")
+        Me.GainMeterB.Name = "Igrid_TrackNum"
+        Me.GainMeterB.Preset = PeakMeter.PresetKind.Standard
+        Me.GainMeterB.ValueDecibels = -999.0R
+        Me.GainMeterB.Fraction = 0.0!
+        '
+        'GainMeterC
+        '
+        resources.ApplyResources(Me.GainMeterC, "Igrid_BPM")
+        Me.GainMeterC.Name = "Igrid_BPM"
+        Me.GainMeterC.Preset = PeakMeter.PresetKind.Standard
+        Me.GainMeterC.ValueDecibels = -999.0R
+        Me.GainMeterC.Fraction = 0.0!
+        '
+        'GainMeterD
+        '
+        resources.ApplyResources(Me.GainMeterD, "Igrid_Time")
+        Me.GainMeterD.Name = "Igrid_Time"
+        Me.GainMeterD.Preset = PeakMeter.PresetKind.Standard
+        Me.GainMeterD.ValueDecibels = -999.0R
+        Me.GainMeterD.Fraction = 0.0!
+        '
+        'PlayerPanel
+        '
+        Me.AllowDrop = True
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Black
+        Me.Controls.Add(Me.LeftLevelMeter)
+        Me.Controls.Add(Me.ViewToggleButton)
+        Me.Controls.Add(Me.RightLevelMeter)
+        Me.Controls.Add(Me.ControlPanel)
+        Me.Controls.Add(Me.SeekButton)
+        Me.Controls.Add(Me.CuePlayButton)
+        Me.Controls.Add(Me.PlayButton)
+        Me.Controls.Add(Me.PauseButton)
+        Me.Controls.Add(Me.LoadButton)
+        Me.Controls.Add(Me.StopButton)
+        Me.Controls.Add(Me.WaveformBox)
+        Me.Name = "PlayerPanel"
+        CType(Me.WaveformBox, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ControlPanel.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ToolTipManager As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents WaveformBox As System.Windows.Forms.PictureBox
+    Friend WithEvents PlayButton As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents PauseButton As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents StopButton As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents LoadButton As System.Windows.Forms.Button
+    Friend WithEvents CuePlayButton As System.Windows.Forms.Button
+    Friend WithEvents SeekButton As System.Windows.Forms.Button
+    Friend WithEvents VolumeSlider As Global.VolumeSlider
+    Friend WithEvents ControlPanel As System.Windows.Forms.Panel
+    Friend WithEvents ViewToggleButton As System.Windows.Forms.Button
+    Friend WithEvents GainMeterA As PeakMeter
+    Friend WithEvents GainMeterB As PeakMeter
+    Friend WithEvents GainMeterC As PeakMeter
+    Friend WithEvents GainMeterD As PeakMeter
+    Friend WithEvents LeftLevelMeter As PeakMeter
+    Friend WithEvents RightLevelMeter As PeakMeter
+End Class

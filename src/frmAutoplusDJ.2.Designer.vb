@@ -1,0 +1,58 @@
+Imports ComponentFactory.Krypton.Toolkit
+
+Partial Class frmAutoplusDJ
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainSplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents MainGrid As TenTec.Windows.iGridLib.iGrid
+    Friend WithEvents CellStyleDefault As TenTec.Windows.iGridLib.iGCellStyle
+    Friend WithEvents ColumnHeaderStyle As TenTec.Windows.iGridLib.iGColHdrStyle
+    Friend WithEvents AlternateCellStyle As TenTec.Windows.iGridLib.iGCellStyle
+    Friend WithEvents DragTargetGrid As TenTec.Windows.iGridLib.iGrid
+    Friend WithEvents SelectedCellStyle As TenTec.Windows.iGridLib.iGCellStyle
+    Friend WithEvents SecondaryHeaderStyle As TenTec.Windows.iGridLib.iGColHdrStyle
+    Friend WithEvents FooterCellStyle As TenTec.Windows.iGridLib.iGCellStyle
+    Friend WithEvents SecondarySplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents GridContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents TrackContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TrackMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ActionButton As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents SearchTextBox As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents HintToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents ToolTipManager As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents SelectorComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents PollTimer As System.Windows.Forms.Timer
+    Friend WithEvents PrimaryMenuItems As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
+    Friend WithEvents SecondaryMenuItems As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
+    Friend WithEvents MenuHeading As ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading
+    Friend WithEvents ConfirmDialog As ComponentFactory.Krypton.Toolkit.KryptonTaskDialog
+    Friend WithEvents ThemePalette As ComponentFactory.Krypton.Toolkit.KryptonPalette
+    Friend WithEvents TopHeader As ComponentFactory.Krypton.Toolkit.KryptonHeader
+    Friend WithEvents BottomHeader As ComponentFactory.Krypton.Toolkit.KryptonHeader
+    Friend WithEvents SideHeader As ComponentFactory.Krypton.Toolkit.KryptonHeader
+    Friend WithEvents ButtonSpec As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents MainPanel As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents ScanTimer As System.Windows.Forms.Timer
+    Friend WithEvents IconList As System.Windows.Forms.ImageList
+    Friend WithEvents ExportDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ListContextMenu As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
+    Friend WithEvents ListMenuHeading As ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading
+    Friend WithEvents ListMenuItems As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
+    Friend WithEvents ExportMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents ImportMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents TabContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents TabMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LogoPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents CoverPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents WavePictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ArtPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents WaveContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents WaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShuffleMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents StopPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents DeviceComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents NextPictureBox As System.Windows.Forms.PictureBox
+End Class

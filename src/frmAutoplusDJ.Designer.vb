@@ -1,0 +1,697 @@
+Partial Class frmAutoplusDJ
+  Inherits System.Windows.Forms.Form
+
+  <DebuggerStepThrough()>
+  Private Sub InitializeComponent()
+    Me._components = New System.ComponentModel.Container()
+    Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAutoplusDJ))
+    Dim UltraToolTipInfo1 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261739), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo2 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261709), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo3 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(String.Empty, Infragistics.Win.ToolTipImage.[Default], ResourceStrings.GetString(320261674), Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo4 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261693), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo5 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261636), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo6 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261868), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo7 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261857), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo8 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261796), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo9 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261767), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo10 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320262012), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Dim UltraToolTipInfo11 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261983), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
+    Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
+    Me.ArtPictureBox = New System.Windows.Forms.PictureBox()
+    Me.WavePictureBox = New System.Windows.Forms.PictureBox()
+    Me.TopHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
+    Me.ButtonSpec = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
+    Me.ThemePalette = New ComponentFactory.Krypton.Toolkit.KryptonPalette(Me._components)
+    Me.DragTargetGrid = New TenTec.Windows.iGridLib.iGrid()
+    Me.SecondarySplitContainer = New System.Windows.Forms.SplitContainer()
+    Me.GetPlayBoxThree = New System.Windows.Forms.PictureBox()
+    Me.GetPlayBoxTwo = New System.Windows.Forms.PictureBox()
+    Me.NextPictureBox = New System.Windows.Forms.PictureBox()
+    Me.CoverPictureBox = New System.Windows.Forms.PictureBox()
+    Me.LogoPictureBox = New System.Windows.Forms.PictureBox()
+    Me.BottomHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
+    Me.SelectorComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
+    Me.SearchTextBox = New ComponentFactory.Krypton.Toolkit.KryptonTextBox()
+    Me.MainGrid = New TenTec.Windows.iGridLib.iGrid()
+    Me.IconList = New System.Windows.Forms.ImageList(Me._components)
+    Me.GetPlayBoxOne = New System.Windows.Forms.PictureBox()
+    Me.DeviceComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
+    Me.StopPictureBox = New System.Windows.Forms.PictureBox()
+    Me.PlayPictureBox = New System.Windows.Forms.PictureBox()
+    Me.MainPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
+    Me.SideHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
+    Me.GetRefreshButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
+    Me.SelectedCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
+    Me.AlternateHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
+    Me.FooterCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
+    Me.CellStyleDefault = New TenTec.Windows.iGridLib.iGCellStyle(True)
+    Me.ColumnHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
+    Me.AlternateCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
+    Me.GridContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
+    Me.TrackContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.GetMenuImport = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetSeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
+    Me.TrackMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetSeparatorFour = New System.Windows.Forms.ToolStripSeparator()
+    Me.GetMenuAbout = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ActionButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+    Me.HintToolTip = New System.Windows.Forms.ToolTip(Me._components)
+    Me.TabContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.TabMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetSeparatorThree = New System.Windows.Forms.ToolStripSeparator()
+    Me.GetMenuRip = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetMenuScan = New System.Windows.Forms.ToolStripMenuItem()
+    Me.WaveContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.WaveMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetMenuSettings = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
+    Me.ShuffleMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.GetLayoutTop = New System.Windows.Forms.TableLayoutPanel()
+    Me.GetLayoutBottom = New System.Windows.Forms.TableLayoutPanel()
+    Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me._components)
+    Me.PollTimer = New System.Windows.Forms.Timer(Me._components)
+    Me.PrimaryMenuItems = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems()
+    Me.SecondaryMenuItems = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems()
+    Me.MenuHeading = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading()
+    Me.ConfirmDialog = New ComponentFactory.Krypton.Toolkit.KryptonTaskDialog()
+    Me.ScanTimer = New System.Windows.Forms.Timer(Me._components)
+    Me.ExportDialog = New System.Windows.Forms.SaveFileDialog()
+    Me.ListContextMenu = New ComponentFactory.Krypton.Toolkit.KryptonContextMenu()
+    Me.ListMenuHeading = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading()
+    Me.ListMenuItems = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems()
+    Me.ExportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    Me.ImportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+    Me.MainSplitContainer.Panel1.SuspendLayout()
+    Me.MainSplitContainer.Panel2.SuspendLayout()
+    Me.MainSplitContainer.SuspendLayout()
+    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+    Me.SecondarySplitContainer.Panel1.SuspendLayout()
+    Me.SecondarySplitContainer.Panel2.SuspendLayout()
+    Me.SecondarySplitContainer.SuspendLayout()
+    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).BeginInit()
+    Me.GridContextMenu.SuspendLayout()
+    Me.TrackContextMenu.SuspendLayout()
+    Me.TabContextMenu.SuspendLayout()
+    Me.WaveContextMenu.SuspendLayout()
+    Me.GetLayoutBottom.SuspendLayout()
+    Me.SuspendLayout()
+    '
+    'MainSplitContainer
+    '
+    resources.ApplyResources(Me.MainSplitContainer, "SplitContainer1")
+    Me.MainSplitContainer.Name = "SplitContainer1"
+    '
+    'MainSplitContainer.Panel1
+    '
+    Me.MainSplitContainer.Panel1.BackColor = System.Drawing.Color.Black
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.ArtPictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.WavePictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.TopHeader)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.DragTargetGrid)
+    '
+    'MainSplitContainer.Panel2
+    '
+    Me.MainSplitContainer.Panel2.BackColor = System.Drawing.Color.Orange
+    Me.MainSplitContainer.Panel2.Controls.Add(Me.SecondarySplitContainer)
+    '
+    'ArtPictureBox
+    '
+    resources.ApplyResources(Me.ArtPictureBox, "pbx383_Logo")
+    Me.ArtPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ArtPictureBox.Image = CType(ImageResources.ArtImage(), System.Drawing.Image)
+    Me.ArtPictureBox.Name = "pbx383_Logo"
+    Me.ArtPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo1, ResourceStrings.GetString(320261915))
+    Me.ToolTipManager.SetUltraToolTip(Me.ArtPictureBox, UltraToolTipInfo1)
+    '
+    'WavePictureBox
+    '
+    resources.ApplyResources(Me.WavePictureBox, "pbx383_DJSETUP")
+    Me.WavePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.WavePictureBox.Image = CType(ImageResources.WaveImage(), System.Drawing.Image)
+    Me.WavePictureBox.Name = "pbx383_DJSETUP"
+    Me.WavePictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo2, ResourceStrings.GetString(320262131))
+    Me.ToolTipManager.SetUltraToolTip(Me.WavePictureBox, UltraToolTipInfo2)
+    '
+    'TopHeader
+    '
+    resources.ApplyResources(Me.TopHeader, "pnlPlayerHeader")
+    Me.TopHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.ButtonSpec})
+    Me.TopHeader.Name = "pnlPlayerHeader"
+    Me.TopHeader.Palette = Me.ThemePalette
+    Me.TopHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.TopHeader.Values.Description = resources.GetString("pnlPlayerHeader.Values.Description")
+    Me.TopHeader.Values.Heading = resources.GetString("pnlPlayerHeader.Values.Heading")
+    Me.TopHeader.Values.Image = CType(resources.GetObject("pnlPlayerHeader.Values.Image"), System.Drawing.Image)
+    '
+    'ButtonSpec
+    '
+    resources.ApplyResources(Me.ButtonSpec, "ButtonSpecAny11")
+    Me.ButtonSpec.Image = CType(ImageResources.BrowserButtonImage(), System.Drawing.Image)
+    Me.ButtonSpec.UniqueName = "BrowserFilesystem"
+    '
+    'ThemePalette
+    '
+    Me.ThemePalette.BasePaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.SparkleBlue
+    '
+    'DragTargetGrid
+    '
+    Me.DragTargetGrid.AllowDrop = True
+    resources.ApplyResources(Me.DragTargetGrid, "vDJ_Suchergebnis")
+    Me.DragTargetGrid.BackColor = System.Drawing.Color.Black
+    Me.DragTargetGrid.BorderStyle = TenTec.Windows.iGridLib.iGBorderStyle.None
+    Me.DragTargetGrid.DefaultAutoGroupRow.Height = 27
+    Me.DragTargetGrid.DefaultRow.Height = CType(resources.GetObject("vDJ_Suchergebnis.DefaultRow.Height"), Integer)
+    Me.DragTargetGrid.DefaultRow.NormalCellHeight = CType(resources.GetObject("vDJ_Suchergebnis.DefaultRow.NormalCellHeight"), Integer)
+    Me.DragTargetGrid.ForeColor = System.Drawing.Color.White
+    Me.DragTargetGrid.Header.Appearance = TenTec.Windows.iGridLib.iGControlPaintAppearance.[Default]
+    Me.DragTargetGrid.Header.BackColor = System.Drawing.Color.Black
+    Me.DragTargetGrid.Header.DrawSystem = False
+    Me.DragTargetGrid.Header.ForeColor = System.Drawing.Color.White
+    Me.DragTargetGrid.Header.Height = CType(resources.GetObject("vDJ_Suchergebnis.Header.Height"), Integer)
+    Me.DragTargetGrid.Name = "vDJ_Suchergebnis"
+    Me.DragTargetGrid.ScrollBarSettings.BackColor = System.Drawing.Color.Black
+    Me.DragTargetGrid.ScrollBarSettings.ForeColor = System.Drawing.Color.Gray
+    Me.DragTargetGrid.ScrollBarSettings.Opacity = 0.5R
+    Me.DragTargetGrid.ScrollBarSettings.UseXPStyles = False
+    resources.ApplyResources(UltraToolTipInfo3, ResourceStrings.GetString(320261291))
+    Me.ToolTipManager.SetUltraToolTip(Me.DragTargetGrid, UltraToolTipInfo3)
+    '
+    'SecondarySplitContainer
+    '
+    Me.SecondarySplitContainer.BackColor = System.Drawing.Color.Black
+    resources.ApplyResources(Me.SecondarySplitContainer, "SplitContainer2")
+    Me.SecondarySplitContainer.Name = "SplitContainer2"
+    '
+    'SecondarySplitContainer.Panel1
+    '
+    Me.SecondarySplitContainer.Panel1.BackColor = System.Drawing.Color.Black
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxThree)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxTwo)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.NextPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.CoverPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.LogoPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.BottomHeader)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SelectorComboBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SearchTextBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.MainGrid)
+    '
+    'SecondarySplitContainer.Panel2
+    '
+    Me.SecondarySplitContainer.Panel2.BackColor = System.Drawing.Color.Black
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.GetPlayBoxOne)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeviceComboBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.StopPictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.PlayPictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.MainPanel)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SideHeader)
+    '
+    'GetPlayBoxThree
+    '
+    resources.ApplyResources(Me.GetPlayBoxThree, "pbx383_AddAsFolder")
+    Me.GetPlayBoxThree.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.GetPlayBoxThree.Image = CType(ImageResources.FolderImage(), System.Drawing.Image)
+    Me.GetPlayBoxThree.Name = "pbx383_AddAsFolder"
+    Me.GetPlayBoxThree.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo4, ResourceStrings.GetString(320261483))
+    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxThree, UltraToolTipInfo4)
+    '
+    'GetPlayBoxTwo
+    '
+    resources.ApplyResources(Me.GetPlayBoxTwo, "pbx383_Playlists")
+    Me.GetPlayBoxTwo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.GetPlayBoxTwo.Image = CType(ImageResources.PlaylistsImage(), System.Drawing.Image)
+    Me.GetPlayBoxTwo.Name = "pbx383_Playlists"
+    Me.GetPlayBoxTwo.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo5, ResourceStrings.GetString(320261442))
+    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxTwo, UltraToolTipInfo5)
+    '
+    'NextPictureBox
+    '
+    resources.ApplyResources(Me.NextPictureBox, "pbx383_History")
+    Me.NextPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.NextPictureBox.Image = CType(ImageResources.HistoryImage(), System.Drawing.Image)
+    Me.NextPictureBox.Name = "pbx383_History"
+    Me.NextPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo6, ResourceStrings.GetString(320261426))
+    Me.ToolTipManager.SetUltraToolTip(Me.NextPictureBox, UltraToolTipInfo6)
+    '
+    'CoverPictureBox
+    '
+    resources.ApplyResources(Me.CoverPictureBox, "pbx383_Suche")
+    Me.CoverPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.CoverPictureBox.Image = CType(ImageResources.SearchImage(), System.Drawing.Image)
+    Me.CoverPictureBox.Name = "pbx383_Suche"
+    Me.CoverPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo7, ResourceStrings.GetString(320261628))
+    Me.ToolTipManager.SetUltraToolTip(Me.CoverPictureBox, UltraToolTipInfo7)
+    '
+    'LogoPictureBox
+    '
+    resources.ApplyResources(Me.LogoPictureBox, "krypton_BrowserHeader")
+    Me.LogoPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.LogoPictureBox.Image = CType(ImageResources.ReloadImage(), System.Drawing.Image)
+    Me.LogoPictureBox.Name = "krypton_BrowserHeader"
+    Me.LogoPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo8, ResourceStrings.GetString(320261588))
+    Me.ToolTipManager.SetUltraToolTip(Me.LogoPictureBox, UltraToolTipInfo8)
+    '
+    'BottomHeader
+    '
+    resources.ApplyResources(Me.BottomHeader, "pnlSearchHeader")
+    Me.BottomHeader.Name = "pnlSearchHeader"
+    Me.BottomHeader.Palette = Me.ThemePalette
+    Me.BottomHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.BottomHeader.Values.Description = resources.GetString("pnlSearchHeader.Values.Description")
+    Me.BottomHeader.Values.Heading = resources.GetString("pnlSearchHeader.Values.Heading")
+    Me.BottomHeader.Values.Image = CType(resources.GetObject("pnlSearchHeader.Values.Image"), System.Drawing.Image)
+    '
+    'SelectorComboBox
+    '
+    resources.ApplyResources(Me.SelectorComboBox, "kdm383_Searchbox")
+    Me.SelectorComboBox.DropDownWidth = 156
+    Me.SelectorComboBox.Name = "kdm383_Searchbox"
+    Me.SelectorComboBox.Palette = Me.ThemePalette
+    Me.SelectorComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.SelectorComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.SelectorComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
+    Me.SelectorComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
+    Me.SelectorComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
+    Me.SelectorComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.SelectorComboBox.StateCommon.ComboBox.Border.Rounding = 2
+    Me.SelectorComboBox.StateCommon.ComboBox.Border.Width = 1
+    Me.SelectorComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
+    Me.SelectorComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.SelectorComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
+    Me.SelectorComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.SelectorComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
+    Me.SelectorComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.SelectorComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
+    Me.SelectorComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
+    Me.SelectorComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.SelectorComboBox.StateCommon.Item.Border.Rounding = 1
+    Me.SelectorComboBox.StateCommon.Item.Border.Width = 1
+    Me.SelectorComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.SelectorComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.SelectorComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
+    Me.SelectorComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.SelectorComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.SelectorComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    '
+    'SearchTextBox
+    '
+    resources.ApplyResources(Me.SearchTextBox, "Krypton_SearchInput")
+    Me.SearchTextBox.Name = "Krypton_SearchInput"
+    Me.SearchTextBox.Palette = Me.ThemePalette
+    Me.SearchTextBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.SearchTextBox.StateActive.Back.Color1 = System.Drawing.Color.Black
+    Me.SearchTextBox.StateActive.Border.Color1 = System.Drawing.Color.Gray
+    Me.SearchTextBox.StateActive.Border.Color2 = System.Drawing.Color.Gray
+    Me.SearchTextBox.StateActive.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.SearchTextBox.StateActive.Border.Rounding = 2
+    Me.SearchTextBox.StateActive.Border.Width = 1
+    Me.SearchTextBox.StateActive.Content.Color1 = System.Drawing.Color.White
+    Me.SearchTextBox.StateActive.Content.Font = New System.Drawing.Font("Arial Rounded MT Bold", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.SearchTextBox.StateNormal.Back.Color1 = System.Drawing.Color.Black
+    Me.SearchTextBox.StateNormal.Border.Color1 = System.Drawing.Color.Gray
+    Me.SearchTextBox.StateNormal.Border.Color2 = System.Drawing.Color.Silver
+    Me.SearchTextBox.StateNormal.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.SearchTextBox.StateNormal.Border.Rounding = 2
+    Me.SearchTextBox.StateNormal.Border.Width = 1
+    Me.HintToolTip.SetToolTip(Me.SearchTextBox, resources.GetString(ResourceStrings.GetString(320260860)))
+    '
+    'MainGrid
+    '
+    resources.ApplyResources(Me.MainGrid, "vDJ_PlaylistSongs")
+    Me.MainGrid.BackColor = System.Drawing.Color.Black
+    Me.MainGrid.BorderStyle = TenTec.Windows.iGridLib.iGBorderStyle.None
+    Me.MainGrid.DefaultAutoGroupRow.Height = 27
+    Me.MainGrid.DefaultRow.Height = CType(resources.GetObject("vDJ_PlaylistSongs.DefaultRow.Height"), Integer)
+    Me.MainGrid.DefaultRow.NormalCellHeight = CType(resources.GetObject("vDJ_PlaylistSongs.DefaultRow.NormalCellHeight"), Integer)
+    Me.MainGrid.ForeColor = System.Drawing.Color.White
+    Me.MainGrid.ForeColorDisabled = System.Drawing.Color.Silver
+    Me.MainGrid.Header.Appearance = TenTec.Windows.iGridLib.iGControlPaintAppearance.[Default]
+    Me.MainGrid.Header.BackColor = System.Drawing.Color.Black
+    Me.MainGrid.Header.DrawSystem = False
+    Me.MainGrid.Header.ForeColor = System.Drawing.Color.White
+    Me.MainGrid.Header.Height = CType(resources.GetObject("vDJ_PlaylistSongs.Header.Height"), Integer)
+    Me.MainGrid.ImageList = Me.IconList
+    Me.MainGrid.Name = "vDJ_PlaylistSongs"
+    Me.MainGrid.ScrollBarSettings.BackColor = System.Drawing.Color.Black
+    Me.MainGrid.ScrollBarSettings.ForeColor = System.Drawing.Color.Silver
+    Me.MainGrid.ScrollBarSettings.Opacity = 0.5R
+    Me.MainGrid.ScrollBarSettings.UseXPStyles = False
+    '
+    'IconList
+    '
+    Me.IconList.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+    Me.IconList.TransparentColor = System.Drawing.Color.White
+    Me.IconList.Images.SetKeyName(0, "Info-Icon-filled.jpg")
+    Me.IconList.Images.SetKeyName(1, "Info-Icon-filled.png")
+    '
+    'GetPlayBoxOne
+    '
+    resources.ApplyResources(Me.GetPlayBoxOne, "pbx383_Previous")
+    Me.GetPlayBoxOne.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.GetPlayBoxOne.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.GetPlayBoxOne.Name = "pbx383_Previous"
+    Me.GetPlayBoxOne.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo9, ResourceStrings.GetString(320260864))
+    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxOne, UltraToolTipInfo9)
+    '
+    'DeviceComboBox
+    '
+    resources.ApplyResources(Me.DeviceComboBox, "kryp_PlayMode")
+    Me.DeviceComboBox.DropDownWidth = 156
+    Me.DeviceComboBox.Name = "kryp_PlayMode"
+    Me.DeviceComboBox.Palette = Me.ThemePalette
+    Me.DeviceComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.DeviceComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.DeviceComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
+    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
+    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
+    Me.DeviceComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.DeviceComboBox.StateCommon.ComboBox.Border.Rounding = 2
+    Me.DeviceComboBox.StateCommon.ComboBox.Border.Width = 1
+    Me.DeviceComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
+    Me.DeviceComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.DeviceComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
+    Me.DeviceComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.DeviceComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
+    Me.DeviceComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.DeviceComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
+    Me.DeviceComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
+    Me.DeviceComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.DeviceComboBox.StateCommon.Item.Border.Rounding = 1
+    Me.DeviceComboBox.StateCommon.Item.Border.Width = 1
+    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.DeviceComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
+    Me.DeviceComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    '
+    'StopPictureBox
+    '
+    resources.ApplyResources(Me.StopPictureBox, "pbx383_Repeat")
+    Me.StopPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.StopPictureBox.Image = CType(ImageResources.RepeatImage(), System.Drawing.Image)
+    Me.StopPictureBox.Name = "pbx383_Repeat"
+    Me.StopPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo10, ResourceStrings.GetString(320261085))
+    Me.ToolTipManager.SetUltraToolTip(Me.StopPictureBox, UltraToolTipInfo10)
+    '
+    'PlayPictureBox
+    '
+    resources.ApplyResources(Me.PlayPictureBox, "pbx383_Shuffle")
+    Me.PlayPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.PlayPictureBox.Image = CType(ImageResources.ShuffleImage(), System.Drawing.Image)
+    Me.PlayPictureBox.Name = "pbx383_Shuffle"
+    Me.PlayPictureBox.TabStop = False
+    resources.ApplyResources(UltraToolTipInfo11, ResourceStrings.GetString(320261041))
+    Me.ToolTipManager.SetUltraToolTip(Me.PlayPictureBox, UltraToolTipInfo11)
+    '
+    'MainPanel
+    '
+    resources.ApplyResources(Me.MainPanel, "TopBarPanel")
+    Me.MainPanel.Name = "TopBarPanel"
+    Me.MainPanel.StateNormal.Color1 = System.Drawing.Color.Transparent
+    '
+    'SideHeader
+    '
+    resources.ApplyResources(Me.SideHeader, "pnlPlaylistHeader")
+    Me.SideHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.GetRefreshButton})
+    Me.SideHeader.Name = "pnlPlaylistHeader"
+    Me.SideHeader.Palette = Me.ThemePalette
+    Me.SideHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.SideHeader.Values.Description = resources.GetString("pnlPlaylistHeader.Values.Description")
+    Me.SideHeader.Values.Heading = resources.GetString("pnlPlaylistHeader.Values.Heading")
+    Me.SideHeader.Values.Image = CType(resources.GetObject("pnlPlaylistHeader.Values.Image"), System.Drawing.Image)
+    '
+    'GetRefreshButton
+    '
+    resources.ApplyResources(Me.GetRefreshButton, "ButtonSpecAnyPlus")
+    Me.GetRefreshButton.Tag = ResourceStrings.GetString(320260345)
+    Me.GetRefreshButton.UniqueName = "NewFolder"
+    '
+    'GridContextMenu
+    '
+    resources.ApplyResources(Me.GridContextMenu, "cxm_Key")
+    Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem})
+    Me.GridContextMenu.Name = "cxm_Key"
+    '
+    'FileMenuItem
+    '
+    Me.FileMenuItem.Name = "cxmi383_Key1"
+    resources.ApplyResources(Me.FileMenuItem, "cxmi383_Key1")
+    '
+    'RefreshTimer
+    '
+    Me.RefreshTimer.Interval = 2000
+    '
+    'TrackContextMenu
+    '
+    resources.ApplyResources(Me.TrackContextMenu, "cxm_Source")
+    Me.TrackContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetMenuImport, Me.GetSeparatorTwo, Me.TrackMenuItem, Me.GetSeparatorFour, Me.GetMenuAbout})
+    Me.TrackContextMenu.Name = "cxm_Source"
+    '
+    'GetMenuImport
+    '
+    Me.GetMenuImport.Image = CType(ImageResources.ImportImage(), System.Drawing.Image)
+    Me.GetMenuImport.Name = "cxmi_BPM"
+    resources.ApplyResources(Me.GetMenuImport, "cxmi_BPM")
+    '
+    'GetSeparatorTwo
+    '
+    Me.GetSeparatorTwo.Name = "ToolStripSeparator6"
+    resources.ApplyResources(Me.GetSeparatorTwo, "ToolStripSeparator6")
+    '
+    'TrackMenuItem
+    '
+    Me.TrackMenuItem.Image = CType(ImageResources.TrackImage(), System.Drawing.Image)
+    Me.TrackMenuItem.Name = "cxmiSearchSource3"
+    resources.ApplyResources(Me.TrackMenuItem, "cxmiSearchSource3")
+    '
+    'GetSeparatorFour
+    '
+    Me.GetSeparatorFour.Name = "ToolStripSeparator1"
+    resources.ApplyResources(Me.GetSeparatorFour, "ToolStripSeparator1")
+    '
+    'GetMenuAbout
+    '
+    Me.GetMenuAbout.Name = "cxmi383_Filesystem"
+    resources.ApplyResources(Me.GetMenuAbout, "cxmi383_Filesystem")
+    '
+    'ActionButton
+    '
+    resources.ApplyResources(Me.ActionButton, "Krypton_FlickPlaylists")
+    Me.ActionButton.Name = "Krypton_FlickPlaylists"
+    Me.ActionButton.Palette = Me.ThemePalette
+    Me.ActionButton.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.ActionButton.StateCommon.Back.ImageStyle = ComponentFactory.Krypton.Toolkit.PaletteImageStyle.TileFlipY
+    Me.ActionButton.StateCommon.Border.Color1 = System.Drawing.Color.Lime
+    Me.ActionButton.StateCommon.Border.Color2 = System.Drawing.Color.Lime
+    Me.ActionButton.StateCommon.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
+            Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
+    Me.ActionButton.StateCommon.Border.Rounding = 6
+    Me.ActionButton.StateCommon.Border.Width = 1
+    Me.ActionButton.StateCommon.Content.ShortText.Font = New System.Drawing.Font("Arial Rounded MT Bold", 14.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.ActionButton.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Center
+    Me.ActionButton.Values.Text = resources.GetString(ResourceStrings.GetString(320260547))
+    '
+    'HintToolTip
+    '
+    Me.HintToolTip.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
+    Me.HintToolTip.ToolTipTitle = ResourceStrings.GetString(320260542)
+    '
+    'TabContextMenu
+    '
+    resources.ApplyResources(Me.TabContextMenu, "cxm_Previous")
+    Me.TabContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TabMenuItem, Me.GetSeparatorThree, Me.GetMenuRip, Me.GetMenuScan})
+    Me.TabContextMenu.Name = "cxm_Previous"
+    '
+    'TabMenuItem
+    '
+    Me.TabMenuItem.Image = CType(ImageResources.TabImage(), System.Drawing.Image)
+    Me.TabMenuItem.Name = "cxmiPrevious1"
+    resources.ApplyResources(Me.TabMenuItem, "cxmiPrevious1")
+    '
+    'GetSeparatorThree
+    '
+    Me.GetSeparatorThree.Name = "ToolStripSeparator9"
+    resources.ApplyResources(Me.GetSeparatorThree, "ToolStripSeparator9")
+    '
+    'GetMenuRip
+    '
+    Me.GetMenuRip.Image = CType(ImageResources.RipImage(), System.Drawing.Image)
+    Me.GetMenuRip.Name = "cxmiPrevious3"
+    resources.ApplyResources(Me.GetMenuRip, "cxmiPrevious3")
+    '
+    'GetMenuScan
+    '
+    Me.GetMenuScan.Image = CType(ImageResources.ScanImage(), System.Drawing.Image)
+    Me.GetMenuScan.Name = "cxmiPrevious2"
+    resources.ApplyResources(Me.GetMenuScan, "cxmiPrevious2")
+    '
+    'WaveContextMenu
+    '
+    resources.ApplyResources(Me.WaveContextMenu, "cxm_PlayMode")
+    Me.WaveContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WaveMenuItem, Me.GetMenuSettings, Me.GetSeparatorOne, Me.ShuffleMenuItem})
+    Me.WaveContextMenu.Name = "cxm_PlayMode"
+    '
+    'WaveMenuItem
+    '
+    Me.WaveMenuItem.Image = CType(ImageResources.WaveMenuImage(), System.Drawing.Image)
+    Me.WaveMenuItem.Name = "cxmiPlayMode3"
+    resources.ApplyResources(Me.WaveMenuItem, "cxmiPlayMode3")
+    '
+    'GetMenuSettings
+    '
+    Me.GetMenuSettings.Name = "cxmiPlayMode4"
+    resources.ApplyResources(Me.GetMenuSettings, "cxmiPlayMode4")
+    '
+    'GetSeparatorOne
+    '
+    Me.GetSeparatorOne.Name = "ToolStripSeparator10"
+    resources.ApplyResources(Me.GetSeparatorOne, "ToolStripSeparator10")
+    '
+    'ShuffleMenuItem
+    '
+    Me.ShuffleMenuItem.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.ShuffleMenuItem.Name = "ToolStripMenuItem3"
+    resources.ApplyResources(Me.ShuffleMenuItem, "ToolStripMenuItem3")
+    '
+    'GetLayoutTop
+    '
+    resources.ApplyResources(Me.GetLayoutTop, "TableLayoutPanel3")
+    Me.GetLayoutTop.GrowStyle = System.Windows.Forms.TableLayoutPanelGrowStyle.FixedSize
+    Me.GetLayoutTop.Name = "TableLayoutPanel3"
+    '
+    'GetLayoutBottom
+    '
+    resources.ApplyResources(Me.GetLayoutBottom, "TableLayoutPanel2")
+    Me.GetLayoutBottom.Controls.Add(Me.GetLayoutTop, 0, 0)
+    Me.GetLayoutBottom.Controls.Add(Me.MainSplitContainer, 0, 2)
+    Me.GetLayoutBottom.Controls.Add(Me.ActionButton, 0, 1)
+    Me.GetLayoutBottom.Name = "TableLayoutPanel2"
+    '
+    'ToolTipManager
+    '
+    Me.ToolTipManager.ContainingControl = Me
+    Me.ToolTipManager.DisplayStyle = Infragistics.Win.ToolTipDisplayStyle.WindowsVista
+    Me.ToolTipManager.InitialDelay = 1500
+    '
+    'PollTimer
+    '
+    Me.PollTimer.Enabled = True
+    Me.PollTimer.Interval = 10000
+    '
+    'MenuHeading
+    '
+    resources.ApplyResources(Me.MenuHeading, "hkp_VDJ_PlayPause")
+    '
+    'ConfirmDialog
+    '
+    resources.ApplyResources(Me.ConfirmDialog, "UHK1")
+    Me.ConfirmDialog.DefaultRadioButton = Nothing
+    Me.ConfirmDialog.Tag = Nothing
+    '
+    'ScanTimer
+    '
+    Me.ScanTimer.Enabled = True
+    Me.ScanTimer.Interval = 1000
+    '
+    'ListContextMenu
+    '
+    Me.ListContextMenu.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.ListMenuHeading, Me.ListMenuItems})
+    '
+    'ListMenuHeading
+    '
+    resources.ApplyResources(Me.ListMenuHeading, "kcmi_LoadPlaylists")
+    '
+    'ListMenuItems
+    '
+    Me.ListMenuItems.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.ExportMenuItem, Me.ImportMenuItem})
+    '
+    'ExportMenuItem
+    '
+    resources.ApplyResources(Me.ExportMenuItem, "kryptonContextMenuItem1")
+    Me.ExportMenuItem.Tag = "LoadBEList"
+    '
+    'ImportMenuItem
+    '
+    Me.ImportMenuItem.Tag = ResourceStrings.GetString(320255972)
+    resources.ApplyResources(Me.ImportMenuItem, "kcmi_HookSave")
+    '
+    'frmAutoplusDJ
+    '
+    resources.ApplyResources(Me, "$this")
+    Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+    Me.BackColor = System.Drawing.Color.Black
+    Me.Controls.Add(Me.GetLayoutBottom)
+    Me.Name = "frmAutoplusDJ"
+    Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+    Me.MainSplitContainer.Panel1.ResumeLayout(False)
+    Me.MainSplitContainer.Panel2.ResumeLayout(False)
+    CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.MainSplitContainer.ResumeLayout(False)
+    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.SecondarySplitContainer.Panel1.ResumeLayout(False)
+    Me.SecondarySplitContainer.Panel1.PerformLayout()
+    Me.SecondarySplitContainer.Panel2.ResumeLayout(False)
+    CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.SecondarySplitContainer.ResumeLayout(False)
+    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.GridContextMenu.ResumeLayout(False)
+    Me.TrackContextMenu.ResumeLayout(False)
+    Me.TabContextMenu.ResumeLayout(False)
+    Me.WaveContextMenu.ResumeLayout(False)
+    Me.GetLayoutBottom.ResumeLayout(False)
+    Me.ResumeLayout(False)
+
+  End Sub
+End Class
