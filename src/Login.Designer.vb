@@ -31,19 +31,19 @@ Partial Class Login
         'FirstSlot
         '
         Me.FirstSlot.Location = New System.Drawing.Point(12, 19)
-        Me.FirstSlot.Name = StringResolver.GetString(320252754)
+        Me.FirstSlot.Name = ResourceStrings.GetString(320252754)
         Me.FirstSlot.Size = New System.Drawing.Size(220, 23)
         Me.FirstSlot.TabIndex = 0
-        Me.FirstSlot.Text = StringResolver.GetString(320252734)
+        Me.FirstSlot.Text = ResourceStrings.GetString(320252734)
         Me.FirstSlot.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'SecondSlot
         '
         Me.SecondSlot.Location = New System.Drawing.Point(12, 76)
-        Me.SecondSlot.Name = StringResolver.GetString(320252687)
+        Me.SecondSlot.Name = ResourceStrings.GetString(320252687)
         Me.SecondSlot.Size = New System.Drawing.Size(220, 23)
         Me.SecondSlot.TabIndex = 2
-        Me.SecondSlot.Text = StringResolver.GetString(320252699)
+        Me.SecondSlot.Text = ResourceStrings.GetString(320252699)
         Me.SecondSlot.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'UsernameTextBox
@@ -51,14 +51,14 @@ Partial Class Login
         Me.UsernameTextBox.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
         Me.UsernameTextBox.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
         Me.UsernameTextBox.Location = New System.Drawing.Point(14, 39)
-        Me.UsernameTextBox.Name = StringResolver.GetString(320252907)
+        Me.UsernameTextBox.Name = ResourceStrings.GetString(320252907)
         Me.UsernameTextBox.Size = New System.Drawing.Size(220, 20)
         Me.UsernameTextBox.TabIndex = 1
         '
         'PasswordTextBox
         '
         Me.PasswordTextBox.Location = New System.Drawing.Point(14, 96)
-        Me.PasswordTextBox.Name = StringResolver.GetString(320252917)
+        Me.PasswordTextBox.Name = ResourceStrings.GetString(320252917)
         Me.PasswordTextBox.PasswordChar = "*"c
         Me.PasswordTextBox.Size = New System.Drawing.Size(220, 20)
         Me.PasswordTextBox.TabIndex = 3
@@ -66,19 +66,19 @@ Partial Class Login
         'LoginButton
         '
         Me.LoginButton.Location = New System.Drawing.Point(26, 157)
-        Me.LoginButton.Name = StringResolver.GetString(320258908)
+        Me.LoginButton.Name = ResourceStrings.GetString(320258908)
         Me.LoginButton.Size = New System.Drawing.Size(94, 23)
         Me.LoginButton.TabIndex = 4
-        Me.LoginButton.Text = StringResolver.GetString(320252895)
+        Me.LoginButton.Text = ResourceStrings.GetString(320252895)
         '
         'ExitButton
         '
         Me.ExitButton.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.ExitButton.Location = New System.Drawing.Point(129, 157)
-        Me.ExitButton.Name = StringResolver.GetString(320258692)
+        Me.ExitButton.Name = ResourceStrings.GetString(320258692)
         Me.ExitButton.Size = New System.Drawing.Size(94, 23)
         Me.ExitButton.TabIndex = 5
-        Me.ExitButton.Text = StringResolver.GetString(320252885)
+        Me.ExitButton.Text = ResourceStrings.GetString(320252885)
         '
         'Login
         '
@@ -94,13 +94,13 @@ Partial Class Login
         Me.Controls.Add(Me.SecondSlot)
         Me.Controls.Add(Me.FirstSlot)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
-        Me.Icon = CType(resources.GetObject(StringResolver.GetString(320252839)), System.Drawing.Icon)
+        Me.Icon = CType(resources.GetObject(ResourceStrings.GetString(320252839)), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = StringResolver.GetString(320252852)
+        Me.Name = ResourceStrings.GetString(320252852)
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = StringResolver.GetString(320252852)
+        Me.Text = ResourceStrings.GetString(320252852)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

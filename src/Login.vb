@@ -9,7 +9,7 @@ Public Class Login
             FeatureFlags._storagePath = UsernameTextBox.Text
             Me.Close()
         Else
-            MsgBox(StringResolver.GetString(320252808), MsgBoxStyle.Information, StringResolver.GetString(320252808))
+            MsgBox(ResourceStrings.GetString(320252808), MsgBoxStyle.Information, ResourceStrings.GetString(320252808))
         End If
     End Sub
 

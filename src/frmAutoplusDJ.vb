@@ -87,7 +87,7 @@ Partial Public Class frmAutoplusDJ
     ''' </summary>
     Private WithEvents _controller As DjController = New DjController()
     Private _messagingClient As XDMessagingClient
-    Private _logger As Logger = LogManager.GetLogger(StringResolver.GetString(320258450))
+    Private _logger As Logger = LogManager.GetLogger(ResourceStrings.GetString(320258450))
 
     ''' <summary>
     ''' MOD_ALT is a modifier flag for RegisterHotKey and may be combined with other flags by Or.

@@ -1,7 +1,7 @@
 Imports System.Security.Cryptography
 
 Public NotInheritable Class PlaylistModel
-    Public Property status As PlaybackState
+    Public Property status As ResponseStatus
     Public Property songs As AnalyzedTrack()
 End Class
 

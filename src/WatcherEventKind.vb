@@ -1,0 +1,12 @@
+''' <summary>
+''' What a watcher event reports; WatcherEventArgs.GetChangeKind tells how to cast its arguments.
+''' </summary>
+Public Enum WatcherEventKind
+    Normal
+    Changed
+    Renamed
+    [Error]
+    ErrorException
+    Disposed
+    Dispose
+End Enum
