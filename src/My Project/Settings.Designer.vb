@@ -105,6 +105,18 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8080/")> _
+        Public Property SongLookupAddress() As String
+            Get
+                Return CType(Me("SongLookupAddress"), String)
+            End Get
+            Set(value As String)
+                Me("SongLookupAddress") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("")> _
         Public Property rippingFormat() As String
             Get
