@@ -141,7 +141,7 @@ Public Class Ripper
         Dim track_offsets As String
         Dim cddb_result As String = String.Empty
         track_offsets = BassCd.BASS_CD_GetID(rippingCDDrive, BASSCDId.BASS_CDID_MUSICBRAINZ)
-        cddb_webservice = "https://www.cddbweb.com/search?numRecords=10&action=SubmitQuery&query=%s&autoGrab=1&format-internal=application%%2Fxml&output.xml.gzip=0"
+        cddb_webservice = AppSettings.wi.CddbSearchAddress
         cddb_webservice = String.Format(cddb_webservice, track_offsets)
         Dim client As New Net.WebClient
 

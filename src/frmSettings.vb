@@ -672,7 +672,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub btnSaveUserDetails_Click(sender As Object, e As EventArgs) Handles SaveRightsButton.Click
+    Private Sub btnSaveUserDetails_Click(sender As Object, e As EventArgs) Handles SaveRightsButton.Click, UserButton.Click
         Dim Rights = New BitFlags(0)
         For x = 0 To RightsList.Items.Count - 1
             If RightsList.GetItemChecked(x) Then
