@@ -2,6 +2,12 @@ Imports TenTec.Windows.iGridLib
 
 Public Class frmCDDBDialog
 
+    ' Column keys of the grid; each key is also the column's header text.
+    Private Const gc_cddb_Table_DiscId As String = "Disc ID"
+    Private Const gc_cddb_Table_Title As String = "Title"
+    Private Const gc_cddb_Table_Artist As String = "Artist"
+    Private Const gc_cddb_Table_Genre As String = "Genre"
+
     ''' <summary>
     ''' p_Save fills this same instance in place, so a caller that cancels gets a blank entry, never
     ''' Nothing.
@@ -34,6 +40,8 @@ Public Class frmCDDBDialog
         v_ChosenCDDBEntry.DiscTitle = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_Title).Value()
         v_ChosenCDDBEntry.DiscArtist = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_Artist).Value()
         v_ChosenCDDBEntry.DiscGenre = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_Genre).Value()
+        ' Rows were inserted at the top, so row i shows entry Count - 1 - i.
+        v_ChosenCDDBEntry.Tracks = v_AllCDDBResults(v_AllCDDBResults.Count - 1 - CddbGrid.SelectedRows(0).Index).Tracks
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
@@ -67,7 +75,7 @@ Public Class frmCDDBDialog
 
         Next v_Entry
 
-        Return Nothing
+        Return MyBase.ShowDialog()
 
     End Function
 
