@@ -323,11 +323,12 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         End If
     End Sub
 
-    Public Function Value() As Integer
+    Public Property Value() As Integer
+        Get
         Return currentValue
-    End Function
+        End Get
 
-    Public Sub Value(ByVal newValue As Integer)
+        Set(ByVal newValue As Integer)
         ' Clipping pins both value and peak to MaxValue. In Hold mode it also restarts the hold
         ' countdown.
         If newValue > maxValueField Then
@@ -401,7 +402,8 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         If currentValue > alarmLevelValue Then
             OnAlarm(New AlarmEventArgs(currentValue))
         End If
-    End Sub
+        End Set
+    End Property
 
     Public Function AverageLevel() As Integer
         Return averageValue
@@ -421,25 +423,29 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         End If
     End Sub
 
-    Public Function Fraction() As Single
+    Public Property Fraction() As Single
+        Get
         ' Scaled to RedLevel, not MaxValue, so 1.0 means the value is at the red level and values
         ' above it give more than 1.
         Return CSng(currentValue - minValueField) / CSng(redLevelValue - minValueField)
-    End Function
+        End Get
 
-    Public Sub Fraction(ByVal newValue As Single)
+        Set(ByVal newValue As Single)
         ' With MinValue 0 and RedLevel 32768, 0.5 sets the value to 16384.
-        Value(minValueField + CInt(CDbl(newValue) * CDbl(redLevelValue - minValueField)))
-    End Sub
+        Value = minValueField + CInt(CDbl(newValue) * CDbl(redLevelValue - minValueField))
+        End Set
+    End Property
 
-    Public Function ValueDecibels() As Double
+    Public Property ValueDecibels() As Double
+        Get
         ' Decibels are relative to RedLevel, so the red level reads 0 dB.
         Return ToDecibels(currentValue - minValueField, redLevelValue - minValueField)
-    End Function
+        End Get
 
-    Public Sub ValueDecibels(ByVal newValue As Double)
-        Value(minValueField + FromDecibels(newValue, redLevelValue - minValueField))
-    End Sub
+        Set(ByVal newValue As Double)
+        Value = minValueField + FromDecibels(newValue, redLevelValue - minValueField)
+        End Set
+    End Property
 
     Public Function OffColor() As Drawing.Color
         Return offColorValue
@@ -581,11 +587,12 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         Me.Invalidate()
     End Sub
 
-    Public Function Orientation() As OrientationKind
+    Public Property Orientation() As OrientationKind
+        Get
         Return orientationValue
-    End Function
+        End Get
 
-    Public Sub Orientation(ByVal newValue As OrientationKind)
+        Set(ByVal newValue As OrientationKind)
         If newValue = orientationValue Then
             Return
         End If
@@ -602,7 +609,8 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         orientationValue = newValue
         RecalculatePositions()
         Me.Invalidate()
-    End Sub
+        End Set
+    End Property
 
     Public Function AlarmLevel() As Integer
         Return alarmLevelValue
@@ -621,10 +629,11 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
         End If
     End Sub
 
-    Public Function Preset() As PresetKind
+    Public Property Preset() As PresetKind
+        Get
         ' Presets are applied, not stored, so the getter always reports Custom.
         Return PresetKind.Custom
-    End Function
+        End Get
 
     ''' <summary>
     ''' Order matters because each setter rejects values outside the current limits. MaxValue comes
@@ -632,9 +641,9 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
     ''' values below GreenLevel and RedLevel rejects values below YellowLevel or above MaxValue.
     ''' Value(0) comes last so positions use the final settings.
     ''' </summary>
-    Public Sub Preset(ByVal newValue As PresetKind)
+        Set(ByVal newValue As PresetKind)
         Select Case newValue
-            Case PresetKind.Classic
+            Case PresetKind.Classic, PresetKind.Standard
                 MaxValue(65536)
                 MinValue(0)
                 GreenLevel(16422)
@@ -670,7 +679,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 Me.BackColor = Color.Black
                 Me.ForeColor = Color.White
                 AlarmLevel(65536)
-                Value(0)
+                Value = 0
             Case PresetKind.Broadcast
                 MaxValue(32768)
                 MinValue(0)
@@ -710,7 +719,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 Me.BackColor = Color.Black
                 Me.ForeColor = Color.DimGray
                 AlarmLevel(32768)
-                Value(0)
+                Value = 0
             Case PresetKind.Pastel
                 MaxValue(65536)
                 MinValue(0)
@@ -744,7 +753,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 Me.BackColor = Color.Black
                 Me.ForeColor = Color.White
                 AlarmLevel(32768)
-                Value(0)
+                Value = 0
             Case PresetKind.Modern
                 MaxValue(65536)
                 MinValue(0)
@@ -778,7 +787,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 Me.BackColor = Color.Black
                 Me.ForeColor = Color.White
                 AlarmLevel(65536)
-                Value(0)
+                Value = 0
             Case PresetKind.Segmented
                 MaxValue(65536)
                 MinValue(0)
@@ -812,9 +821,10 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 Me.BackColor = Color.Black
                 Me.ForeColor = Color.White
                 AlarmLevel(65536)
-                Value(0)
+                Value = 0
         End Select
-    End Sub
+        End Set
+    End Property
 
 #End Region
 
@@ -1386,5 +1396,60 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
     End Class
 
     Public Delegate Sub AlarmEventHandler(ByVal sender As Object, ByVal e As AlarmEventArgs)
+
+    ''' <summary>
+    ''' Ranges are set (Standard preset) before InitializeComponent sizes the control, because a
+    ''' resize divides by the range.
+    ''' </summary>
+    Public Sub New()
+        labelFormat = New Drawing.StringFormat()
+        Preset = PresetKind.Standard
+        InitializeComponent()
+    End Sub
+
+    Public Enum BallisticKind
+        None
+        Off
+        Decay
+        Hold
+        PeakOnly
+    End Enum
+
+    Public Enum AverageKind
+        None
+        Manual
+        [Short]
+        [Long]
+    End Enum
+
+    Public Enum TooltipKind
+        None
+        Decibels
+        AverageDecibels
+    End Enum
+
+    Public Enum OrientationKind
+        Horizontal
+        HorizontalRightToLeft
+        Vertical
+        VerticalInverted
+    End Enum
+
+    Public Enum TickMode
+        None
+        Near
+        Far
+        Both
+    End Enum
+
+    Public Enum PresetKind
+        Custom
+        Standard
+        Classic
+        Broadcast
+        Pastel
+        Modern
+        Segmented
+    End Enum
 
 End Class
