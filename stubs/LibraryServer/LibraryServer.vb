@@ -88,8 +88,8 @@ Public Class LibraryServer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If host IsNot Nothing Then host.Close()
         If store IsNot Nothing Then store.Close()
-        If host IsNot Nothing Then host.Abort()
     End Sub
 
 End Class
