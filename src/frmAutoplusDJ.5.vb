@@ -357,7 +357,7 @@ Partial Public Class frmAutoplusDJ
         Dim titleInfo As TitleInfo
         Dim caption As String = String.Empty
 
-        If Not My.Application.IsLicensed Then
+        If Not My.Application.IsActivated Then
             caption = ResourceStrings.GetString(320257487)
         Else
             caption = ResourceStrings.GetString(320257449)
