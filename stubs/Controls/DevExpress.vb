@@ -28,6 +28,7 @@ Namespace DevExpress.XtraEditors.Repository
 
     ''' <summary>The settings of a SpinEdit; the limits and step go to its NumericUpDown.</summary>
     Public Class RepositoryItemSpinEdit
+        Implements ISupportInitialize
         Private ReadOnly _owner As NumericUpDown
         Private _isFloatValue As Boolean = True
         Friend Sub New(owner As NumericUpDown)
@@ -62,6 +63,10 @@ Namespace DevExpress.XtraEditors.Repository
                 _owner.Minimum = value
             End Set
         End Property
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
     ''' <summary>The settings of a RangeTrackBarControl.</summary>
@@ -108,6 +113,11 @@ Namespace DevExpress.XtraEditors
 
     Public Class ListBoxControl
         Inherits ListBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
     Public Class RangeTrackBarControl
