@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The ripper against the audio stand-in's CD drive: one disc of three tracks of 20, 25 and 30 s.
 ''' </summary>
+<Collection("Dialogs")>
 Public Class RipperTests
 
     <Fact>

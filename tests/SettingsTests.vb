@@ -4,14 +4,18 @@ Imports System.Data.SQLite
 ''' The settings dialog. Its Load stops at LoadSyncRights, whose SQL is a hidden text
 ''' (ResourceStrings 320265505); what Load does before that is checked here.
 ''' </summary>
-<Collection("DataRoutines")>
+<Collection("Dialogs")>
 Public Class SettingsTests
 
     <Fact>
     Public Sub LoadFillsTheBoxesAndDescribesTheCronExpressionThenStopsAtTheHiddenRightsQuery()
         DataRoutines.Connection.Close()
         DataRoutines.Connection.ConnectionString = "Data Source=" & Path.GetTempFileName()
-        DataRoutines.Connection.Open()
+        ' Opened on a thread of its own: the library sync tests' in-process server leaves a finished
+        ' TransactionScope on pooled threads, and Open reads Transaction.Current.
+        Dim opener As New Threading.Thread(Sub() DataRoutines.Connection.Open())
+        opener.Start()
+        opener.Join()
         AppSettings.GetInstance.UpdateCronExpression = "0 0/30 * * * ?"
         AppSettings.GetInstance.SyncFolderList = "/music/a|/music/b"
         Using settings As New frmSettings()
@@ -33,4 +37,12 @@ Public Class SettingsTests
         End Using
     End Sub
 
+End Class
+
+''' <summary>
+''' The dialogs' tests set shared settings (UpdateBaseDirectory, which the library sync also sets) and use
+''' DataRoutines' one connection, so they run alone, after the tests that run side by side.
+''' </summary>
+<CollectionDefinition("Dialogs", DisableParallelization:=True)>
+Public Class DialogsCollection
 End Class

@@ -5,6 +5,7 @@ Imports System.Net.Sockets
 ''' The song search against the replacement server (stubs/LibraryServer), started here on a free port
 ''' of 127.0.0.1 with a data folder made here; the SongLookupAddress setting points at it.
 ''' </summary>
+<Collection("Dialogs")>
 Public Class SongLookupTests
 
     <Fact>
