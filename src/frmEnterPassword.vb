@@ -11,12 +11,13 @@ Public Class frmEnterPassword
       DefaultText As String, ByRef EnteredText As String, BlankValid As Boolean, _
       IsPasswordBox As Boolean) As DialogResult
 
-        ' This is set before PasswordBox.Text below, because that assignment raises TextChanged,
-        ' which reads m_BlankValid.
+        ' This is set before PasswordBox.Text below, because TextChanged reads m_BlankValid. An
+        ' unchanged text raises no TextChanged, so the OK state is then set by calling the handler.
         m_BlankValid = BlankValid
         PromptLabel.Text = PromptText
         Me.Text = TitleText
         PasswordBox.Text = DefaultText
+        v_Password_TextChanged(PasswordBox, EventArgs.Empty)
         If IsPasswordBox = True Then PasswordBox.PasswordChar = "*"c Else PasswordBox.PasswordChar = CChar(vbNullString)
 
         'Select the default text
