@@ -223,13 +223,13 @@ Public Class DialogLicenseInfo
         Process.Start(ResourceStrings.GetString(320259224), ResourceStrings.GetString(320259431))
     End Sub
 
-    Private Sub LicenseCodeBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub LicenseCodeBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LicenseCodeBox.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             CodeContextMenu.Show(LicenseCodeBox)
         End If
     End Sub
 
-    Private Sub LicenseCodeBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LicenseCodeBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LicenseCodeBox.TextChanged
         ' This only ever enables Activate. Emptying the box leaves the button's state unchanged.
         If LicenseCodeBox.Text.Length > 0 Then
             ActivateButton.Enabled = True
@@ -237,7 +237,7 @@ Public Class DialogLicenseInfo
         _licenseCode = LicenseCodeBox.Text
     End Sub
 
-    Private Sub PasteMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PasteMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasteMenuItem.Click
         ' Fills the box with a fixed prefix followed by this computer's code, not with the
         ' clipboard contents.
         LicenseCodeBox.Text = ResourceStrings.GetString(320259402) & _localMachineCode
