@@ -88,4 +88,21 @@ Public Class GridDialogTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ProgressColumnDrawsABarAsLongAsItsPercentage()
+        Dim grid As New iGrid() With {.Size = New Size(300, 100)}
+        Dim col As iGCol = grid.Cols.Add("progress", "Progress", 104)
+        Call New ProgressCellRenderer().HookCustomDraw(grid, col)
+        grid.Rows.Add().Cells("progress").AuxValue = 50
+        grid.Rows.Add()
+        Using bmp As New Bitmap(300, 100), g As Graphics = Graphics.FromImage(bmp)
+            GetType(Control).GetMethod("OnPaint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New PaintEventArgs(g, grid.ClientRectangle)})
+            Dim yellow = Function(y As Integer) Enumerable.Range(0, 300).Count(Function(x) bmp.GetPixel(x, y).ToArgb() = Color.Yellow.ToArgb())
+            ' The 104 px cell leaves a 99 px bar area; 50 % of it is 50 px, less the 1 px outline on its left
+            ' (read one line below the bar's top, above the text). The row without a percentage gets no bar.
+            Assert.Equal(49, yellow(grid.Rows(0).Y + 3))
+            Assert.Equal(0, yellow(grid.Rows(1).Y + 3))
+        End Using
+    End Sub
+
 End Class

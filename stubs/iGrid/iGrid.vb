@@ -252,12 +252,12 @@ Namespace TenTec.Windows.iGridLib
         Public Function Insert(ByVal index As Integer) As iGRow
             Dim row As New iGRow(_grid)
             List.Insert(index, row)
-            Renumber()
+            Renumber(index)
             Return row
         End Function
         Public Sub RemoveAt(ByVal index As Integer)
             List.RemoveAt(index)
-            Renumber()
+            Renumber(index)
         End Sub
         Public Sub Clear()
             List.Clear()
@@ -290,8 +290,8 @@ Namespace TenTec.Windows.iGridLib
             height = List(index).Height
             Return List(index)
         End Function
-        Friend Sub Renumber()
-            For i As Integer = 0 To List.Count - 1
+        Friend Sub Renumber(Optional ByVal first As Integer = 0)
+            For i As Integer = first To List.Count - 1
                 List(i).RowIndex = i
             Next
             _grid.Changed()
