@@ -278,19 +278,18 @@ Namespace TenTec.Windows.iGridLib
             Invalidate()
         End Sub
 
+        ''' <summary>Selects before the MouseDown event, so its handlers see the row under the mouse selected.</summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
             Focus()
-            _downRow = RowAt(e.Y)
+            _downRow = If(e.X < CellsAreaBounds.Right, RowAt(e.Y), -1)
             _downPoint = e.Location
             _dragStarted = False
-            If _downRow < 0 OrElse e.X >= CellsAreaBounds.Right Then
-                _downRow = -1
-                Return
+            If _downRow >= 0 Then
+                _currentCol = ColAt(e.X)
+                ' A right click on a selected row keeps a multi-row selection, as a context menu expects.
+                If e.Button <> MouseButtons.Right OrElse Not Rows(_downRow).Selected Then SelectRow(_downRow, ModifierKeys)
             End If
-            _currentCol = ColAt(e.X)
-            ' A right click on a selected row keeps a multi-row selection, as a context menu expects.
-            If e.Button <> MouseButtons.Right OrElse Not Rows(_downRow).Selected Then SelectRow(_downRow, ModifierKeys)
+            MyBase.OnMouseDown(e)
         End Sub
 
         Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
