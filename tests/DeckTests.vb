@@ -1,0 +1,129 @@
+Imports System.Data.SQLite
+
+''' <summary>
+''' The decks, the waveform tiles, the level meters and the track importer, run against the BASS
+''' stand-in under Xvfb.
+''' </summary>
+Public Class DeckTests
+
+    ''' <summary>A 44.1 kHz 16-bit stereo WAV holding a 440 Hz tone at half scale.</summary>
+    Private Shared Function MakeWav(ByVal seconds As Double) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".wav")
+        Dim frames As Integer = CInt(44100 * seconds)
+        Using w As New BinaryWriter(IO.File.Create(file))
+            w.Write(Text.Encoding.ASCII.GetBytes("RIFF")) : w.Write(36 + frames * 4)
+            w.Write(Text.Encoding.ASCII.GetBytes("WAVEfmt ")) : w.Write(16)
+            w.Write(CShort(1)) : w.Write(CShort(2)) : w.Write(44100) : w.Write(44100 * 4) : w.Write(CShort(4)) : w.Write(CShort(16))
+            w.Write(Text.Encoding.ASCII.GetBytes("data")) : w.Write(frames * 4)
+            For i As Integer = 0 To frames - 1
+                Dim v As Short = CShort(16384 * Math.Sin(2 * Math.PI * 440 * i / 44100))
+                w.Write(v) : w.Write(v)
+            Next
+        End Using
+        Return file
+    End Function
+
+    Private Shared Sub PumpUntil(ByVal done As Func(Of Boolean), ByVal seconds As Double)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While Not done() AndAlso watch.Elapsed.TotalSeconds < seconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub DeckOpensWithItsMetersAndKnobAndStartsItsOutputMixer()
+        Using form As New Form()
+            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+            form.Controls.Add(deck)
+            form.Show()
+            Application.DoEvents()
+            Assert.True(deck.LeftLevelMeter.Visible AndAlso deck.RightLevelMeter.Visible AndAlso deck.VolumeSlider.Visible)
+            Assert.True(deck.LeftLevelMeter.Width > deck.LeftLevelMeter.Height)
+            ' Stream mode 0 (the default) opens the WASAPI device of channel slot 0 on load.
+            Assert.NotEqual(0, WasapiDevices._deviceMixerHandles(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TilePlaysItsFileThroughTheDeviceMixerAndStopsAtTheEnd()
+        Dim wav As String = MakeWav(0.3)
+        Using form As New Form()
+            Dim tile As New WaveformPlayerControl()
+            tile.Size = New Size(300, 60)
+            form.Controls.Add(tile)
+            form.Show()
+            Application.DoEvents()
+            WasapiDevices.StartDevice(0)
+            tile.SetFilePath(wav)
+            tile.StartPlayback()
+            Assert.True(tile.GetIsPlaying())
+            PumpUntil(Function() Not tile.GetIsPlaying(), 5)
+            Assert.False(tile.GetIsPlaying())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TileRendersItsWaveformAndCachesItBesideTheFile()
+        Dim wav As String = MakeWav(0.5)
+        Dim folder As String = Path.GetDirectoryName(wav)
+        Dim cached As Func(Of String()) = Function() Directory.GetFiles(folder, Path.GetFileNameWithoutExtension(wav) & "*").Where(Function(f) f <> wav).ToArray()
+        AppSettings.GetInstance().PaletteUseWaveform = True
+        Using form As New Form()
+            Dim tile As New WaveformPlayerControl()
+            tile.Size = New Size(300, 60)
+            form.Controls.Add(tile)
+            form.Show()
+            Application.DoEvents()
+            tile.SetFilePath(wav)
+            PumpUntil(Function() cached().Length > 0, 5)
+            Assert.Single(cached())
+            Assert.True(New FileInfo(cached()(0)).Length > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PeakMeterKeepsItsValueWithinItsRange()
+        Using meter As New PeakMeter()
+            meter.Value = 16384
+            Assert.Equal(16384, meter.Value)
+            Assert.Equal(0.5F, meter.Fraction, 3)
+            meter.Value = 1000000
+            Assert.Equal(meter.MaxValue(), meter.Value)
+            meter.ValueDecibels = -999.0
+            Assert.Equal(meter.MinValue(), meter.Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportTrackStoresTheTaggedTitleArtistAndDuration()
+        Dim wav As String = MakeWav(2.0)
+        Using tagged As TagLib.File = TagLib.File.Create(wav)
+            tagged.Tag.Title = "Morning Tone"
+            tagged.Tag.Performers = New String() {"Test Band"}
+            tagged.Save()
+        End Using
+        Dim db As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".db")
+        DataRoutines.Connection = New SQLiteConnection("Data Source=" & db)
+        DataRoutines.Connection.Open()
+        Try
+            Using create As New SQLiteCommand("CREATE TABLE Tracks (tracks_title TEXT, tracks_artist TEXT, tracks_path TEXT, tracks_active INTEGER, tracks_gain REAL, " &
+                                              "tracks_duration TEXT, tracks_tagyear TEXT, tracks_tagalbum TEXT, tracks_lastplayed TEXT, tracks_drivename TEXT, tracks_bitrate INTEGER)", DataRoutines.Connection)
+                create.ExecuteNonQuery()
+            End Using
+            LibraryImporter.ImportTrack(wav, Nothing)
+            Using query As New SQLiteCommand("SELECT tracks_title, tracks_artist, tracks_duration FROM Tracks WHERE tracks_path = @p", DataRoutines.Connection)
+                query.Parameters.AddWithValue("@p", wav)
+                Using r = query.ExecuteReader()
+                    Assert.True(r.Read())
+                    Assert.Equal("Morning Tone", r.GetString(0))
+                    Assert.Equal("Test Band", r.GetString(1))
+                    Assert.Equal("00:02", r.GetString(2))
+                End Using
+            End Using
+        Finally
+            DataRoutines.Connection.Close()
+        End Try
+    End Sub
+
+End Class
