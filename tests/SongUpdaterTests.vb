@@ -85,6 +85,17 @@ Public Class SongUpdaterTests
     End Sub
 
     <Fact>
+    Public Sub SyncWithAnEndpointCodeTheServerDoesNotKnowRaisesError()
+        Dim port As Integer = FreePort()
+        PointClientAt(port)
+        Using server As New LibraryServer(port, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
+            server.Start()
+            Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
+            Assert.Equal({"started", "status", "error " & SongUpdater.ErrorUnknownSite}, events)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SyncWithNoServerRaisesError()
         PointClientAt(FreePort())
         Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
