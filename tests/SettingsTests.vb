@@ -11,11 +11,7 @@ Public Class SettingsTests
     Public Sub LoadFillsTheBoxesAndDescribesTheCronExpressionThenStopsAtTheHiddenRightsQuery()
         DataRoutines.Connection.Close()
         DataRoutines.Connection.ConnectionString = "Data Source=" & Path.GetTempFileName()
-        ' Opened on a thread of its own: the library sync tests' in-process server leaves a finished
-        ' TransactionScope on pooled threads, and Open reads Transaction.Current.
-        Dim opener As New Threading.Thread(Sub() DataRoutines.Connection.Open())
-        opener.Start()
-        opener.Join()
+        DataRoutines.Connection.Open()
         AppSettings.GetInstance.UpdateCronExpression = "0 0/30 * * * ?"
         AppSettings.GetInstance.SyncFolderList = "/music/a|/music/b"
         Using settings As New frmSettings()

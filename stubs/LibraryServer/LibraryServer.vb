@@ -42,7 +42,19 @@ Public Class LibraryServer
     Public Sub Start()
         host = New ServiceHost(New LibraryService(dataFolder), New Uri("http://127.0.0.1:" & port & "/"))
         host.AddServiceEndpoint(GetType(GalmedexLibrarySoap), New BasicHttpBinding() With {.MaxReceivedMessageSize = 67108864}, "GalmedexLibrary.asmx")
-        host.Open()
+        ' Mono's ServiceHost.Open leaves a TransactionScope current on the thread that calls it, which Close
+        ' completes (a later SQLiteConnection.Open there throws), so it opens on a thread of its own.
+        Dim failure As Exception = Nothing
+        Dim opener As New Threading.Thread(Sub()
+                                               Try
+                                                   host.Open()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                           End Sub)
+        opener.Start()
+        opener.Join()
+        If failure IsNot Nothing Then Throw failure
         store = New HttpListener()
         ' Mono's WCF host answers every other path of the port, so each bucket gets its own prefix.
         For Each credentials As String In Directory.GetFiles(dataFolder, "credentials.txt", SearchOption.AllDirectories)
