@@ -53,8 +53,7 @@ Public Class MetaEditor
     ''' </summary>
     Private Sub InitEditor()
         Me.Text = m_Filename
-        Dim songId As Integer = DataRoutines.GetIdByName(m_Filename)
-        m_Song = DataRoutines.LoadSongById(songId)
+        m_Song = DataRoutines.LoadSongByFilename(m_Filename)
         If m_Song.EncryptedAudio Then
             MsgBox(ResourceStrings.GetString(320247442), MsgBoxStyle.Information, ResourceStrings.GetString(320247592))
             Exit Sub
@@ -162,9 +161,7 @@ Public Class MetaEditor
 
         ' The row is read back after the update, so SongStorage gets the stored values rather than
         ' the raw form fields.
-        Dim lID As Integer = DataRoutines.GetIdByName(m_Filename)
-
-        Dim m_SelectedSong As DataRoutines.Song = DataRoutines.LoadSongById(lID)
+        Dim m_SelectedSong As DataRoutines.Song = DataRoutines.LoadSongByFilename(m_Filename)
         SongStorage.SaveSong(m_SelectedSong)
     End Sub
 

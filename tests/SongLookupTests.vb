@@ -8,8 +8,7 @@ Imports System.Net.Sockets
 <Collection("Dialogs")>
 Public Class SongLookupTests
 
-    <Fact>
-    Public Sub SearchAndProfileReturnWhatTheServerHoldsForATitleAndArtist()
+    Friend Shared Function StartServer() As LibraryServer
         Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
         File.WriteAllText(Path.Combine(data, "profiles.json"),
             "[{""id"":""SO1"",""title"":""Blue Monday"",""artist_id"":""AR1"",""artist_name"":""New Order"",""audio_summary"":{""key"":5,""energy"":0.81,""tempo"":130.2,""mode"":1,""duration"":448.5}}," &
@@ -19,10 +18,15 @@ Public Class SongLookupTests
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Using server As New LibraryServer(port, data)
-            server.Start()
-            AppSettings.Current.SongLookupAddress = "http://127.0.0.1:" & port & "/"
+        Dim server As New LibraryServer(port, data)
+        server.Start()
+        AppSettings.Current.SongLookupAddress = "http://127.0.0.1:" & port & "/"
+        Return server
+    End Function
 
+    <Fact>
+    Public Sub SearchAndProfileReturnWhatTheServerHoldsForATitleAndArtist()
+        Using server As LibraryServer = StartServer()
             Dim found As SearchEnvelope = SongLookup.GetSongSearch("blue monday", "New Order")
             Assert.Equal(0, found.response.status.Code)
             Dim song As SongSummary = Assert.Single(found.response.songs)
