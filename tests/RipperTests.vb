@@ -15,6 +15,39 @@ Public Class RipperTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LoadLetsTheUserChooseAmongTheDiscsCddbEntries()
+        Dim cddb As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Dim discId As String = Un4seen.Bass.AddOn.Cd.BassCd.BASS_CD_GetID(0, Un4seen.Bass.AddOn.Cd.BASSCDId.BASS_CDID_CDDB)
+        For Each entry As String() In {New String() {"misc", "Band A / Live", "Intro", "Song", "Outro"}, New String() {"rock", "Band B / Studio", "One", "Two", "Three"}}
+            Directory.CreateDirectory(Path.Combine(cddb, entry(0)))
+            File.WriteAllText(Path.Combine(cddb, entry(0), discId), String.Format("DISCID={0}" & vbLf & "DTITLE={1}" & vbLf & "TTITLE0={2}" & vbLf & "TTITLE1={3}" & vbLf & "TTITLE2={4}" & vbLf, discId, entry(1), entry(2), entry(3), entry(4)))
+        Next
+        Environment.SetEnvironmentVariable("BASS_CDDB_FOLDER", cddb)
+        ' With two entries the choice dialog opens during Load; a click on its first row (the entry
+        ' listed last) and OK choose it.
+        Dim chooser As New Timer With {.Interval = 50}
+        AddHandler chooser.Tick, Sub()
+                                     Dim dialog As frmCDDBDialog = Application.OpenForms.OfType(Of frmCDDBDialog)().FirstOrDefault()
+                                     If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                                     chooser.Stop()
+                                     GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.CddbGrid, {New MouseEventArgs(MouseButtons.Left, 1, 20, dialog.CddbGrid.CellsAreaBounds.Top + 2, 0)})
+                                     dialog.OkButton.PerformClick()
+                                 End Sub
+        chooser.Start()
+        Try
+            Using ripper As New Ripper()
+                ripper.Show()
+                ' Columns 1 and 2 are the title and album columns that DrawGrid adds.
+                Assert.Equal({"One", "Two", "Three"}, Enumerable.Range(0, 3).Select(Function(i) CStr(ripper.TrackGrid.Cells(i, 1).Value)))
+                Assert.Equal("Band B / Studio", CStr(ripper.TrackGrid.Cells(2, 2).Value))
+            End Using
+        Finally
+            chooser.Dispose()
+            Environment.SetEnvironmentVariable("BASS_CDDB_FOLDER", Nothing)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The rip runs through the encoder; the tagging after it stops at a hidden text: the name format
     ''' (ResourceStrings 320239581) gives the file no extension, so TagLib cannot tell its type.

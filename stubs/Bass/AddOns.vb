@@ -252,7 +252,7 @@ Namespace Un4seen.Bass.AddOn.Cd
             Return TrackSeconds(track)
         End Function
 
-        ''' <summary>Identifiers are built from the track table; CDDB reads answer Nothing (no match found).</summary>
+        ''' <summary>Identifiers are built from the track table; CDDB reads answer from a local CDDB folder.</summary>
         Public Shared Function BASS_CD_GetID(ByVal drive As Integer, ByVal id As BASSCDId) As String
             If drive <> 0 Then Return Nothing
             Dim offsets As New List(Of Integer)
@@ -271,7 +271,14 @@ Namespace Un4seen.Bass.AddOn.Cd
                 Case BASSCDId.BASS_CDID_MUSICBRAINZ
                     Return String.Format("1+{0}+{1}+{2}", TrackSeconds.Length, frame, String.Join("+", offsets))
                 Case Else
-                    Return Nothing
+                    ' CDDB_READ + n: the n-th entry for this disc in a local CDDB folder of freedb layout
+                    ' (<folder>/<category>/<disc id>) that the environment variable BASS_CDDB_FOLDER names;
+                    ' none past the last or without the folder. Lines end in CR, as the callers split them.
+                    Dim folder = Environment.GetEnvironmentVariable("BASS_CDDB_FOLDER")
+                    If id < BASSCDId.BASS_CDID_CDDB_READ OrElse String.IsNullOrEmpty(folder) OrElse Not Directory.Exists(folder) Then Return Nothing
+                    Dim entries = Directory.GetDirectories(folder).OrderBy(Function(d) d, StringComparer.Ordinal).Select(Function(d) Path.Combine(d, discId)).Where(AddressOf File.Exists).ToList()
+                    Dim n As Integer = id - BASSCDId.BASS_CDID_CDDB_READ
+                    Return If(n < entries.Count, String.Join(vbCr, File.ReadAllLines(entries(n))), Nothing)
             End Select
         End Function
 
