@@ -33,6 +33,48 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SyncButtonRunsTheLibrarySyncIntoTheChosenFolder()
+        Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Dim library As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Dim code As Guid = Guid.NewGuid(), site As Guid = Guid.NewGuid(), song As Guid = Guid.NewGuid()
+        File.WriteAllText(Path.Combine(data, "sites.txt"), code.ToString() & " " & site.ToString())
+        File.WriteAllText(Path.Combine(data, "songs.txt"), song.ToString() & vbTab & "one.mp3" & vbTab & "One")
+        Directory.CreateDirectory(Path.Combine(data, site.ToString()))
+        File.WriteAllLines(Path.Combine(data, site.ToString(), "credentials.txt"), {"AKIDLOCAL", "local-secret", "music"})
+        File.WriteAllLines(Path.Combine(data, site.ToString(), "update.txt"), {song.ToString()})
+        Directory.CreateDirectory(Path.Combine(data, "music"))
+        File.WriteAllBytes(Path.Combine(data, "music", "one.mp3"), {1, 2, 3})
+        Dim port As Integer = SongUpdaterTests.FreePort()
+        SongUpdaterTests.PointClientAt(port)
+        Using server As New LibraryServer(port, data), settings As New frmSettings()
+            server.Start()
+            settings.BaseDirectoryBox.Text = library
+            settings.EndPointCodeBox.Text = code.ToString()
+            ' The sync tab is removed while the licence refuses, so its button is clicked here directly.
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.ApplyEndPointButton, {EventArgs.Empty})
+            Dim reported As String = Path.Combine(data, site.ToString(), "downloaded.txt")
+            Dim deadline As Date = Now.AddSeconds(60)
+            While Not File.Exists(reported) AndAlso Now < deadline
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+            Assert.Equal({song.ToString()}, File.ReadAllLines(reported))
+            Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Path.Combine(library, "one.mp3")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeactivateDialogOpensShowingTheCodeReadOnly()
+        Using dialog As New DialogDeactivate()
+            dialog.DeactivationCode = "CODE-1234"
+            dialog.Show()
+            Assert.Equal("CODE-1234", dialog.CodeBox.Text)
+            Assert.True(dialog.CodeBox.ReadOnly)
+            Assert.Equal(DialogResult.OK, dialog.OkButton.DialogResult)
+        End Using
+    End Sub
+
 End Class
 
 ''' <summary>

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports System.Net.Sockets
-
 ''' <summary>
 ''' The song search against the replacement server (stubs/LibraryServer), started here on a free port
 ''' of 127.0.0.1 with a data folder made here; the SongLookupAddress setting points at it.
@@ -14,10 +11,7 @@ Public Class SongLookupTests
             "[{""id"":""SO1"",""title"":""Blue Monday"",""artist_id"":""AR1"",""artist_name"":""New Order"",""audio_summary"":{""key"":5,""energy"":0.81,""tempo"":130.2,""mode"":1,""duration"":448.5}}," &
             "{""id"":""SO2"",""title"":""Blue Monday"",""artist_id"":""AR2"",""artist_name"":""Orkestra"",""audio_summary"":{""energy"":0.2}}," &
             "{""id"":""SO3"",""title"":""Temptation"",""artist_id"":""AR1"",""artist_name"":""New Order"",""audio_summary"":{""energy"":0.7}}]")
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
+        Dim port As Integer = SongUpdaterTests.FreePort()
         Dim server As New LibraryServer(port, data)
         server.Start()
         AppSettings.Current.SongLookupAddress = "http://127.0.0.1:" & port & "/"

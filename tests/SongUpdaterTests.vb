@@ -11,7 +11,7 @@ Imports System.Threading
 ''' </summary>
 Public Class SongUpdaterTests
 
-    Private Shared Function FreePort() As Integer
+    Friend Shared Function FreePort() As Integer
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -19,7 +19,7 @@ Public Class SongUpdaterTests
         Return port
     End Function
 
-    Private Shared Sub PointClientAt(port As Integer)
+    Friend Shared Sub PointClientAt(port As Integer)
         Dim client As System.ServiceModel.Configuration.ClientSection = ConfigurationManager.GetSection("system.serviceModel/client")
         client.Endpoints(0).Address = New Uri("http://127.0.0.1:" & port & "/GalmedexLibrary.asmx")
         Environment.SetEnvironmentVariable("AWS_ENDPOINT_URL_S3", "http://127.0.0.1:" & port)
