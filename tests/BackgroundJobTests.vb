@@ -1,0 +1,73 @@
+Imports System.ComponentModel
+Imports System.Threading
+
+Public Class BackgroundJobTests
+
+    ' Starts the job with the argument and waits up to three seconds for its completion.
+    Private Shared Function RunToEnd(ByVal job As BackgroundJob, ByVal argument As Object) As RunWorkerCompletedEventArgs
+        Dim done As New ManualResetEventSlim()
+        Dim result As RunWorkerCompletedEventArgs = Nothing
+        job.AddRunWorkerCompletedHandler(Sub(s, e)
+                                             result = e
+                                             done.Set()
+                                         End Sub)
+        job.StartWorkWithArgument(argument)
+        Assert.True(done.Wait(3000))
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub WorkRunsWithItsArgumentReportsProgressAndCompletesWithTheResult()
+        Dim job As New BackgroundJob
+        Dim progress As ProgressChangedEventArgs = Nothing
+        Dim workThread As Integer
+        job.SetProgressDelay(0)
+        job.AddProgressChangedHandler(Sub(s, e) progress = e)
+        job.AddDoWorkHandler(Sub(s, e)
+                                 workThread = Thread.CurrentThread.ManagedThreadId
+                                 job.ReportProgressWithState(50, "half")
+                                 e.Result = CInt(e.Argument) * 2
+                             End Sub)
+        Dim done As RunWorkerCompletedEventArgs = RunToEnd(job, 21)
+        Assert.Equal(42, done.Result)
+        Assert.NotEqual(Thread.CurrentThread.ManagedThreadId, workThread)
+        Assert.Equal(50, progress.ProgressPercentage)
+        Assert.Equal("half", progress.UserState)
+        Assert.False(job.IsBusy())
+    End Sub
+
+    <Fact>
+    Public Sub AnErrorInTheWorkArrivesWithTheCompletion()
+        Dim job As New BackgroundJob
+        job.AddDoWorkHandler(Sub(s, e) Throw New IOException("disk gone"))
+        Dim done As RunWorkerCompletedEventArgs = RunToEnd(job, Nothing)
+        Assert.IsType(Of IOException)(done.Error)
+        Assert.False(done.Cancelled)
+    End Sub
+
+    <Fact>
+    Public Sub CancelAsyncLetsTheWorkEndAsCancelled()
+        Dim job As New BackgroundJob
+        job.AddDoWorkHandler(Sub(s, e)
+                                 job.CancelAsync()
+                                 e.Cancel = job.IsCancellationPending()
+                                 e.Result = "dropped"
+                             End Sub)
+        Assert.True(RunToEnd(job, Nothing).Cancelled)
+    End Sub
+
+    <Fact>
+    Public Sub StartingTwiceReportingOrCancellingWhenNotAllowedThrow()
+        Dim job As New BackgroundJob
+        Dim gate As New ManualResetEventSlim()
+        job.AddDoWorkHandler(Sub(s, e) gate.Wait(3000))
+        job.StartWork()
+        Assert.Throws(Of InvalidOperationException)(Sub() job.StartWork())
+        gate.Set()
+        job.SetCanReportProgress(False)
+        Assert.Throws(Of InvalidOperationException)(Sub() job.ReportProgress(1))
+        job.SetCanCancel(False)
+        Assert.Throws(Of InvalidOperationException)(Sub() job.CancelAsync())
+    End Sub
+
+End Class
