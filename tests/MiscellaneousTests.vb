@@ -1,0 +1,18 @@
+' The characters of the random strings come from hidden texts; their lengths do not.
+Public Class MiscellaneousTests
+
+    <Fact>
+    Public Sub RandomStringsHaveTheAskedLength()
+        Assert.Equal(12, RandomStringGenerator.GenerateRandomStringOfLength(12).Length)
+        For i As Integer = 1 To 20
+            Assert.InRange(RandomStringGenerator.GenerateRandomString().Length, 8, 10)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyOrInvertedLengthRangeGivesNothing()
+        Assert.Null(RandomStringGenerator.GenerateRandomStringInRange(0, 5))
+        Assert.Null(RandomStringGenerator.GenerateRandomStringInRange(6, 5))
+    End Sub
+
+End Class
