@@ -19,6 +19,21 @@ Public Class SongUpdaterTests
         Return port
     End Function
 
+    ''' <summary>
+    ''' Starts stubs/LibraryServer as its own process, as a user does: a WCF host inside the test process
+    ''' leaves Mono's thread pool with a finished TransactionScope, which breaks later SQLite opens.
+    ''' </summary>
+    Private Shared Function StartServer(port As Integer, data As String) As Process
+        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LibraryServer.exe") & """ " & port & " """ & data & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        server.StandardOutput.ReadLine()
+        Return server
+    End Function
+
+    Private Shared Sub StopServer(server As Process)
+        server.Kill()
+        server.WaitForExit()
+    End Sub
+
     Private Shared Sub PointClientAt(port As Integer)
         Dim client As System.ServiceModel.Configuration.ClientSection = ConfigurationManager.GetSection("system.serviceModel/client")
         client.Endpoints(0).Address = New Uri("http://127.0.0.1:" & port & "/GalmedexLibrary.asmx")
@@ -67,8 +82,8 @@ Public Class SongUpdaterTests
 
         Dim port As Integer = FreePort()
         PointClientAt(port)
-        Using server As New LibraryServer(port, data)
-            server.Start()
+        Dim server As Process = StartServer(port, data)
+        Try
             Dim events As List(Of String) = RunSync(library, code)
 
             Assert.Equal("started", events.First())
@@ -81,18 +96,22 @@ Public Class SongUpdaterTests
             Assert.Equal({keep1.ToString(), keep2.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "downloaded.txt")))
             Assert.Equal({gone.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "deleted.txt")))
             Assert.Empty(File.ReadAllLines(Path.Combine(data, site.ToString(), "update.txt")))
-        End Using
+        Finally
+            StopServer(server)
+        End Try
     End Sub
 
     <Fact>
     Public Sub SyncWithAnEndpointCodeTheServerDoesNotKnowRaisesError()
         Dim port As Integer = FreePort()
         PointClientAt(port)
-        Using server As New LibraryServer(port, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
-            server.Start()
+        Dim server As Process = StartServer(port, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
+        Try
             Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
             Assert.Equal({"started", "status", "error " & SongUpdater.ErrorUnknownSite}, events)
-        End Using
+        Finally
+            StopServer(server)
+        End Try
     End Sub
 
     <Fact>
