@@ -1,2 +1,3 @@
-' Forms and the shared database connection do not bear tests running side by side under Mono.
+' WinForms and libgdiplus under Mono are not safe across threads: test classes that open forms must not
+' run side by side, so the assembly's tests run one class at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
