@@ -10,7 +10,7 @@ Partial Class frmAutoplusDJ
     Friend WithEvents AlternateCellStyle As TenTec.Windows.iGridLib.iGCellStyle
     Friend WithEvents DragTargetGrid As TenTec.Windows.iGridLib.iGrid
     Friend WithEvents SelectedCellStyle As TenTec.Windows.iGridLib.iGCellStyle
-    Friend WithEvents SecondaryHeaderStyle As TenTec.Windows.iGridLib.iGColHdrStyle
+    Friend WithEvents AlternateHeaderStyle As TenTec.Windows.iGridLib.iGColHdrStyle
     Friend WithEvents FooterCellStyle As TenTec.Windows.iGridLib.iGCellStyle
     Friend WithEvents SecondarySplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents GridContextMenu As System.Windows.Forms.ContextMenuStrip

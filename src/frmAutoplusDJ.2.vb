@@ -6,25 +6,21 @@ Imports Quartz
 Partial Public Class frmAutoplusDJ
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents pictureBoxShuffle As System.Windows.Forms.PictureBox
-    Friend WithEvents pictureBoxVolume As System.Windows.Forms.PictureBox
-    Friend WithEvents pictureBoxMute As System.Windows.Forms.PictureBox
-    Friend WithEvents layoutTop As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents bottomTableLayout As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents firstSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents secondSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents separatorThree As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents menuRip As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents exitMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents refreshButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
-    Friend WithEvents fourthSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents aboutMenuItem As System.Windows.Forms.ToolStripMenuItem
-
-    Private WithEvents controller As SongUpdater
-
-#Region "HotKeys"
-    Public Const WM_HOTKEY As Integer = 786
-#End Region
+    Friend WithEvents GetPlayBoxOne As System.Windows.Forms.PictureBox
+    Friend WithEvents GetPlayBoxTwo As System.Windows.Forms.PictureBox
+    Friend WithEvents GetPlayBoxThree As System.Windows.Forms.PictureBox
+    Friend WithEvents GetLayoutTop As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents GetLayoutBottom As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents GetSeparatorOne As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GetSeparatorTwo As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GetSeparatorThree As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GetMenuRip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetRefreshButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents GetSeparatorFour As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents GetMenuAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GetMenuScan As System.Windows.Forms.ToolStripMenuItem
 
 #Region "Private Routines"
     ''' <summary>

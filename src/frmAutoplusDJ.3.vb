@@ -373,7 +373,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub FilterLibrary()
         Dim xmlquery As New QueryBuilder, qdata As New DataSet
         Dim filtertext As String = Me.SearchTextBox.Text
-        Dim filtertype As QueryBuilder.ComparisonOperator = QueryBuilder.ComparisonOperator.MatchIn, sp As String, ep As String
+        Dim filtertype As QueryBuilder.ComparisonOperator = QueryBuilder.ComparisonOperator.Compare_EqualNoCase, sp As String, ep As String
 
         ' Markers are parsed only when the text has at least two characters. A single character is
         ' searched as typed, with MatchIn.
@@ -385,14 +385,14 @@ Partial Public Class frmAutoplusDJ
             ' MatchEndsWith. A marker at both ends selects MatchIn. Markers are stripped in every
             ' case, so text that is only two markers becomes an empty search.
             If sp = StringsPelsaNix.PelsaNix_022 And ep <> StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.MatchBeginsWith
+                filtertype = QueryBuilder.ComparisonOperator.Compare_Like
                 filtertext = Mid(filtertext, 2)
             ElseIf ep = StringsPelsaNix.PelsaNix_022 And sp <> StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.MatchEndsWith
+                filtertype = QueryBuilder.ComparisonOperator.Compare_LikeNoCase
                 filtertext = Mid(filtertext, 1, filtertext.Length - 1)
             End If
             If sp = StringsPelsaNix.PelsaNix_022 And ep = StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.MatchIn
+                filtertype = QueryBuilder.ComparisonOperator.Compare_EqualNoCase
                 filtertext = Mid(filtertext, 2, filtertext.Length - 2)
             End If
 
@@ -454,6 +454,9 @@ Partial Public Class frmAutoplusDJ
         Next
 
         BassEngine.ShutdownBass()
+        For Each s As Quartz.IScheduler In New Quartz.Impl.StdSchedulerFactory().AllSchedulers
+            s.Shutdown(False)
+        Next
 
         ' shutdown the database
         DataRoutines.CloseConnection()
@@ -585,12 +588,12 @@ Partial Public Class frmAutoplusDJ
             ctrl.StreamIndex = AppSettings.GetSettings().PlayerPreviewDevice
 
 
-            ctrl.AddPositionProgress(AddressOf InsertSongByMode)
-            ctrl.AddPlayRequested(AddressOf RemoveFirstIfAutoMode)
-            ctrl.AddViewToggled(AddressOf SendToPlayer)
-            ctrl.AddPlaybackStopped(AddressOf TransferTopTrack)
-            ctrl.AddPlaybackStarted(AddressOf OnPlayerStateChanged)
-            ctrl.AddTrackLoaded(AddressOf OnSongIdChanged)
+            AddHandler ctrl.PositionProgress, AddressOf InsertSongByMode
+            AddHandler ctrl.PlayRequested, AddressOf RemoveFirstIfAutoMode
+            AddHandler ctrl.ViewToggled, AddressOf SendToPlayer
+            AddHandler ctrl.PlaybackStopped, AddressOf OnSongIdChanged
+            AddHandler ctrl.PlaybackStarted, AddressOf OnDeckIdChanged
+            AddHandler ctrl.TrackLoaded, AddressOf TransferTopTrack
 
             ' Column l1 - 1 puts deck 1 in column 0 and deck 2 in column 1.
             Me.GetLayoutTop.Controls.Add(ctrl, l1 - 1, 0)
@@ -601,6 +604,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' load the quickbutton framework
         ReportSplashStatus(StringsPelsaNix.PelsaNix_052)
+        CreateQuickButtons(Me, EventArgs.Empty)
         ' The decks are built before ApplyGridSettings, which looks up decks 1 and 2.
         BuildPlayerPanels()
 
@@ -663,6 +667,7 @@ Partial Public Class frmAutoplusDJ
 
         ReportSplashStatus(StringsPelsaNix.PelsaNix_062)
         StartXdListener()
+        StartCronJob()
 
         Me.WindowState = FormWindowState.Maximized
 
@@ -681,9 +686,9 @@ Partial Public Class frmAutoplusDJ
             Dim d As New ProgressDialog2(5000, String.Format(StringsPelsaNix.PelsaNix_063, My.Computer.FileSystem.SpecialDirectories.MyMusic))
             d.Show()
 
-            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().UpdateBaseDirectory)
-            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().EndPointCode)
-            Me.GetSyncClient.Save()
+            controller.LibraryDirectory = AppSettings.GetSettings().UpdateBaseDirectory
+            controller.SiteHash = AppSettings.GetSettings().EndPointCode
+            controller.Start()
         End If
 
     End Sub

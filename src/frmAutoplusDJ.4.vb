@@ -74,11 +74,11 @@ Partial Public Class frmAutoplusDJ
         Me.GetLayoutTop().Width = Me.Width
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGCellClickEventArgs)
+    Private Sub OnCellClick(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGCellClickEventArgs) Handles MainGrid.CellClick
 
     End Sub
 
-    Private Sub OnCellDoubleClick(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGCellDoubleClickEventArgs)
+    Private Sub OnCellDoubleClick(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGCellDoubleClickEventArgs) Handles MainGrid.CellDoubleClick
         Dim id As Integer = CInt(Me.MainGrid().Cells(e.RowIndex, 0).Value)
         Dim iGRow As iGRow = Me.DragTargetGrid().Rows.Add()
         Dim song As DataRoutines.Song = DataRoutines.LoadSongById(id)
@@ -105,11 +105,11 @@ Partial Public Class frmAutoplusDJ
         Me.ShowPlaylistTotal()
     End Sub
 
-    Private Sub OnStartDragCell(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGStartDragCellEventArgs)
+    Private Sub OnStartDragCell(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGStartDragCellEventArgs) Handles MainGrid.StartDragCell
         Me.MainGrid().DoDragDrop(CInt(Me.MainGrid().Cells(e.RowIndex, 0).Value), DragDropEffects.Copy)
     End Sub
 
-    Private Sub OnDragDropSong(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub OnDragDropSong(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DragTargetGrid.DragDrop
 
         ' Only Copy drags are accepted. Both drag sources in this form offer Copy and carry an
         ' Integer id.
@@ -153,7 +153,7 @@ Partial Public Class frmAutoplusDJ
         song = New DataRoutines.Song()
     End Sub
 
-    Private Sub OnDragLeaveReset(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDragLeaveReset(ByVal sender As Object, ByVal e As System.EventArgs) Handles DragTargetGrid.DragLeave
         Me.ClearDropIndicator()
         Me.DragTargetGrid().Cursor = Cursors.[Default]
         Me._currentIndex = -1
@@ -204,7 +204,7 @@ Partial Public Class frmAutoplusDJ
     ''' Erase the old indicator before _currentIndex changes. Otherwise its old band would never be
     ''' repainted.
     ''' </summary>
-    Private Sub OnDragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub OnDragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DragTargetGrid.DragOver
         Me.ClearDropIndicator()
         Dim point As New Point(e.X, e.Y)
         point = Me.DragTargetGrid().PointToClient(point)
@@ -233,7 +233,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnKeyDownDelete(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnKeyDownDelete(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DragTargetGrid.KeyDown
         If e.KeyData = System.Windows.Forms.Keys.Delete AndAlso Me.DragTargetGrid().Rows.Count > 0 Then
             For Each iGRow As iGRow In Me.DragTargetGrid().SelectedRows
                 Me.DragTargetGrid().Rows.RemoveAt(iGRow.Index)
@@ -242,7 +242,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnMouseShowContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnMouseShowContextMenu(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DragTargetGrid.MouseUp
         If e.Button = System.Windows.Forms.MouseButtons.Right Then
             Me.TrackContextMenu().Show(DirectCast(sender, Control), e.Location)
         End If
@@ -252,7 +252,7 @@ Partial Public Class frmAutoplusDJ
     ''' _currentIndex = -1 means no drop position, so nothing is drawn. The 3 px band at Y - 2
     ''' matches the rectangles that OnDragOver and ClearDropIndicator invalidate.
     ''' </summary>
-    Private Sub OnPaintDropIndicator(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub OnPaintDropIndicator(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles DragTargetGrid.Paint
         Try
             If Me._currentIndex < 0 OrElse Not sender Is Me.DragTargetGrid() Then
                 Return
@@ -297,7 +297,7 @@ Partial Public Class frmAutoplusDJ
         End Try
     End Sub
 
-    Private Sub OnIdleEvent(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnIdleEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTimer.Tick
 
     End Sub
 
@@ -305,13 +305,13 @@ Partial Public Class frmAutoplusDJ
     ''' The row is removed before the drag begins. A drop back on the queue re-inserts the id at the
     ''' drop position, so this works as a move. Any other outcome leaves the row out of the queue.
     ''' </summary>
-    Private Sub OnCellDragRemove(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGStartDragCellEventArgs)
+    Private Sub OnCellDragRemove(ByVal sender As Object, ByVal e As TenTec.Windows.iGridLib.iGStartDragCellEventArgs) Handles DragTargetGrid.StartDragCell
         Dim id As Integer = CInt(Me.DragTargetGrid().Cells(e.RowIndex, 0).Value)
         Me.DragTargetGrid().Rows.RemoveAt(e.RowIndex)
         Me.DragTargetGrid().DoDragDrop(CInt(id), DragDropEffects.Copy)
     End Sub
 
-    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackMenuItem.Click
         If Me.DragTargetGrid().Rows.Count <= 0 Then
             Return
         End If
@@ -323,11 +323,11 @@ Partial Public Class frmAutoplusDJ
 
     ''' <summary>
     ''' The top id goes to source only while ButtonSpec is unchecked, the queue is non-empty and
-    ''' source reports Autoplus_Available() = False. Column 0 is the id column.
+    ''' source reports IsLoaded() = False. Column 0 is the id column.
     ''' </summary>
     Private Sub RemoveFirstIfAutoMode(source As Object)
-        If Me.ButtonSpec().Checked = ButtonCheckState.Unchecked AndAlso Me.DragTargetGrid().Rows.Count > CInt(0) AndAlso source.Autoplus_Available() = False Then
-            source.Autoplus_Add = CInt(Me.DragTargetGrid().Cells(CInt(0), CInt(0)).Value)
+        If Me.ButtonSpec().Checked = ButtonCheckState.Unchecked AndAlso Me.DragTargetGrid().Rows.Count > CInt(0) AndAlso source.IsLoaded() = False Then
+            source.LoadSlot(CInt(Me.DragTargetGrid().Cells(CInt(0), CInt(0)).Value))
             Me.DragTargetGrid().Rows.RemoveAt(CInt(0))
             Me.ShowPlaylistTotal()
         End If
@@ -361,7 +361,7 @@ Partial Public Class frmAutoplusDJ
         If Me._activeSide = DeckSide.one Then
             Dim id As Integer = -1
             Dim obj As PlayerPanel = Nothing
-            Select Case source.Expression_r
+            Select Case source.GetCueIndex()
                 Case 1
                     obj = Me.FindDeckPanel(2)
                 Case 2
@@ -370,7 +370,7 @@ Partial Public Class frmAutoplusDJ
             If obj.IsLoaded() Then
                 If Not obj.IsPlaying() Then
                     obj.TogglePlayPause()
-                    source.Autoplus_Start()
+                    source.FadeOut()
                     Return
                 End If
             Else
@@ -379,14 +379,14 @@ Partial Public Class frmAutoplusDJ
                     obj.LoadSlot(id)
                     Me.DragTargetGrid().Rows.RemoveAt(CInt(0))
                     obj.TogglePlayPause()
-                    source.Autoplus_Start()
+                    source.FadeOut()
                 End If
                 Me.ShowPlaylistTotal()
             End If
         End If
     End Sub
 
-    Private Sub OnPanelResize(sender As Object, e As EventArgs)
+    Private Sub OnPanelResize(sender As Object, e As EventArgs) Handles MainPanel.Resize
         Me.LayoutPads()
     End Sub
     ''' <summary>
@@ -471,11 +471,11 @@ Partial Public Class frmAutoplusDJ
             End If
         Next
     End Sub
-    Private Sub OnLayoutRefresh(sender As Object, e As EventArgs)
+    Private Sub OnLayoutRefresh(sender As Object, e As EventArgs) Handles Me.Shown
         Me.LayoutPads()
     End Sub
 
-    Private Sub OnSplitterMoved(sender As Object, e As SplitterEventArgs)
+    Private Sub OnSplitterMoved(sender As Object, e As SplitterEventArgs) Handles SecondarySplitContainer.SplitterMoved
         Me.LayoutPads()
     End Sub
     ''' <summary>
@@ -491,22 +491,22 @@ Partial Public Class frmAutoplusDJ
             autoplusview.SetBadgeText(String.Empty)
         Next
     End Sub
-    Private Sub OnLoadNoOp(sender As Object, e As EventArgs)
+    Private Sub OnLoadNoOp(sender As Object, e As EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub EnableDeckOnMouseEnter(sender As Object, e As MouseEventArgs)
+    Private Sub EnableDeckOnMouseEnter(sender As Object, e As MouseEventArgs) Handles DragTargetGrid.MouseEnter
         Me.RefreshTimer().Enabled = True
     End Sub
 
-    Private Sub DisableDeckOnMouseLeave(sender As Object, e As MouseEventArgs)
+    Private Sub DisableDeckOnMouseLeave(sender As Object, e As MouseEventArgs) Handles DragTargetGrid.MouseLeave
         Me.RefreshTimer().Enabled = False
     End Sub
 
     ''' <summary>
     ''' The timer is stopped before the rows are cleared.
     ''' </summary>
-    Private Sub ClearPlaylist(sender As Object, e As EventArgs)
+    Private Sub ClearPlaylist(sender As Object, e As EventArgs) Handles GetMenuAbout.Click
         Me.RefreshTimer().Enabled = False
         Me.DragTargetGrid().Rows.Clear()
         Me.ShowPlaylistTotal()
@@ -601,7 +601,7 @@ Partial Public Class frmAutoplusDJ
         End While
     End Sub
 
-    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArtPictureBox.Click
         Me.ShuffleRows()
     End Sub
 End Class

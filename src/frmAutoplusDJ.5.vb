@@ -21,7 +21,7 @@ Partial Public Class frmAutoplusDJ
 
     End Sub
 
-    Private Sub CrossfadeToOther(sender As Object, e As EventArgs)
+    Private Sub CrossfadeToOther(sender As Object, e As EventArgs) Handles ActionButton.Click
         Dim current As PlayerPanel
         Dim other As PlayerPanel = Nothing
         current = Nothing
@@ -123,13 +123,13 @@ Partial Public Class frmAutoplusDJ
         ShowPlaylistTotal()
     End Sub
 
-    Private Sub OnKeyPressed(sender As Object, e As KeyPressEventArgs)
+    Private Sub OnKeyPressed(sender As Object, e As KeyPressEventArgs) Handles SearchTextBox.KeyPress
         If CStr(e.KeyChar) = ResourceStrings.GetString(320257334) Then
             FilterLibrary()
         End If
     End Sub
 
-    Private Sub OnAddSelectedOnKey(sender As Object, e As KeyPressEventArgs)
+    Private Sub OnAddSelectedOnKey(sender As Object, e As KeyPressEventArgs) Handles MainGrid.KeyPress
         Dim row As iGRow
         Dim songId As Integer
 
@@ -201,7 +201,7 @@ Partial Public Class frmAutoplusDJ
     ''' <summary>
     ''' Clears a QuickPlay button, per popup menu.
     ''' </summary>
-    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
 
         _contextTarget.SetSongIndex(0)
         _contextTarget.SetTitleText(String.Empty)
@@ -215,11 +215,11 @@ Partial Public Class frmAutoplusDJ
 
     End Sub
 
-    Private Sub OnRefreshTitle(sender As Object, e As EventArgs)
+    Private Sub OnRefreshTitle(sender As Object, e As EventArgs) Handles PollTimer.Tick
         UpdateWindowTitle()
     End Sub
 
-    Private Sub OnSettingsClick(sender As Object, e As EventArgs)
+    Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles GetMenuSettings.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._autoStartEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -275,13 +275,13 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs)
+    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles DeviceComboBox.SelectedIndexChanged
         ' _hotKeyMap turns the selected combo item into a playlist id.
         Dim playlistId As Integer = CInt(_hotKeyMap(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
         RefreshPlayerSlots(playlistId)
     End Sub
 
-    Private Sub ToggleViewMode(sender As Object, e As EventArgs)
+    Private Sub ToggleViewMode(sender As Object, e As EventArgs) Handles ButtonSpec.Click
         If ButtonSpec.Checked = ButtonCheckState.Unchecked Then
             ButtonSpec.Image = My.Resources.ExpandedViewImage
             ButtonSpec.Text = My.Resources.ExpandedViewText
@@ -328,7 +328,7 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnReloadClick(sender As Object, e As EventArgs)
+    Private Sub OnReloadClick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
         UpdateTotalDuration()
     End Sub
 
@@ -336,12 +336,12 @@ Partial Public Class frmAutoplusDJ
         MarkRowPlayed(songId)
     End Sub
 
-    Private Sub OnClearSearch(sender As Object, e As EventArgs)
+    Private Sub OnClearSearch(sender As Object, e As EventArgs) Handles LogoPictureBox.Click
         LibraryScanner.PendingFolder = String.Empty
         LibraryScanner.StartScan()
     End Sub
 
-    Private Sub OnGridRightClick(sender As Object, e As MouseEventArgs)
+    Private Sub OnGridRightClick(sender As Object, e As MouseEventArgs) Handles MainGrid.MouseUp
         If MainGrid.SelectedRows.Count = 1 AndAlso e.Button = MouseButtons.Right Then
             ' The song id is kept in _contextSongId so menu actions such as OnEditMetadataClick
             ' act on the row that was right-clicked, even if the selection changes later.
@@ -350,7 +350,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub HandleNoOp(sender As Object, e As EventArgs)
+    Private Sub HandleNoOp(sender As Object, e As EventArgs) Handles SelectorComboBox.SelectedIndexChanged
     End Sub
 
     Private Sub UpdateWindowTitle()
@@ -371,11 +371,11 @@ Partial Public Class frmAutoplusDJ
         Me.Text = caption
     End Sub
 
-    Private Sub OnPlaylistRightClick(sender As Object, e As MouseEventArgs)
+    Private Sub OnPlaylistRightClick(sender As Object, e As MouseEventArgs) Handles WavePictureBox.MouseUp
         WaveContextMenu.Show(CType(sender, Control), e.Location)
     End Sub
 
-    Private Sub OnFirstFeatureClick(sender As Object, e As EventArgs)
+    Private Sub OnFirstFeatureClick(sender As Object, e As EventArgs) Handles ExportMenuItem.Click
         ' Each feature handler shows the same message and stops when IsFeatureLicensed returns
         ' True while that feature's flag is off.
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._telemetryEnabled Then
@@ -386,7 +386,7 @@ Partial Public Class frmAutoplusDJ
         OpenPlaylistFile()
     End Sub
 
-    Private Sub OnSecondFeatureClick(sender As Object, e As EventArgs)
+    Private Sub OnSecondFeatureClick(sender As Object, e As EventArgs) Handles ImportMenuItem.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._cacheEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -395,7 +395,7 @@ Partial Public Class frmAutoplusDJ
         SaveSelectedPlaylist()
     End Sub
 
-    Private Sub OnPasswordProtectedClick(sender As Object, e As EventArgs)
+    Private Sub OnPasswordProtectedClick(sender As Object, e As EventArgs) Handles GetPlayBoxOne.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._loggingEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -410,7 +410,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnRemoveCurrentClick(sender As Object, e As EventArgs)
+    Private Sub OnRemoveCurrentClick(sender As Object, e As EventArgs) Handles PlayPictureBox.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._notificationsEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -422,11 +422,11 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnHotkeyTriggered(sender As Object, e As EventArgs)
+    Private Sub OnHotkeyTriggered(sender As Object, e As EventArgs) Handles CoverPictureBox.Click
         FilterLibrary()
     End Sub
 
-    Private Sub OnSaveNoteClick(sender As Object, e As EventArgs)
+    Private Sub OnSaveNoteClick(sender As Object, e As EventArgs) Handles StopPictureBox.Click
         ' Nothing is written when the combo text is empty. The text is stored against
         ' _currentPlaylistId.
         If DeviceComboBox.Text.Length > 0 Then
@@ -437,7 +437,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnExitClick(sender As Object, e As EventArgs)
+    Private Sub OnExitClick(sender As Object, e As EventArgs) Handles ShuffleMenuItem.Click
         If MsgBox(ResourceStrings.GetString(320256749), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ResourceStrings.GetString(320256754)) = MsgBoxResult.Yes Then
             Application.Exit()
         End If
@@ -453,30 +453,30 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnLoginClick(sender As Object, e As EventArgs)
+    Private Sub OnLoginClick(sender As Object, e As EventArgs) Handles WaveMenuItem.Click
         Dim loginForm As New Login()
         loginForm.ShowDialog()
     End Sub
 
-    Private Sub OnQuickPanelPaint(sender As Object, e As PaintEventArgs)
+    Private Sub OnQuickPanelPaint(sender As Object, e As PaintEventArgs) Handles MainPanel.Paint
     End Sub
 
-    Private Sub OnTimePanelPaint(sender As Object, e As PaintEventArgs)
+    Private Sub OnTimePanelPaint(sender As Object, e As PaintEventArgs) Handles SideHeader.Paint
     End Sub
 
-    Private Sub OnGridPaint(sender As Object, e As PaintEventArgs)
+    Private Sub OnGridPaint(sender As Object, e As PaintEventArgs) Handles MainGrid.Paint
     End Sub
 
-    Private Sub OnEmptyClick(sender As Object, e As EventArgs)
+    Private Sub OnEmptyClick(sender As Object, e As EventArgs) Handles BottomHeader.Click
     End Sub
 
-    Private Sub OnSplitterMoved2(sender As Object, e As SplitterEventArgs)
+    Private Sub OnSplitterMoved2(sender As Object, e As SplitterEventArgs) Handles MainSplitContainer.SplitterMoved
     End Sub
 
-    Private Sub OnSplitPanelPaint(sender As Object, e As PaintEventArgs)
+    Private Sub OnSplitPanelPaint(sender As Object, e As PaintEventArgs) Handles SecondarySplitContainer.Paint
     End Sub
 
-    Private Sub OnFormResized(sender As Object, e As EventArgs)
+    Private Sub OnFormResized(sender As Object, e As EventArgs) Handles Me.ResizeEnd
     End Sub
 
     Private Sub LoadPlaylist(playlistId As Integer)
@@ -523,7 +523,7 @@ Partial Public Class frmAutoplusDJ
         reader.Close()
     End Sub
 
-    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs)
+    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs) Handles GetPlayBoxTwo.Click
         Dim openDialog As New DialogOpen_DB_Playlist()
         ' A negative SelectedPlaylist means nothing was picked, even after OK.
         If openDialog.ShowDialog() = DialogResult.OK AndAlso openDialog.SelectedPlaylist >= 0 Then
@@ -531,7 +531,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnGridRowAdded(sender As Object, e As iGFillWithDataRowAddedEventArgs)
+    Private Sub OnGridRowAdded(sender As Object, e As iGFillWithDataRowAddedEventArgs) Handles MainGrid.FillWithDataRowAdded
         Dim ordinal As Integer = e.DataReader.GetOrdinal(ResourceStrings.GetString(320254409))
 
         If Not e.DataReader.IsDBNull(ordinal) Then
@@ -555,7 +555,7 @@ Partial Public Class frmAutoplusDJ
         ShowNotification(message, 2000)
     End Sub
 
-    Private Sub OnAddFilesClick(sender As Object, e As EventArgs)
+    Private Sub OnAddFilesClick(sender As Object, e As EventArgs) Handles GetMenuImport.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -581,7 +581,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFilesClick(sender As Object, e As EventArgs)
+    Private Sub OnImportFilesClick(sender As Object, e As EventArgs) Handles NextPictureBox.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -607,7 +607,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFolderClick(sender As Object, e As EventArgs)
+    Private Sub OnImportFolderClick(sender As Object, e As EventArgs) Handles GetPlayBoxThree.Click
         Dim row As iGRow
         Dim fileName As String
         Dim folderDialog As New FolderBrowserDialog()
@@ -641,7 +641,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs)
+    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles TabMenuItem.Click
         Dim editor As New MetaEditor()
         editor.Filename = DataRoutines.GetStringById(_contextSongId)
         editor.ShowDialog()
@@ -649,13 +649,34 @@ Partial Public Class frmAutoplusDJ
         editor.Dispose()
     End Sub
 
-    Private Sub OnMenuOpening(sender As Object, e As CancelEventArgs)
+    ''' <summary>
+    ''' The library menu's Rip and Scan open what WndProc opens when a CD or a removable drive
+    ''' arrives; Scan first asks for the device's folder.
+    ''' </summary>
+    Private Sub OnRipClick(sender As Object, e As EventArgs) Handles GetMenuRip.Click
+        Dim driverip As New Ripper()
+        driverip.ShowDialog()
     End Sub
 
-    Private Sub OnHeaderPaint(sender As Object, e As PaintEventArgs)
+    Private Sub OnScanClick(sender As Object, e As EventArgs) Handles GetMenuScan.Click
+        Dim folderDialog As New FolderBrowserDialog()
+        If folderDialog.ShowDialog() = DialogResult.OK Then
+            Dim Dlg As New DialogScanDevice
+            Dlg.DriveLetter = folderDialog.SelectedPath
+            If Dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                LibraryScanner.PendingFolder = folderDialog.SelectedPath
+                LibraryScanner.StartScan()
+            End If
+        End If
     End Sub
 
-    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs)
+    Private Sub OnMenuOpening(sender As Object, e As CancelEventArgs) Handles GridContextMenu.Opening
+    End Sub
+
+    Private Sub OnHeaderPaint(sender As Object, e As PaintEventArgs) Handles TopHeader.Paint
+    End Sub
+
+    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs) Handles GetRefreshButton.Click
         ' Tag switches between two resource strings. A Tag matching neither leaves the panel as it
         ' is.
         Select Case GetRefreshButton.Tag
@@ -672,7 +693,7 @@ Partial Public Class frmAutoplusDJ
         End Select
     End Sub
 
-    Private Sub OnSavePlaylistClick(sender As Object, e As EventArgs)
+    Private Sub OnSavePlaylistClick(sender As Object, e As EventArgs) Handles TopHeader.DoubleClick
         Dim encoder As PlaylistEncoder
         Dim files As New List(Of String)
         Dim saveDialog As SaveFileDialog

@@ -53,7 +53,7 @@ Namespace My
         End Sub
 
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.PelsaNix.My.Forms.MainForm
+            Me.MainForm = Global.PelsaNix.My.Forms.frmAutoplusDJ
         End Sub
 
         Protected Overrides Sub OnCreateSplashScreen()
