@@ -495,11 +495,11 @@ Partial Public Class frmAutoplusDJ
 
     End Sub
 
-    Private Sub EnableDeckOnMouseEnter(sender As Object, e As MouseEventArgs) Handles DragTargetGrid.MouseEnter
+    Private Sub EnableDeckOnMouseEnter(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseEnter
         Me.RefreshTimer().Enabled = True
     End Sub
 
-    Private Sub DisableDeckOnMouseLeave(sender As Object, e As MouseEventArgs) Handles DragTargetGrid.MouseLeave
+    Private Sub DisableDeckOnMouseLeave(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseLeave
         Me.RefreshTimer().Enabled = False
     End Sub
 
