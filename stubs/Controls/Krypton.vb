@@ -325,6 +325,11 @@ Namespace ComponentFactory.Krypton.Toolkit
 
     Public Class KryptonComboBox
         Inherits ComboBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Public Sub New()
             StateCommon = New PaletteComboStates(AddressOf ApplyLook)
             StateNormal = New PaletteComboStates(AddressOf ApplyLook)
@@ -355,6 +360,11 @@ Namespace ComponentFactory.Krypton.Toolkit
 
     Public Class KryptonPanel
         Inherits Panel
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Public Sub New()
             StateNormal = New PaletteBack(Sub() BackColor = StateNormal.Color1)
         End Sub

@@ -1,0 +1,133 @@
+Imports System.Reflection
+Imports PelsaNix
+
+''' <summary>
+''' The main window, opened behind the licence check as the tests may. Its Load runs until the
+''' database's hidden SQL stops it (DataRoutines.OpenDatabase); what it built by then is tested.
+''' </summary>
+Public Class MainWindowTests
+
+    ''' <summary>Shows the window; returns the exception its Load stopped at.</summary>
+    Private Shared Function OpenWindow(ByVal window As frmAutoplusDJ) As Exception
+        Dim loadError As Exception = Nothing
+        Dim handler As Threading.ThreadExceptionEventHandler = Sub(s, e) loadError = e.Exception
+        AddHandler Application.ThreadException, handler
+        Try
+            window.Show()
+            Application.DoEvents()
+        Finally
+            RemoveHandler Application.ThreadException, handler
+        End Try
+        Return loadError
+    End Function
+
+    ''' <summary>Raises a control's own event as the user's input would (OnMouseUp, OnDragOver, ...).</summary>
+    Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {e})
+    End Sub
+
+    <Fact>
+    Public Sub WindowOpensWithDecksPadsListsAndMenusAndClosesWithoutError()
+        Dim window As New frmAutoplusDJ()
+        Dim loadError As Exception = OpenWindow(window)
+        Assert.IsType(Of System.Data.SQLite.SQLiteException)(loadError)
+        Assert.Equal(2, window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().Count())
+        Assert.Equal(20, window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().Count())
+        Assert.Same(window.SecondarySplitContainer.Panel1, window.MainGrid.Parent)
+        Assert.Same(window.MainSplitContainer.Panel1, window.DragTargetGrid.Parent)
+        Assert.Contains(window.GetMenuRip, window.TabContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Contains(window.GetMenuSettings, window.WaveContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Null(Record.Exception(Sub() window.Close()))
+        Assert.True(window.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub PadsFillTwoColumnsOfTenRowsWhenTheirPanelResizes()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            window.MainPanel.Height = 500
+            Dim pad7 As WaveformPlayerControl = window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().First(Function(p) CInt(p.Tag) = 7)
+            Dim pad8 As WaveformPlayerControl = window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().First(Function(p) CInt(p.Tag) = 8)
+            Assert.Equal(New Rectangle(0, 150, Convert.ToInt32(window.SecondarySplitContainer.Panel2.Width / 2), 50), pad7.Bounds)
+            Assert.Equal(pad7.Width, pad8.Left)
+            Assert.Equal(150, pad8.Top)
+            window.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PadPanelHeaderButtonCollapsesThePadsAndRestoresTheirWidth()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Dim split As SplitContainer = window.SecondarySplitContainer
+            window.GetRefreshButton.PerformClick()
+            Assert.Equal(split.Width - 10, split.SplitterDistance)
+            window.GetRefreshButton.PerformClick()
+            Assert.Equal(PelsaNix.My.Settings.form_QBwidth, split.SplitterDistance)
+            window.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetupPictureOpensTheSetupMenu()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Raise(window.WavePictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Assert.True(window.WaveContextMenu.Visible)
+            window.WaveContextMenu.Close()
+            window.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QueueOpensItsMenuOnARightClickOnly()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Raise(window.DragTargetGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Assert.False(window.TrackContextMenu.Visible)
+            Raise(window.DragTargetGrid, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+            Assert.True(window.TrackContextMenu.Visible)
+            window.TrackContextMenu.Close()
+            window.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DragOverTheQueueDrawsTheInsertMarkAndLeavingRemovesIt()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Dim queue As Control = window.DragTargetGrid
+            Dim cells As Rectangle = window.DragTargetGrid.CellsAreaBounds
+            Dim screen As Point = queue.PointToScreen(New Point(cells.X + 10, cells.Y + 5))
+            Dim over As New DragEventArgs(New DataObject(GetType(Integer).FullName, 5), 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.None)
+            Raise(queue, "OnDragOver", over)
+            Assert.Equal(DragDropEffects.Copy, over.Effect)
+            Assert.Equal(Color.SandyBrown.ToArgb(), Snapshot(queue).GetPixel(20, cells.Y).ToArgb())
+            Raise(queue, "OnDragLeave", EventArgs.Empty)
+            Assert.NotEqual(Color.SandyBrown.ToArgb(), Snapshot(queue).GetPixel(20, cells.Y).ToArgb())
+            window.Close()
+        End Using
+    End Sub
+
+    Private Shared Function Snapshot(ByVal target As Control) As Bitmap
+        Dim bmp As New Bitmap(target.Width, target.Height)
+        target.DrawToBitmap(bmp, New Rectangle(Point.Empty, target.Size))
+        Return bmp
+    End Function
+
+    <Fact>
+    Public Sub NotificationShowsItsTextAndClosesItselfAfterItsTime()
+        Dim popup As New ProgressDialog2(300, "Opening Now Playing")
+        popup.Display()
+        Assert.True(popup.Visible)
+        Assert.Equal("Opening Now Playing", popup.Controls(0).Text)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While Not popup.IsDisposed AndAlso watch.ElapsedMilliseconds < 5000
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Assert.True(popup.IsDisposed)
+        Assert.InRange(watch.ElapsedMilliseconds, 250, 5000)
+    End Sub
+
+End Class
