@@ -276,6 +276,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles DeviceComboBox.SelectedIndexChanged
+        If _isLoading Then Return
         ' _hotKeyMap turns the selected combo item into a playlist id.
         Dim playlistId As Integer = CInt(_hotKeyMap(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
         RefreshPlayerSlots(playlistId)
