@@ -49,6 +49,7 @@ Public Class LibraryServer
             Dim bucket As String = File.ReadAllLines(credentials)(2).Trim()
             If Not store.Prefixes.Contains("http://*:" & port & "/" & bucket & "/") Then store.Prefixes.Add("http://*:" & port & "/" & bucket & "/")
         Next
+        store.Prefixes.Add("http://*:" & port & "/song/")
         store.Start()
         store.BeginGetContext(AddressOf OnStoreRequest, Nothing)
     End Sub
@@ -62,6 +63,7 @@ Public Class LibraryServer
             Return
         End Try
         store.BeginGetContext(AddressOf OnStoreRequest, Nothing)
+        If AnswerSongLookup(context) Then Return
         Dim response As HttpListenerResponse = context.Response
         Dim key As String = Uri.UnescapeDataString(context.Request.Url.AbsolutePath).TrimStart("/"c)
         Dim file As String = Path.Combine(dataFolder, key.Replace("/"c, Path.DirectorySeparatorChar))
