@@ -1,5 +1,7 @@
 Imports PelsaNix
 
+' Its timer closes every other open form: it runs apart from the other window tests.
+<Collection("DataRoutines")>
 Public Class LicenseCheckerTests
 
     ''' <summary>

@@ -5,6 +5,7 @@ Imports PelsaNix
 ''' The main window, opened behind the licence check as the tests may. Its Load runs until the
 ''' database's hidden SQL stops it (DataRoutines.OpenDatabase); what it built by then is tested.
 ''' </summary>
+<Collection("DataRoutines")>
 Public Class MainWindowTests
 
     ''' <summary>Shows the window; returns the exception its Load stopped at.</summary>
