@@ -1,7 +1,5 @@
 Imports PelsaNix
 
-' Its timer closes every other open form: it runs apart from the other window tests.
-<Collection("DataRoutines")>
 Public Class LicenseCheckerTests
 
     ''' <summary>
