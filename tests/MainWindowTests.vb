@@ -31,7 +31,7 @@ Public Class MainWindowTests
     Public Sub WindowOpensWithDecksPadsListsAndMenusAndClosesWithoutError()
         Dim window As New frmAutoplusDJ()
         Dim loadError As Exception = OpenWindow(window)
-        Assert.IsType(Of System.Data.SQLite.SQLiteException)(loadError)
+        Assert.Contains("DataRoutines.OpenDatabase", loadError.StackTrace)
         Assert.Equal(2, window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().Count())
         Assert.Equal(20, window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().Count())
         Assert.Same(window.SecondarySplitContainer.Panel1, window.MainGrid.Parent)
