@@ -1,6 +1,4 @@
 Imports System.Configuration
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
@@ -10,29 +8,6 @@ Imports System.Threading
 ''' loaded section, as Mono does not reread the file on RefreshSection.
 ''' </summary>
 Public Class SongUpdaterTests
-
-    Private Shared Function FreePort() As Integer
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Return port
-    End Function
-
-    ''' <summary>
-    ''' Starts stubs/LibraryServer as its own process, as a user does: a WCF host inside the test process
-    ''' leaves Mono's thread pool with a finished TransactionScope, which breaks later SQLite opens.
-    ''' </summary>
-    Private Shared Function StartServer(port As Integer, data As String) As Process
-        Dim server As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LibraryServer.exe") & """ " & port & " """ & data & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        server.StandardOutput.ReadLine()
-        Return server
-    End Function
-
-    Private Shared Sub StopServer(server As Process)
-        server.Kill()
-        server.WaitForExit()
-    End Sub
 
     Private Shared Sub PointClientAt(port As Integer)
         Dim client As System.ServiceModel.Configuration.ClientSection = ConfigurationManager.GetSection("system.serviceModel/client")
@@ -80,10 +55,8 @@ Public Class SongUpdaterTests
         Directory.CreateDirectory(library)
         File.WriteAllText(Path.Combine(library, "old.mp3"), "old")
 
-        Dim port As Integer = FreePort()
-        PointClientAt(port)
-        Dim server As Process = StartServer(port, data)
-        Try
+        Using server As New LibraryServerProcess(data)
+            PointClientAt(server.Port)
             Dim events As List(Of String) = RunSync(library, code)
 
             Assert.Equal("started", events.First())
@@ -96,27 +69,21 @@ Public Class SongUpdaterTests
             Assert.Equal({keep1.ToString(), keep2.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "downloaded.txt")))
             Assert.Equal({gone.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "deleted.txt")))
             Assert.Empty(File.ReadAllLines(Path.Combine(data, site.ToString(), "update.txt")))
-        Finally
-            StopServer(server)
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SyncWithAnEndpointCodeTheServerDoesNotKnowRaisesError()
-        Dim port As Integer = FreePort()
-        PointClientAt(port)
-        Dim server As Process = StartServer(port, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
-        Try
+        Using server As New LibraryServerProcess(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
+            PointClientAt(server.Port)
             Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
             Assert.Equal({"started", "status", "error " & SongUpdater.ErrorUnknownSite}, events)
-        Finally
-            StopServer(server)
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SyncWithNoServerRaisesError()
-        PointClientAt(FreePort())
+        PointClientAt(LibraryServerProcess.FreePort())
         Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
         Assert.Equal({"started", "status", "error " & SongUpdater.ErrorService}, events)
     End Sub
