@@ -30,7 +30,7 @@ Public Class MetaEditorTests
             editor.Show()
             Assert.Equal({"Blue Monday", "New Order", "1983"}, {editor.TitleTextBox.Text, editor.ArtistTextBox.Text, editor.YearTextBox.Text})
             ' A double-click looks the song up and shows the first hit's energy.
-            Using server As LibraryServer = SongLookupTests.StartServer()
+            Using server As LibraryServerProcess = SongLookupTests.StartServer()
                 GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor, {EventArgs.Empty})
             End Using
             Assert.Equal(CStr(0.81), editor.IndustryNumberTextBox.Text)

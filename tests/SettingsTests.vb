@@ -45,10 +45,8 @@ Public Class SettingsTests
         File.WriteAllLines(Path.Combine(data, site.ToString(), "update.txt"), {song.ToString()})
         Directory.CreateDirectory(Path.Combine(data, "music"))
         File.WriteAllBytes(Path.Combine(data, "music", "one.mp3"), {1, 2, 3})
-        Dim port As Integer = SongUpdaterTests.FreePort()
-        SongUpdaterTests.PointClientAt(port)
-        Using server As New LibraryServer(port, data), settings As New frmSettings()
-            server.Start()
+        Using server As New LibraryServerProcess(data), settings As New frmSettings()
+            SongUpdaterTests.PointClientAt(server.Port)
             settings.BaseDirectoryBox.Text = library
             settings.EndPointCodeBox.Text = code.ToString()
             ' The sync tab is removed while the licence refuses, so its button is clicked here directly.

@@ -1,6 +1,4 @@
 Imports System.Configuration
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
@@ -10,14 +8,6 @@ Imports System.Threading
 ''' loaded section, as Mono does not reread the file on RefreshSection.
 ''' </summary>
 Public Class SongUpdaterTests
-
-    Friend Shared Function FreePort() As Integer
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Return port
-    End Function
 
     Friend Shared Sub PointClientAt(port As Integer)
         Dim client As System.ServiceModel.Configuration.ClientSection = ConfigurationManager.GetSection("system.serviceModel/client")
@@ -65,10 +55,8 @@ Public Class SongUpdaterTests
         Directory.CreateDirectory(library)
         File.WriteAllText(Path.Combine(library, "old.mp3"), "old")
 
-        Dim port As Integer = FreePort()
-        PointClientAt(port)
-        Using server As New LibraryServer(port, data)
-            server.Start()
+        Using server As New LibraryServerProcess(data)
+            PointClientAt(server.Port)
             Dim events As List(Of String) = RunSync(library, code)
 
             Assert.Equal("started", events.First())
@@ -86,10 +74,8 @@ Public Class SongUpdaterTests
 
     <Fact>
     Public Sub SyncWithAnEndpointCodeTheServerDoesNotKnowRaisesError()
-        Dim port As Integer = FreePort()
-        PointClientAt(port)
-        Using server As New LibraryServer(port, Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
-            server.Start()
+        Using server As New LibraryServerProcess(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
+            PointClientAt(server.Port)
             Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
             Assert.Equal({"started", "status", "error " & SongUpdater.ErrorUnknownSite}, events)
         End Using
@@ -97,7 +83,7 @@ Public Class SongUpdaterTests
 
     <Fact>
     Public Sub SyncWithNoServerRaisesError()
-        PointClientAt(FreePort())
+        PointClientAt(LibraryServerProcess.FreePort())
         Dim events As List(Of String) = RunSync(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString()), Guid.NewGuid())
         Assert.Equal({"started", "status", "error " & SongUpdater.ErrorService}, events)
     End Sub
