@@ -20,9 +20,14 @@ Public Class BackgroundJobTests
     Public Sub WorkRunsWithItsArgumentReportsProgressAndCompletesWithTheResult()
         Dim job As New BackgroundJob
         Dim progress As ProgressChangedEventArgs = Nothing
+        Dim reported As New ManualResetEventSlim()
         Dim workThread As Integer
         job.SetProgressDelay(0)
-        job.AddProgressChangedHandler(Sub(s, e) progress = e)
+        ' Without a UI thread both notices are posted to the thread pool, so either may come first.
+        job.AddProgressChangedHandler(Sub(s, e)
+                                          progress = e
+                                          reported.Set()
+                                      End Sub)
         job.AddDoWorkHandler(Sub(s, e)
                                  workThread = Thread.CurrentThread.ManagedThreadId
                                  job.ReportProgressWithState(50, "half")
@@ -31,6 +36,7 @@ Public Class BackgroundJobTests
         Dim done As RunWorkerCompletedEventArgs = RunToEnd(job, 21)
         Assert.Equal(42, done.Result)
         Assert.NotEqual(Thread.CurrentThread.ManagedThreadId, workThread)
+        Assert.True(reported.Wait(3000))
         Assert.Equal(50, progress.ProgressPercentage)
         Assert.Equal("half", progress.UserState)
         Assert.False(job.IsBusy())

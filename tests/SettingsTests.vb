@@ -53,7 +53,8 @@ Public Class SettingsTests
             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.ApplyEndPointButton, {EventArgs.Empty})
             Dim reported As String = Path.Combine(data, site.ToString(), "downloaded.txt")
             Dim deadline As Date = Now.AddSeconds(60)
-            While Not File.Exists(reported) AndAlso Now < deadline
+            ' The server may have made the file and not yet written its line.
+            While Not (File.Exists(reported) AndAlso File.ReadAllText(reported).Length > 0) AndAlso Now < deadline
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             End While
