@@ -14,36 +14,18 @@ Namespace LogicNP.CryptoLicensing
     End Enum
 
     Public Enum LicenseFeatures
-        Feature1 = 1
-        Feature2 = 2
         Feature3 = 4
     End Enum
 
-    ''' <summary>Why a licence is not in force; Valid (0) when it is.</summary>
-    <Flags>
+    ''' <summary>
+    ''' Why a licence is not in force; Valid (0) when it is. The program names its other values by number;
+    ''' only those this stand-in answers, and BlackListed, which the program tests, have names here.
+    ''' </summary>
     Public Enum LicenseStatus
         Valid = 0
         NoCode = 1
-        SignatureInvalid = 2
-        MachineMismatch = 4
-        Expired = 8
         ServiceRefused = 16
-        DateRolledBack = 32
-        ServiceUnreachable = 64
-        Deactivated = 128
-        UsageExceeded = 256
-        ActivationsExceeded = 512
-        VersionMismatch = 1024
-        DomainMismatch = 2048
         BlackListed = 4096
-        FeatureMissing = 8192
-        InstanceLimit = 16384
-        UserDataInvalid = 32768
-        ProductMismatch = 65536
-        CodeCorrupt = 131072
-        EvaluationExpired = 262144
-        ServerTimeMismatch = 524288
-        Revoked = 2097152
     End Enum
 
     Public Class CryptoLicense
