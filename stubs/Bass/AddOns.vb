@@ -6,16 +6,9 @@ Imports System.IO
 Namespace Un4seen.Bass.AddOn.Mix
 
     Public NotInheritable Class BassMix
+        Inherits NativeLibrary
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
 
         ''' <summary>A mixer decodes silence as long as its last source reaches (NONSTOP: 24 hours).</summary>
         Public Shared Function BASS_Mixer_StreamCreate(ByVal freq As Integer, ByVal chans As Integer, ByVal flags As BASSFlag) As Integer
@@ -122,16 +115,9 @@ Namespace Un4seen.Bass.AddOn.Fx
     End Class
 
     Public NotInheritable Class BassFx
+        Inherits NativeLibrary
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
 
         Public Shared Function BASS_FX_GetVersion() As Integer
             Return &H2040000
@@ -221,18 +207,11 @@ Namespace Un4seen.Bass.AddOn.Cd
 
     ''' <summary>One drive (0, letter D) holding a disc of three silent 44.1 kHz 16-bit stereo tracks.</summary>
     Public NotInheritable Class BassCd
+        Inherits NativeLibrary
         Private Shared ReadOnly TrackSeconds As Double() = {20.0, 25.0, 30.0}
 
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
 
         Public Shared Function BASS_CD_IsReady(ByVal drive As Integer) As Boolean
             Return drive = 0
@@ -300,16 +279,9 @@ End Namespace
 Namespace Un4seen.Bass.AddOn.Enc
 
     Public NotInheritable Class BassEnc
+        Inherits NativeLibrary
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
     End Class
 
 End Namespace

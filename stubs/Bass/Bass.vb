@@ -146,10 +146,8 @@ Namespace Un4seen.Bass
         End Sub
     End Class
 
-    Public NotInheritable Class Bass
-        Private Sub New()
-        End Sub
-
+    ''' <summary>Loading and freeing a native library of the engine: there is none to load, so both succeed.</summary>
+    Public MustInherit Class NativeLibrary
         Public Shared Function LoadMe(ByVal path As String) As Boolean
             Return True
         End Function
@@ -157,6 +155,12 @@ Namespace Un4seen.Bass
         Public Shared Function FreeMe() As Boolean
             Return True
         End Function
+    End Class
+
+    Public NotInheritable Class Bass
+        Inherits NativeLibrary
+        Private Sub New()
+        End Sub
 
         Public Shared Function BASS_PluginLoadDirectory(ByVal dir As String) As Dictionary(Of Integer, String)
             Return New Dictionary(Of Integer, String)()

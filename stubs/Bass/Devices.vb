@@ -24,20 +24,13 @@ Namespace Un4seen.BassAsio
     End Class
 
     Public NotInheritable Class BassAsio
+        Inherits NativeLibrary
         Private Shared _initialised As Integer = -1
         Private Shared _current As Integer = -1
         Private Const DeviceCount As Integer = 1
 
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
 
         Public Shared Function BASS_ASIO_GetDeviceCount() As Integer
             Return DeviceCount
@@ -98,6 +91,7 @@ Namespace Un4seen.BassWasapi
     End Class
 
     Public NotInheritable Class BassWasapi
+        Inherits NativeLibrary
         Private Const DeviceCount As Integer = 1
         Private Shared ReadOnly _procs As New Dictionary(Of Integer, WASAPIPROC)
         Private Shared ReadOnly _started As New HashSet(Of Integer)
@@ -105,14 +99,6 @@ Namespace Un4seen.BassWasapi
 
         Private Sub New()
         End Sub
-
-        Public Shared Function LoadMe(ByVal path As String) As Boolean
-            Return True
-        End Function
-
-        Public Shared Function FreeMe() As Boolean
-            Return True
-        End Function
 
         Public Shared Function BASS_WASAPI_GetDeviceCount() As Integer
             Return DeviceCount
