@@ -5,14 +5,31 @@
 Public Class RipperTests
 
     <Fact>
-    Public Sub LoadListsTheDiscsTracksWithTheirLengths()
-        Using ripper As New Ripper()
-            ripper.Show()
-            Assert.Equal(3, ripper.TrackGrid.Rows.Count)
-            ' Column 3 is the length column that DrawGrid adds.
-            Assert.Equal({"00:20", "00:25", "00:30"}, Enumerable.Range(0, 3).Select(Function(i) CStr(ripper.TrackGrid.Cells(i, 3).Value)))
-            Assert.True(ripper.StartButton.Enabled)
+    Public Sub RipMenuOfTheMainWindowOpensTheRipperListingTheDiscsTracksWithTheirLengths()
+        Dim lengths As String() = Nothing, canStart As Boolean
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    Dim ripper As Ripper = Application.OpenForms.OfType(Of Ripper)().FirstOrDefault()
+                                    If ripper Is Nothing OrElse Not ripper.Visible Then Return
+                                    closer.Stop()
+                                    ' Column 3 is the length column that DrawGrid adds.
+                                    lengths = Enumerable.Range(0, ripper.TrackGrid.Rows.Count).Select(Function(i) CStr(ripper.TrackGrid.Cells(i, 3).Value)).ToArray()
+                                    canStart = ripper.StartButton.Enabled
+                                    ripper.Close()
+                                End Sub
+        Using window As New frmAutoplusDJ()
+            Try
+                window.Show()
+            Catch ex As Exception
+                ' Load stops at the database's hidden SQL; the menus are built before it.
+            End Try
+            closer.Start()
+            window.GetMenuRip.PerformClick()
+            closer.Dispose()
+            window.Close()
         End Using
+        Assert.Equal({"00:20", "00:25", "00:30"}, lengths)
+        Assert.True(canStart)
     End Sub
 
     <Fact>
