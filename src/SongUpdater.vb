@@ -35,13 +35,31 @@ Public Class SongUpdater
         worker.Start()
     End Sub
 
+    Public Sub SetSyncSetting(ByVal libraryFolder As String)
+        LibraryDirectory = libraryFolder
+    End Sub
+
+    Public Sub SetSyncSetting(ByVal endPointCode As Guid)
+        SiteHash = endPointCode
+    End Sub
+
+    ''' <summary>Keeps the library folder and the endpoint code in the program's settings.</summary>
+    Public Sub Save()
+        ApplySettings()
+        AppSettings.Instance.Save()
+    End Sub
+
+    ''' <summary>DownloadFile takes the site and the target folder from the settings.</summary>
+    Private Sub ApplySettings()
+        AppSettings.CurrentEndPoint.UpdateBaseDirectory = LibraryDirectory
+        AppSettings.CurrentEndPoint.EndPointCode = SiteHash
+    End Sub
+
     Private Sub Sync()
         RaiseEvent SyncStarted()
         Dim client As GalmedexLibraryService.GalmedexLibrarySoapClient = Nothing
         Try
-            ' DownloadFile takes the site and the target folder from the settings: apply these first.
-            AppSettings.CurrentEndPoint.UpdateBaseDirectory = LibraryDirectory
-            AppSettings.CurrentEndPoint.EndPointCode = SiteHash
+            ApplySettings()
             Directory.CreateDirectory(LibraryDirectory)
 
             RaiseEvent StatusChanged("Connecting to the library service")

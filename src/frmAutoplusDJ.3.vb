@@ -686,9 +686,9 @@ Partial Public Class frmAutoplusDJ
             Dim d As New ProgressDialog2(5000, String.Format(StringsPelsaNix.PelsaNix_063, My.Computer.FileSystem.SpecialDirectories.MyMusic))
             d.Show()
 
-            controller.LibraryDirectory = AppSettings.GetSettings().UpdateBaseDirectory
-            controller.SiteHash = AppSettings.GetSettings().EndPointCode
-            controller.Start()
+            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().UpdateBaseDirectory)
+            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().EndPointCode)
+            Me.GetSyncClient.Save()
         End If
 
     End Sub

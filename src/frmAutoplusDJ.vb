@@ -18,6 +18,13 @@ Partial Public Class frmAutoplusDJ
     ''' InitializeComponent runs.
     ''' </summary>
     Private WithEvents controller As SongUpdater = New SongUpdater()
+
+    ''' <summary>The library sync's settings are kept through the controller.</summary>
+    Private ReadOnly Property GetSyncClient As SongUpdater
+        Get
+            Return controller
+        End Get
+    End Property
     Private _messagingClient As XDMessagingClient
     Private _logger As Logger = LogManager.GetLogger(ResourceStrings.GetString(320258450))
 
