@@ -61,11 +61,6 @@ Public NotInheritable Class BackgroundJob
             Return
         End If
         workerThread.Abort()
-        If isRunning AndAlso currentOperation IsNot Nothing Then
-            ' A stop is reported as cancelled, with no result and no error.
-            Dim args As RunWorkerCompletedEventArgs = New RunWorkerCompletedEventArgs(Nothing, Nothing, True)
-            currentOperation.PostOperationCompleted(operationCompleted, args)
-        End If
     End Sub
 
     Private Sub AsyncOperationCompletedHandler(ByVal b As Object)
@@ -94,8 +89,9 @@ Public NotInheritable Class BackgroundJob
                 workHandler.Invoke(Me, b)
             Catch ex As ThreadAbortException
                 ' ResetAbort cancels the abort that StopAsync requested, so this pool thread goes
-                ' on running after the handler instead of being torn down.
+                ' on to post the completion: cancelled, with no result and no error.
                 Thread.ResetAbort()
+                b.Cancel = True
             End Try
         End If
     End Sub

@@ -851,7 +851,7 @@ Public NotInheritable Class PlayerPanel
                                       BASSSync.BASS_SYNC_ONETIME, Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _mixPosition - AppSettings.Instance.turnPlayerRedSeconds), _
                                       _warningSyncProc, IntPtr.Zero)
             If BassMix.BASS_Mixer_ChannelIsActive(_tempoStream) = BASSActive.BASS_ACTIVE_PAUSED Then
-                BassMix.BASS_Mixer_ChannelSetPosition(_tempoStream, Bass.BASS_ChannelSeconds2Bytes(_channelSlot, _startPosition))
+                BassMix.BASS_Mixer_ChannelSetPosition(_tempoStream, Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _startPosition))
             End If
             PelsaNix.DataRoutines.UpdateSongRange(_songId, _startPosition, _mixPosition)
 
@@ -1692,7 +1692,7 @@ Public NotInheritable Class PlayerPanel
         _loopEnd = 0.0
         _cue1Position = 0.0
         _cue2Position = 0.0
-        _cue2Position = 0.0
+        _cue3Position = 0.0
 
         SetControlEnabled(StopButton, False)
         SetControlEnabled(PauseButton, False)
@@ -1876,7 +1876,7 @@ Public NotInheritable Class PlayerPanel
 
         Bass.BASS_ChannelSetPosition(_tempoStream, _startPosition)
 
-        If Bass.BASS_ChannelIsActive(_channelSlot) <> BASSActive.BASS_ACTIVE_PLAYING Then
+        If Bass.BASS_ChannelIsActive(_tempoStream) <> BASSActive.BASS_ACTIVE_PLAYING Then
 
             Bass.BASS_ChannelPlay(_tempoStream, False)
 

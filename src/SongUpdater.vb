@@ -72,7 +72,7 @@ Public Class SongUpdater
             End If
 
             Dim toUpdate As List(Of Guid) = If(client.Get_SongIDs_To_Update(site), New List(Of Guid))
-            Dim downloaded As Integer = 0
+            Dim downloaded As Integer = 0, deleted As Integer = 0
             For i As Integer = 0 To toUpdate.Count - 1
                 Dim song As GalmedexLibraryService.Song = client.Get_Song(toUpdate(i))
                 If song Is Nothing OrElse String.IsNullOrEmpty(song.AudioFilename) Then Continue For
@@ -91,12 +91,13 @@ Public Class SongUpdater
                 If song IsNot Nothing AndAlso Not String.IsNullOrEmpty(song.AudioFilename) Then
                     RaiseEvent StatusChanged(String.Format("Deleting {0} of {1}: {2}", i + 1, toDelete.Count, song.AudioFilename))
                     File.Delete(Path.Combine(LibraryDirectory, song.AudioFilename))
+                    deleted += 1
                 End If
                 client.UpdateSongAsDeleted(site, toDelete(i))
             Next
 
             client.Close()
-            RaiseEvent StatusChanged(String.Format("{0} downloaded, {1} deleted", downloaded, toDelete.Count))
+            RaiseEvent StatusChanged(String.Format("{0} downloaded, {1} deleted", downloaded, deleted))
         Catch ex As Exception
             log.Error(ex, "Library sync failed")
             If client IsNot Nothing Then client.Abort()

@@ -156,6 +156,7 @@ Partial Class frmAutoplusDJ
     resources.ApplyResources(Me.TopHeader, "pnlPlayerHeader")
     Me.TopHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.ButtonSpec})
     Me.TopHeader.Name = "pnlPlayerHeader"
+    Me.TopHeader.KryptonContextMenu = Me.ListContextMenu
     Me.TopHeader.Palette = Me.ThemePalette
     Me.TopHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
     Me.TopHeader.Values.Description = resources.GetString("pnlPlayerHeader.Values.Description")

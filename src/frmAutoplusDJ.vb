@@ -13,10 +13,6 @@ Partial Public Class frmAutoplusDJ
     Private _components As System.ComponentModel.IContainer
 
     Private _activeSide As DeckSide
-    ''' <summary>
-    ''' Field initializers run before the body of New, so the controller already exists when
-    ''' InitializeComponent runs.
-    ''' </summary>
     Private WithEvents controller As SongUpdater = New SongUpdater()
 
     ''' <summary>The library sync's settings are kept through the controller.</summary>

@@ -375,6 +375,9 @@ Public Class frmSettings
 
         AppSettings.GetInstance.OnEjectPutToTop = OnEjectBox.SelectedIndex
 
+        AppSettings.GetInstance.BPM_Minimum = BpmRangeTrack.Value.Minimum
+        AppSettings.GetInstance.BPM_Maximum = BpmRangeTrack.Value.Maximum
+
         Dim collist As ArrayList = New ArrayList
         For Each col As String In SyncFolderList.Items
             collist.Add(col)

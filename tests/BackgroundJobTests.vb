@@ -63,6 +63,33 @@ Public Class BackgroundJobTests
     End Sub
 
     <Fact>
+    Public Sub EachStopEndsTheWorkWithOneCompletionReportedAsCancelled()
+        Dim job As New BackgroundJob
+        Dim started As New SemaphoreSlim(0), ended As New SemaphoreSlim(0)
+        Dim completions As New List(Of RunWorkerCompletedEventArgs)
+        job.AddDoWorkHandler(Sub(s, e)
+                                 started.Release()
+                                 Thread.Sleep(10000)
+                                 e.Result = "finished"
+                             End Sub)
+        job.AddRunWorkerCompletedHandler(Sub(s, e)
+                                             SyncLock completions
+                                                 completions.Add(e)
+                                             End SyncLock
+                                             ended.Release()
+                                         End Sub)
+        For i As Integer = 1 To 40
+            job.StartWork()
+            Assert.True(started.Wait(3000))
+            job.StopAsync()
+            Assert.True(ended.Wait(3000))
+        Next
+        Thread.Sleep(200)
+        Assert.Equal(40, completions.Count)
+        Assert.All(completions, Sub(e) Assert.True(e.Cancelled AndAlso e.Error Is Nothing))
+    End Sub
+
+    <Fact>
     Public Sub StartingTwiceReportingOrCancellingWhenNotAllowedThrow()
         Dim job As New BackgroundJob
         Dim gate As New ManualResetEventSlim()

@@ -6,8 +6,8 @@ Imports System.Data.SQLite
 ''' </summary>
 Public Class DeckTests
 
-    ''' <summary>A 44.1 kHz 16-bit stereo WAV holding a 440 Hz tone at half scale.</summary>
-    Private Shared Function MakeWav(ByVal seconds As Double) As String
+    ''' <summary>A 44.1 kHz 16-bit stereo WAV holding a 440 Hz tone at half scale from soundFrom to soundTo s, silence elsewhere.</summary>
+    Private Shared Function MakeWav(ByVal seconds As Double, Optional ByVal soundFrom As Double = 0, Optional ByVal soundTo As Double = Double.MaxValue) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".wav")
         Dim frames As Integer = CInt(44100 * seconds)
         Using w As New BinaryWriter(IO.File.Create(file))
@@ -16,7 +16,7 @@ Public Class DeckTests
             w.Write(CShort(1)) : w.Write(CShort(2)) : w.Write(44100) : w.Write(44100 * 4) : w.Write(CShort(4)) : w.Write(CShort(16))
             w.Write(Text.Encoding.ASCII.GetBytes("data")) : w.Write(frames * 4)
             For i As Integer = 0 To frames - 1
-                Dim v As Short = CShort(16384 * Math.Sin(2 * Math.PI * 440 * i / 44100))
+                Dim v As Short = If(i / 44100 >= soundFrom AndAlso i / 44100 < soundTo, CShort(16384 * Math.Sin(2 * Math.PI * 440 * i / 44100)), 0S)
                 w.Write(v) : w.Write(v)
             Next
         End Using
@@ -43,6 +43,46 @@ Public Class DeckTests
             ' Stream mode 0 (the default) opens the WASAPI device of channel slot 0 on load.
             Assert.NotEqual(0, WasapiDevices._deviceMixerHandles(0))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoadedDeckFindsWhereTheSoundStartsAndEndsAndWhilePausedGoesToItsStart()
+        Dim wav As String = MakeWav(3.0, 0.5, 2.5)
+        DataRoutines.Connection = New SQLiteConnection("Data Source=" & Path.GetTempFileName())
+        DataRoutines.Connection.Open()
+        ' The song, not yet scanned, with a BPM so that no BPM scan runs; the deck finds its id by the file's name.
+        DataRoutines.ExecuteSql("CREATE TABLE song (songID INTEGER PRIMARY KEY, title, artist, album, labelcode, industrynumber, informationtext, imagefilename, filename, start, intro, mix, cuemarker1, cuemarker2, cuemarker3, cuedescription1, cuedescription2, cuedescription3, referencelevel, year, displayduration, category, bpm, encrypted, peakscanned, levelscanned)")
+        DataRoutines.ExecuteSql("INSERT INTO song (songID, title, artist, bpm, encrypted, peakscanned, levelscanned) VALUES (4, 'Tone', 'Test Band', 120, 0, 0, 0)")
+        DataRoutines.ExecuteSql("CREATE TABLE [grouping] (groupingID INTEGER, groupingname TEXT)")
+        DataRoutines.ExecuteSql("INSERT INTO [grouping] VALUES (4, '" & wav & "')")
+        ' Storing the found range stops at its hidden SQL, which the deck reports in a message box.
+        Dim stopped As Boolean
+        Dim closer As New Timer With {.Interval = 50}
+        Try
+            Using form As New Form()
+                AddHandler closer.Tick, Sub()
+                                            Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form AndAlso f.Visible)
+                                            If box Is Nothing Then Return
+                                            stopped = True
+                                            box.Close()
+                                        End Sub
+                closer.Start()
+                Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+                form.Controls.Add(deck)
+                form.Show()
+                Application.DoEvents()
+                deck.SetFilePath(wav)
+                PumpUntil(Function() stopped, 10)
+                Dim field = Function(name As String) GetType(PlayerPanel).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(deck)
+                Assert.Equal(0.5, CDbl(field("_startPosition")), 2)
+                Assert.Equal(2.5, CDbl(field("_mixPosition")), 2)
+                Dim stream As Integer = CInt(field("_tempoStream"))
+                Assert.Equal(0.5, Un4seen.Bass.Bass.BASS_ChannelBytes2Seconds(stream, Un4seen.Bass.Bass.BASS_ChannelGetPosition(stream)), 2)
+            End Using
+        Finally
+            closer.Dispose()
+            DataRoutines.Connection.Close()
+        End Try
     End Sub
 
     <Fact>

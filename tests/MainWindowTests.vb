@@ -94,6 +94,35 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub RightClickOnTheQueueHeaderOpensThePlaylistFileMenuWhoseSaveWritesTheQueuesM3U()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".m3u")
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Raise(window.TopHeader, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+            ' The stand-in's menu shows its items in a strip made for each showing.
+            Dim strip = CType(GetType(ComponentFactory.Krypton.Toolkit.KryptonContextMenu).GetField("_strip", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(window.ListContextMenu), ContextMenuStrip)
+            Assert.True(strip.Visible)
+            Dim texts As String() = strip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray()
+            Assert.Equal({"Playlists", "Open playlist file...", "Save playlist file..."}, texts)
+            ' The save dialog takes the file name it is given.
+            window.ExportDialog.FileName = file
+            Dim saver As New Timer With {.Interval = 50}
+            AddHandler saver.Tick, Sub()
+                                       Dim dialog As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.AcceptButton IsNot Nothing AndAlso f IsNot window)
+                                       If dialog Is Nothing Then Return
+                                       saver.Stop()
+                                       dialog.AcceptButton.PerformClick()
+                                   End Sub
+            saver.Start()
+            strip.Items(2).PerformClick()
+            saver.Dispose()
+            window.Close()
+        End Using
+        ' The queue is empty: Load stops before its columns are made.
+        Assert.Equal({"FORMAT:[M3U]"}, IO.File.ReadAllLines(file))
+    End Sub
+
+    <Fact>
     Public Sub DragOverTheQueueDrawsTheInsertMarkAndLeavingRemovesIt()
         Using window As New frmAutoplusDJ()
             OpenWindow(window)

@@ -117,7 +117,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8732/search?numRecords=10&action=SubmitQuery&query=%s&autoGrab=1&format-internal=application%%2Fxml&output.xml.gzip=0")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8732/search?numRecords=10&action=SubmitQuery&query={0}&autoGrab=1&format-internal=application%2Fxml&output.xml.gzip=0")> _
         Public Property CddbSearchAddress() As String
             Get
                 Return CType(Me("CddbSearchAddress"), String)

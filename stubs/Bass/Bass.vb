@@ -258,7 +258,7 @@ Namespace Un4seen.Bass
         Public Shared Function BASS_ChannelSeconds2Bytes(ByVal handle As Integer, ByVal seconds As Double) As Long
             Dim ch = Engine.Find(handle)
             If ch Is Nothing OrElse seconds < 0 Then Return -1
-            Return CLng(Math.Round(seconds * ch.ByteRate))
+            Return ch.Align(CLng(Math.Round(seconds * ch.ByteRate)))
         End Function
 
         Public Shared Function BASS_ChannelIsActive(ByVal handle As Integer) As BASSActive

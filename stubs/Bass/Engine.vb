@@ -68,6 +68,11 @@ Namespace Un4seen.Bass
             End Get
         End Property
 
+        ''' <summary>The byte position rounded down to a whole sample frame.</summary>
+        Public Function Align(ByVal pos As Long) As Long
+            Return (pos \ BlockAlign) * BlockAlign
+        End Function
+
         Public ReadOnly Property ByteRate As Double
             Get
                 Return CDbl(Freq) * BlockAlign
@@ -90,13 +95,13 @@ Namespace Un4seen.Bass
             SyncLock _lock
                 If _state <> ChannelState.Playing Then Return _basePos
                 Dim elapsed = (Engine.Clock.ElapsedTicks - _baseTicks) / CDbl(Stopwatch.Frequency)
-                Return Math.Min(Length, _basePos + CLng(elapsed * ByteRate * Rate))
+                Return Math.Min(Length, Align(_basePos + CLng(elapsed * ByteRate * Rate)))
             End SyncLock
         End Function
 
         Public Sub SetPosition(ByVal pos As Long)
             SyncLock _lock
-                _basePos = Math.Max(0, Math.Min(Length, pos))
+                _basePos = Align(Math.Max(0, Math.Min(Length, pos)))
                 _lastPos = _basePos
                 _baseTicks = Engine.Clock.ElapsedTicks
                 If _state = ChannelState.Stopped AndAlso Mixer Is Nothing Then _state = ChannelState.Pulled

@@ -454,6 +454,12 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public ReadOnly Property ButtonSpecs As ButtonSpecCollection
         Public Property PaletteMode As PaletteMode
         Public Property Palette As KryptonPalette
+        ''' <summary>Shown at the mouse on a right-click.</summary>
+        Public Property KryptonContextMenu As KryptonContextMenu
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If e.Button = MouseButtons.Right AndAlso KryptonContextMenu IsNot Nothing Then KryptonContextMenu.Show(Me, PointToScreen(e.Location))
+        End Sub
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             Dim x As Integer = 4
