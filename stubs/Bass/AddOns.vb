@@ -79,7 +79,6 @@ Namespace Un4seen.Bass.AddOn.Fx
     Public Delegate Sub BPMPROC(ByVal channel As Integer, ByVal bpm As Single, ByVal user As IntPtr)
 
     <Flags()> Public Enum BASSFXBpm
-        BASS_FX_BPM_DEFAULT = 0
         BASS_FX_BPM_MULT2 = 1
     End Enum
 
@@ -102,10 +101,7 @@ Namespace Un4seen.Bass.AddOn.Fx
     End Structure
 
     Public NotInheritable Class BASS_BFX_VOLUME_ENV
-        Public pEnv As BASS_BFX_ENV_NODE()
-
         Public Sub New(ByVal nodes As BASS_BFX_ENV_NODE())
-            pEnv = nodes
         End Sub
     End Class
 
@@ -202,7 +198,6 @@ Namespace Un4seen.Bass.AddOn.Cd
 
     Public NotInheritable Class BASS_CD_INFO
         Public DriveLetter As Char
-        Public product As String
     End Class
 
     ''' <summary>One drive (0, letter D) holding a disc of three silent 44.1 kHz 16-bit stereo tracks.</summary>
@@ -219,7 +214,7 @@ Namespace Un4seen.Bass.AddOn.Cd
 
         Public Shared Function BASS_CD_GetInfo(ByVal drive As Integer) As BASS_CD_INFO
             If drive <> 0 Then Return Nothing
-            Return New BASS_CD_INFO With {.DriveLetter = "D"c, .product = "CD-ROM"}
+            Return New BASS_CD_INFO With {.DriveLetter = "D"c}
         End Function
 
         Public Shared Function BASS_CD_GetTracks(ByVal drive As Integer) As Integer

@@ -99,16 +99,11 @@ Namespace Un4seen.Bass
 
     ''' <summary>A timer whose Tick comes on the thread that made it (the UI thread).</summary>
     Public Class BASSTimer
-        Implements IDisposable
         Private WithEvents _timer As New System.Windows.Forms.Timer()
         Public Event Tick As EventHandler
 
         Public Sub New()
             _timer.Interval = 50
-        End Sub
-
-        Public Sub New(ByVal interval As Integer)
-            _timer.Interval = Math.Max(1, interval)
         End Sub
 
         Public Property Interval As Integer
@@ -129,20 +124,8 @@ Namespace Un4seen.Bass
             End Set
         End Property
 
-        Public Sub Start()
-            _timer.Start()
-        End Sub
-
-        Public Sub [Stop]()
-            _timer.Stop()
-        End Sub
-
         Private Sub OnTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
             RaiseEvent Tick(Me, EventArgs.Empty)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Dispose()
         End Sub
     End Class
 
@@ -175,7 +158,6 @@ Namespace Un4seen.Bass
         End Function
 
         Public Shared Function BASS_Init(ByVal device As Integer, ByVal freq As Integer, ByVal flags As BASSInit, ByVal win As IntPtr) As Boolean
-            Engine.DefaultFreq = freq
             Return True
         End Function
 

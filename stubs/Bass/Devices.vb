@@ -7,20 +7,15 @@ Imports Un4seen.Bass.AddOn.Mix
 Namespace Un4seen.BassAsio
 
     Public Enum BASSASIOInit
-        BASS_ASIO_DEFAULT = 0
         BASS_ASIO_THREAD = 1
     End Enum
 
     Public NotInheritable Class BASS_ASIO_DEVICEINFO
         Public name As String
-        Public driver As String
     End Class
 
     Public NotInheritable Class BASS_ASIO_INFO
-        Public name As String
-        Public inputs As Integer
         Public outputs As Integer
-        Public initrate As Double
     End Class
 
     Public NotInheritable Class BassAsio
@@ -38,7 +33,7 @@ Namespace Un4seen.BassAsio
 
         Public Shared Function BASS_ASIO_GetDeviceInfo(ByVal device As Integer) As BASS_ASIO_DEVICEINFO
             If device < 0 OrElse device >= DeviceCount Then Return Nothing
-            Return New BASS_ASIO_DEVICEINFO With {.name = "ASIO Output " & (device + 1), .driver = "asio-standin"}
+            Return New BASS_ASIO_DEVICEINFO With {.name = "ASIO Output " & (device + 1)}
         End Function
 
         ''' <summary>Fails for a device that is not initialised.</summary>
@@ -57,7 +52,7 @@ Namespace Un4seen.BassAsio
 
         Public Shared Function BASS_ASIO_GetInfo() As BASS_ASIO_INFO
             If _current < 0 Then Return Nothing
-            Return New BASS_ASIO_INFO With {.name = "ASIO Output " & (_current + 1), .inputs = 2, .outputs = 2, .initrate = 48000}
+            Return New BASS_ASIO_INFO With {.outputs = 2}
         End Function
 
         Public Shared Function BASS_ASIO_Free() As Boolean
@@ -76,18 +71,13 @@ Namespace Un4seen.BassWasapi
 
     <Flags()> Public Enum BASSWASAPIInit
         BASS_WASAPI_SHARED = 0
-        BASS_WASAPI_EXCLUSIVE = 1
     End Enum
 
     Public NotInheritable Class BASS_WASAPI_DEVICEINFO
         Public name As String
-        Public id As String
         Public IsInput As Boolean
         Public IsEnabled As Boolean
         Public IsDisabled As Boolean
-        Public IsDefault As Boolean
-        Public mixfreq As Integer
-        Public mixchans As Integer
     End Class
 
     Public NotInheritable Class BassWasapi
@@ -107,13 +97,9 @@ Namespace Un4seen.BassWasapi
         Public Shared Function BASS_WASAPI_GetDeviceInfo(ByVal device As Integer, ByVal info As BASS_WASAPI_DEVICEINFO) As Boolean
             If device < 0 OrElse device >= DeviceCount OrElse info Is Nothing Then Return False
             info.name = "Speakers " & (device + 1)
-            info.id = "wasapi-standin-" & device
             info.IsInput = False
             info.IsEnabled = True
             info.IsDisabled = False
-            info.IsDefault = device = 0
-            info.mixfreq = 48000
-            info.mixchans = 2
             Return True
         End Function
 
@@ -142,12 +128,6 @@ Namespace Un4seen.BassWasapi
                 _started.Add(_current)
             End SyncLock
             Return True
-        End Function
-
-        Public Shared Function BASS_WASAPI_IsStarted() As Boolean
-            SyncLock _procs
-                Return _started.Contains(_current)
-            End SyncLock
         End Function
 
         Public Shared Function BASS_WASAPI_Stop(ByVal reset As Boolean) As Boolean

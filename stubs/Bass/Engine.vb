@@ -85,12 +85,6 @@ Namespace Un4seen.Bass
             End Get
         End Property
 
-        Public ReadOnly Property Timed As Boolean
-            Get
-                Return _state = ChannelState.Playing
-            End Get
-        End Property
-
         Public Function Position() As Long
             SyncLock _lock
                 If _state <> ChannelState.Playing Then Return _basePos
@@ -346,7 +340,6 @@ Namespace Un4seen.Bass
 
     Friend NotInheritable Class Engine
         Public Shared ReadOnly Clock As Stopwatch = Stopwatch.StartNew()
-        Public Shared DefaultFreq As Integer = 44100
         <ThreadStatic()> Public Shared LastError As BASSError
         Private Shared _nextId As Integer = &H10000
         Private Shared ReadOnly _channels As New Dictionary(Of Integer, Channel)

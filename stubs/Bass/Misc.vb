@@ -105,7 +105,6 @@ Namespace Un4seen.Bass.Misc
         Public Property ChannelHandle As Integer
         Public Property Gain As Double = 1
         Public Property DSPPriority As Integer
-        Public Property IsAssigned As Boolean
 
         Public Sub New()
         End Sub
@@ -117,12 +116,10 @@ Namespace Un4seen.Bass.Misc
         End Sub
 
         Public Function Start() As Boolean
-            IsAssigned = Engine.Find(ChannelHandle) IsNot Nothing
-            Return IsAssigned
+            Return Engine.Find(ChannelHandle) IsNot Nothing
         End Function
 
         Public Function [Stop]() As Boolean
-            IsAssigned = False
             Return True
         End Function
     End Class
@@ -135,8 +132,6 @@ Namespace Un4seen.Bass.Misc
         Public Property ChannelHandle As Integer
         Public Property UpdateTime As Single = 0.05F
         Public Property DSPPriority As Integer
-        Public ReadOnly Property LevelL As Integer
-        Public ReadOnly Property LevelR As Integer
         Public ReadOnly Property LevelL_dBV As Double
         Public ReadOnly Property LevelR_dBV As Double
         Public Event Notification As EventHandler
@@ -168,8 +163,6 @@ Namespace Un4seen.Bass.Misc
             Catch
                 Return
             End Try
-            _LevelL = CInt(Math.Min(1, l) * 32768)
-            _LevelR = CInt(Math.Min(1, r) * 32768)
             _LevelL_dBV = Utils.LevelToDB(l, 1)
             _LevelR_dBV = Utils.LevelToDB(r, 1)
             If _context IsNot Nothing Then
@@ -194,12 +187,6 @@ Namespace Un4seen.Bass.Misc
         Protected Sub New(ByVal channel As Integer)
             ChannelHandle = channel
         End Sub
-
-        Public ReadOnly Property IsActive As Boolean
-            Get
-                Return _out IsNot Nothing
-            End Get
-        End Property
 
         Public Function Start(ByVal proc As Object, ByVal user As IntPtr, ByVal paused As Boolean) As Boolean
             _channel = Engine.Find(ChannelHandle)
@@ -254,10 +241,7 @@ Namespace Un4seen.Bass.Misc
     Public Class EncoderLAME
         Inherits BaseEncoder
         Public Enum LAMEMode
-            [Default]
-            Stereo
-            JointStereo
-            Mono
+            JointStereo = 2
         End Enum
         Public Property LAME_Bitrate As Integer = 128
         Public Property LAME_Mode As LAMEMode

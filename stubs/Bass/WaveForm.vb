@@ -21,10 +21,7 @@ Namespace Un4seen.Bass.Misc
         End Enum
 
         Public Enum BEATDRAWTYPE
-            None
-            Top
-            Bottom
-            TopBottom
+            TopBottom = 3
         End Enum
 
         Public Property FileName As String
@@ -47,19 +44,12 @@ Namespace Un4seen.Bass.Misc
         Private _peaks As New List(Of Single)
         Private _byteRate As Double = 176400
         Private _markers As New SortedDictionary(Of String, Double)
-        Private _playback As Integer
 
         Public Sub New(ByVal fileName As String, ByVal proc As WAVEFORMPROC, ByVal win As Control)
             Me.FileName = fileName
             _proc = proc
             _win = win
         End Sub
-
-        Public ReadOnly Property FramesRendered As Integer
-            Get
-                Return _peaks.Count
-            End Get
-        End Property
 
         ''' <summary>Renders from the file named in the constructor.</summary>
         Public Function RenderStart(ByVal background As Boolean, ByVal priority As ThreadPriority, ByVal flags As BASSFlag) As Boolean
@@ -129,7 +119,6 @@ Namespace Un4seen.Bass.Misc
         End Sub
 
         Public Function SyncPlayback(ByVal channel As Integer) As Boolean
-            _playback = channel
             Return Engine.Find(channel) IsNot Nothing
         End Function
 
