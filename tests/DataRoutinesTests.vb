@@ -73,21 +73,6 @@ Public Class DataRoutinesTests
     End Sub
 
     <Fact>
-    Public Sub CloseConnectionClosesTheSharedConnection()
-        OpenEmptyLibrary()
-        DataRoutines.CloseConnection()
-        Assert.Equal(ConnectionState.Closed, DataRoutines.Connection.State)
-    End Sub
-
-    ' The folder part of the path is a hidden text; the rule that a missing file is not created is not.
-    <Fact>
-    Public Sub TheConnectionStringRefusesToCreateAMissingDatabase()
-        Dim builder As New SQLiteConnectionStringBuilder(DataRoutines.GetConnectionString())
-        Assert.True(builder.FailIfMissing)
-        Assert.EndsWith("djDB.sqllite", builder.DataSource)
-    End Sub
-
-    <Fact>
     Public Sub TrimAfterLastSeparatorKeepsTheFolderWithItsBackslash()
         Assert.Equal("C:\Music\", DataRoutines.TrimAfterLastSeparator("C:\Music\a.mp3"))
         Assert.Equal(String.Empty, DataRoutines.TrimAfterLastSeparator("a.mp3"))

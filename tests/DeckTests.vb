@@ -64,7 +64,7 @@ Public Class DeckTests
                                             Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form AndAlso f.Visible)
                                             If box Is Nothing Then Return
                                             stopped = True
-                                            box.Close()
+                                            box.DialogResult = DialogResult.OK
                                         End Sub
                 closer.Start()
                 Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}

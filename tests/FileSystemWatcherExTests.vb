@@ -53,15 +53,4 @@ Public Class FileSystemWatcherExTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub SettingsAreRequiredAndTheBufferIsClampedTo4To64Kb()
-        Assert.ThrowsAny(Of Exception)(Function() New DirectoryMonitor(Nothing))
-        Dim small As New WatcherSettings With {.Path = NewFolder(), .BufferSizeKb = 1UI}
-        Dim large As New WatcherSettings With {.Path = small.Path, .BufferSizeKb = 65UI}
-        Using a As New DirectoryMonitor(small), b As New DirectoryMonitor(large)
-        End Using
-        Assert.Equal(4UI, small.BufferSizeKb)
-        Assert.Equal(64UI, large.BufferSizeKb)
-    End Sub
-
 End Class

@@ -5,8 +5,17 @@
 Public Class RipperTests
 
     <Fact>
-    Public Sub RipMenuOfTheMainWindowOpensTheRipperListingTheDiscsTracksWithTheirLengths()
+    Public Sub RipMenuOfTheMainWindowOpensTheRipperListingTheDiscsTracksWithTheirLengthsAndSearchesTheWebCddbForTheDisc()
         Dim lengths As String() = Nothing, canStart As Boolean
+        ' The web CDDB search goes to the address of the setting CddbSearchAddress, with the disc's id.
+        Dim asked As String = Nothing
+        Dim cddb As New Net.HttpListener()
+        cddb.Prefixes.Add(New Uri(AppSettings.wi.CddbSearchAddress).GetLeftPart(UriPartial.Authority) & "/")
+        cddb.Start()
+        cddb.GetContextAsync().ContinueWith(Sub(t)
+                                                asked = t.Result.Request.RawUrl
+                                                t.Result.Response.Close()
+                                            End Sub)
         Dim closer As New Timer With {.Interval = 50}
         AddHandler closer.Tick, Sub()
                                     Dim ripper As Ripper = Application.OpenForms.OfType(Of Ripper)().FirstOrDefault()
@@ -28,8 +37,10 @@ Public Class RipperTests
             closer.Dispose()
             window.Close()
         End Using
+        cddb.Close()
         Assert.Equal({"00:20", "00:25", "00:30"}, lengths)
         Assert.True(canStart)
+        Assert.Contains("query=" & Un4seen.Bass.AddOn.Cd.BassCd.BASS_CD_GetID(0, Un4seen.Bass.AddOn.Cd.BASSCDId.BASS_CDID_MUSICBRAINZ) & "&", asked)
     End Sub
 
     <Fact>

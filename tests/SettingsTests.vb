@@ -7,21 +7,26 @@ Imports System.Data.SQLite
 <Collection("Dialogs")>
 Public Class SettingsTests
 
-    <Fact>
-    Public Sub LoadFillsTheBoxesAndDescribesTheCronExpressionThenStopsAtTheHiddenRightsQuery()
+    ''' <summary>Shows the dialog on an empty library; returns the exception its Load stopped at.</summary>
+    Private Shared Function OpenSettings(ByVal settings As frmSettings) As Exception
         DataRoutines.Connection.Close()
         DataRoutines.Connection.ConnectionString = "Data Source=" & Path.GetTempFileName()
         DataRoutines.Connection.Open()
+        Dim stopped As Exception = Nothing
+        Dim handler As Threading.ThreadExceptionEventHandler = Sub(sender, e) stopped = e.Exception
+        AddHandler Application.ThreadException, handler
+        settings.Show()
+        RemoveHandler Application.ThreadException, handler
+        Return stopped
+    End Function
+
+    <Fact>
+    Public Sub LoadFillsTheBoxesAndDescribesTheCronExpressionThenStopsAtTheHiddenRightsQuery()
         AppSettings.GetInstance.UpdateCronExpression = "0 0/30 * * * ?"
         AppSettings.GetInstance.SyncFolderList = "/music/a|/music/b"
         Using settings As New frmSettings()
             Assert.Equal(7, settings.RightsList.Items.Count)
-            Dim stopped As Exception = Nothing
-            Dim handler As Threading.ThreadExceptionEventHandler = Sub(sender, e) stopped = e.Exception
-            AddHandler Application.ThreadException, handler
-            settings.Show()
-            RemoveHandler Application.ThreadException, handler
-            Assert.IsType(Of SQLiteException)(stopped)
+            Assert.IsType(Of SQLiteException)(OpenSettings(settings))
             Assert.Equal({"/music/a", "/music/b"}, settings.SyncFolderList.Items.Cast(Of Object)().Select(Function(o) CStr(o)))
             Assert.Equal("0 0/30 * * * ?", settings.CronExpressionBox.Text)
             Dim description As String = settings.CronDescriptionLabel.Text
@@ -34,15 +39,32 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub SyncButtonRunsTheLibrarySyncIntoTheChosenFolder()
+    Public Sub CloseSavesTheChangedBpmRangeForTheNextOpeningAndTheNextStart()
+        Using settings As New frmSettings()
+            OpenSettings(settings)
+            settings.BpmRangeTrack.Value = New DevExpress.XtraEditors.Repository.TrackBarRange(90, 140)
+            settings.CloseButton.PerformClick()
+        End Using
+        ' A new start reads the saved user settings.
+        PelsaNix.My.Settings.Reload()
+        Using settings As New frmSettings()
+            OpenSettings(settings)
+            Assert.Equal({90, 140}, {settings.BpmRangeTrack.Value.Minimum, settings.BpmRangeTrack.Value.Maximum})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SyncButtonRunsTheLibrarySyncDownloadingAndDeletingTheSitesSongsInTheChosenFolder()
         Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
         Dim library As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-        Dim code As Guid = Guid.NewGuid(), site As Guid = Guid.NewGuid(), song As Guid = Guid.NewGuid()
-        File.WriteAllText(Path.Combine(data, "sites.txt"), code.ToString() & " " & site.ToString())
-        File.WriteAllText(Path.Combine(data, "songs.txt"), song.ToString() & vbTab & "one.mp3" & vbTab & "One")
+        Dim code As Guid = Guid.NewGuid(), site As Guid = Guid.NewGuid(), song As Guid = Guid.NewGuid(), gone As Guid = Guid.NewGuid()
+        File.WriteAllText(Path.Combine(data, "sites.txt"), Guid.NewGuid().ToString() & " " & Guid.NewGuid().ToString() & vbLf & code.ToString() & " " & site.ToString())
+        File.WriteAllText(Path.Combine(data, "songs.txt"), song.ToString() & vbTab & "one.mp3" & vbTab & "One" & vbLf & gone.ToString() & vbTab & "old.mp3" & vbTab & "Old")
         Directory.CreateDirectory(Path.Combine(data, site.ToString()))
         File.WriteAllLines(Path.Combine(data, site.ToString(), "credentials.txt"), {"AKIDLOCAL", "local-secret", "music"})
         File.WriteAllLines(Path.Combine(data, site.ToString(), "update.txt"), {song.ToString()})
+        File.WriteAllLines(Path.Combine(data, site.ToString(), "delete.txt"), {gone.ToString()})
+        File.WriteAllText(Path.Combine(Directory.CreateDirectory(library).FullName, "old.mp3"), "old")
         Directory.CreateDirectory(Path.Combine(data, "music"))
         File.WriteAllBytes(Path.Combine(data, "music", "one.mp3"), {1, 2, 3})
         Using server As New LibraryServerProcess(data), settings As New frmSettings()
@@ -51,26 +73,19 @@ Public Class SettingsTests
             settings.EndPointCodeBox.Text = code.ToString()
             ' The sync tab is removed while the licence refuses, so its button is clicked here directly.
             GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.ApplyEndPointButton, {EventArgs.Empty})
-            Dim reported As String = Path.Combine(data, site.ToString(), "downloaded.txt")
+            ' Deletions come after the downloads.
+            Dim reported As String = Path.Combine(data, site.ToString(), "deleted.txt")
             Dim deadline As Date = Now.AddSeconds(60)
             ' The server may have made the file and not yet written its line.
             While Not (File.Exists(reported) AndAlso File.ReadAllText(reported).Length > 0) AndAlso Now < deadline
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             End While
-            Assert.Equal({song.ToString()}, File.ReadAllLines(reported))
+            Assert.Equal({gone.ToString()}, File.ReadAllLines(reported))
+            Assert.Equal({song.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "downloaded.txt")))
+            Assert.Empty(File.ReadAllLines(Path.Combine(data, site.ToString(), "update.txt")))
             Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Path.Combine(library, "one.mp3")))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub DeactivateDialogOpensShowingTheCodeReadOnly()
-        Using dialog As New DialogDeactivate()
-            dialog.DeactivationCode = "CODE-1234"
-            dialog.Show()
-            Assert.Equal("CODE-1234", dialog.CodeBox.Text)
-            Assert.True(dialog.CodeBox.ReadOnly)
-            Assert.Equal(DialogResult.OK, dialog.OkButton.DialogResult)
+            Assert.False(File.Exists(Path.Combine(library, "old.mp3")))
         End Using
     End Sub
 

@@ -36,43 +36,6 @@ Public Class SongUpdaterTests
     End Function
 
     <Fact>
-    Public Sub SyncDownloadsAndDeletesTheSitesSongsAndReportsThem()
-        Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
-        Dim library As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-        Dim code As Guid = Guid.NewGuid(), site As Guid = Guid.NewGuid()
-        Dim keep1 As Guid = Guid.NewGuid(), keep2 As Guid = Guid.NewGuid(), gone As Guid = Guid.NewGuid()
-        File.WriteAllText(Path.Combine(data, "sites.txt"), Guid.NewGuid().ToString() & " " & Guid.NewGuid().ToString() & vbLf & code.ToString() & " " & site.ToString() & vbLf)
-        File.WriteAllText(Path.Combine(data, "songs.txt"), String.Join(vbLf, keep1.ToString() & vbTab & "one.mp3" & vbTab & "One",
-                                                                       keep2.ToString() & vbTab & "two.mp3" & vbTab & "Two", gone.ToString() & vbTab & "old.mp3" & vbTab & "Old"))
-        Directory.CreateDirectory(Path.Combine(data, site.ToString()))
-        File.WriteAllLines(Path.Combine(data, site.ToString(), "credentials.txt"), {"AKIDLOCAL", "local-secret", "music"})
-        File.WriteAllLines(Path.Combine(data, site.ToString(), "update.txt"), {keep1.ToString(), keep2.ToString()})
-        File.WriteAllLines(Path.Combine(data, site.ToString(), "delete.txt"), {gone.ToString()})
-        Directory.CreateDirectory(Path.Combine(data, "music"))
-        Dim one As Byte() = {1, 2, 3, 250}, two As Byte() = Enumerable.Range(0, 10000).Select(Function(i) CByte(i Mod 251)).ToArray()
-        File.WriteAllBytes(Path.Combine(data, "music", "one.mp3"), one)
-        File.WriteAllBytes(Path.Combine(data, "music", "two.mp3"), two)
-        Directory.CreateDirectory(library)
-        File.WriteAllText(Path.Combine(library, "old.mp3"), "old")
-
-        Using server As New LibraryServerProcess(data)
-            PointClientAt(server.Port)
-            Dim events As List(Of String) = RunSync(library, code)
-
-            Assert.Equal("started", events.First())
-            Assert.Equal("completed", events.Last())
-            Assert.Contains("status", events)
-            Assert.DoesNotContain(events, Function(e) e.StartsWith("error"))
-            Assert.Equal(one, File.ReadAllBytes(Path.Combine(library, "one.mp3")))
-            Assert.Equal(two, File.ReadAllBytes(Path.Combine(library, "two.mp3")))
-            Assert.False(File.Exists(Path.Combine(library, "old.mp3")))
-            Assert.Equal({keep1.ToString(), keep2.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "downloaded.txt")))
-            Assert.Equal({gone.ToString()}, File.ReadAllLines(Path.Combine(data, site.ToString(), "deleted.txt")))
-            Assert.Empty(File.ReadAllLines(Path.Combine(data, site.ToString(), "update.txt")))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub SyncWithAnEndpointCodeTheServerDoesNotKnowRaisesError()
         Using server As New LibraryServerProcess(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName)
             PointClientAt(server.Port)

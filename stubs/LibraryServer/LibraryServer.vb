@@ -1,6 +1,7 @@
 ' A stand-in for the remote library service and its S3 store, which cannot be had here. It answers,
-' on 127.0.0.1, the SOAP operations the program calls (with the program's own contract types and
-' TripleDesCipher) and the S3 GET that TransferUtility.Download makes, from a data folder:
+' on its port (Mono's WCF host takes every interface of it), the SOAP operations the program calls
+' (with the program's own contract types and TripleDesCipher) and the S3 GET that TransferUtility.Download
+' makes, from a data folder:
 '   sites.txt                 one line per site: <endpoint code> <site id>
 '   songs.txt                 one line per song: <song id> TAB <audio file name> TAB <title>
 '   <site id>/credentials.txt three lines: access key, secret key, bucket
