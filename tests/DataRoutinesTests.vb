@@ -5,7 +5,7 @@ Imports System.Data.SQLite
 Public Class DataRoutinesTests
 
     ' Opens the shared connection on an empty database file and builds the tables the visible SQL reads.
-    Private Shared Sub OpenEmptyLibrary()
+    Friend Shared Sub OpenEmptyLibrary()
         DataRoutines.Connection.Close()
         DataRoutines.Connection.ConnectionString = "Data Source=" & Path.GetTempFileName()
         DataRoutines.Connection.Open()

@@ -48,13 +48,10 @@ Public Class DeckTests
     <Fact>
     Public Sub LoadedDeckFindsWhereTheSoundStartsAndEndsAndWhilePausedGoesToItsStart()
         Dim wav As String = MakeWav(3.0, 0.5, 2.5)
-        DataRoutines.Connection = New SQLiteConnection("Data Source=" & Path.GetTempFileName())
-        DataRoutines.Connection.Open()
+        DataRoutinesTests.OpenEmptyLibrary()
         ' The song, not yet scanned, with a BPM so that no BPM scan runs; the deck finds its id by the file's name.
-        DataRoutines.ExecuteSql("CREATE TABLE song (songID INTEGER PRIMARY KEY, title, artist, album, labelcode, industrynumber, informationtext, imagefilename, filename, start, intro, mix, cuemarker1, cuemarker2, cuemarker3, cuedescription1, cuedescription2, cuedescription3, referencelevel, year, displayduration, category, bpm, encrypted, peakscanned, levelscanned)")
         DataRoutines.ExecuteSql("INSERT INTO song (songID, title, artist, bpm, encrypted, peakscanned, levelscanned) VALUES (4, 'Tone', 'Test Band', 120, 0, 0, 0)")
-        DataRoutines.ExecuteSql("CREATE TABLE [grouping] (groupingID INTEGER, groupingname TEXT)")
-        DataRoutines.ExecuteSql("INSERT INTO [grouping] VALUES (4, '" & wav & "')")
+        DataRoutines.ExecuteSql("INSERT INTO [grouping] (groupingID, groupingname) VALUES (4, '" & wav & "')")
         ' Storing the found range stops at its hidden SQL, which the deck reports in a message box.
         Dim stopped As Boolean
         Dim closer As New Timer With {.Interval = 50}
@@ -81,7 +78,6 @@ Public Class DeckTests
             End Using
         Finally
             closer.Dispose()
-            DataRoutines.Connection.Close()
         End Try
     End Sub
 

@@ -12,10 +12,7 @@ Public Class MetaEditorTests
             w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(2)) : w.Write(44100) : w.Write(176400) : w.Write(CShort(4)) : w.Write(CShort(16))
             w.Write("data".ToCharArray()) : w.Write(176400) : w.Write(New Byte(176399) {})
         End Using
-        DataRoutines.Connection.Close()
-        DataRoutines.Connection.ConnectionString = "Data Source=" & Path.GetTempFileName()
-        DataRoutines.Connection.Open()
-        DataRoutines.ExecuteSql("CREATE TABLE song (songID INTEGER PRIMARY KEY, title, artist, album, labelcode, industrynumber, informationtext, imagefilename, filename, start, intro, mix, cuemarker1, cuemarker2, cuemarker3, cuedescription1, cuedescription2, cuedescription3, referencelevel, year, displayduration, category, bpm, encrypted, peakscanned, levelscanned)")
+        DataRoutinesTests.OpenEmptyLibrary()
         DataRoutines.ExecuteSql("INSERT INTO song (songID, title, artist, filename, year, referencelevel, bpm, encrypted, peakscanned, levelscanned) VALUES (3, 'Blue Monday', 'New Order', '" & file & "', '1983', 1.25, 130, 0, 0, 0)")
         Return file
     End Function

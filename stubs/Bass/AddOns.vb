@@ -144,7 +144,7 @@ Namespace Un4seen.Bass.AddOn.Fx
             Dim minBpm = Math.Max(30, minMaxBpm And &HFFFF)
             Dim maxBpm = Math.Max(minBpm + 1, (minMaxBpm >> 16) And &HFFFF)
             If maxBpm <= minBpm + 1 AndAlso (minMaxBpm >> 16) = 0 Then maxBpm = 180
-            Dim step_ = (CInt(ch.ByteRate / 100) \ ch.BlockAlign) * ch.BlockAlign
+            Dim step_ = CInt(ch.Align(CLng(ch.ByteRate / 100)))
             Dim first = ch.Align(CLng(startSec * ch.ByteRate))
             Dim last = Math.Min(ch.Length, CLng(endSec * ch.ByteRate))
             Dim env As New List(Of Double)

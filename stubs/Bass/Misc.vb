@@ -78,7 +78,7 @@ Namespace Un4seen.Bass
             Dim ch = Engine.Find(h)
             If ch Is Nothing Then Return Nothing
             Try
-                Dim blockBytes = Math.Max(ch.BlockAlign, (CInt(blockSize * ch.ByteRate) \ ch.BlockAlign) * ch.BlockAlign)
+                Dim blockBytes = Math.Max(ch.BlockAlign, CInt(ch.Align(CLng(blockSize * ch.ByteRate))))
                 Dim list As New List(Of Double)
                 Dim p As Long = 0
                 While p < ch.Length
@@ -159,7 +159,7 @@ Namespace Un4seen.Bass.Misc
             If ch Is Nothing OrElse ch.Active() <> BASSActive.BASS_ACTIVE_PLAYING Then Return
             Dim l, r As Single
             Try
-                ch.Peaks(ch.Position(), Math.Max(ch.BlockAlign, (CInt(ch.ByteRate * UpdateTime) \ ch.BlockAlign) * ch.BlockAlign), l, r)
+                ch.Peaks(ch.Position(), Math.Max(ch.BlockAlign, CInt(ch.Align(CLng(ch.ByteRate * UpdateTime)))), l, r)
             Catch
                 Return
             End Try

@@ -79,7 +79,7 @@ Namespace Un4seen.Bass.Misc
             If ch Is Nothing Then Return
             Dim watch = Stopwatch.StartNew()
             _byteRate = ch.ByteRate
-            Dim frameBytes = Math.Max(ch.BlockAlign, (CInt(FrameResolution * ch.ByteRate) \ ch.BlockAlign) * ch.BlockAlign)
+            Dim frameBytes = Math.Max(ch.BlockAlign, CInt(ch.Align(CLng(FrameResolution * ch.ByteRate))))
             Dim total = CInt(Math.Max(1, Math.Ceiling(ch.Length / CDbl(frameBytes))))
             Dim peaks As New List(Of Single)(total)
             Dim buffer(frameBytes - 1) As Byte
