@@ -95,7 +95,11 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub RightClickOnTheQueueHeaderOpensThePlaylistFileMenuWhoseSaveWritesTheQueuesM3U()
-        Dim file As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".m3u")
+        ' The save dialog opens in the music folder the program names. Made here, it holds no pictures:
+        ' Mono's file view makes their thumbnails on a thread that deadlocks with a click on Save.
+        Dim music As String = Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
+        Dim made As Boolean = Not Directory.Exists(music)
+        Dim file As String = Path.Combine(Directory.CreateDirectory(music).FullName, Path.GetRandomFileName() & ".m3u")
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
             Raise(window.TopHeader, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
@@ -119,7 +123,10 @@ Public Class MainWindowTests
             window.Close()
         End Using
         ' The queue is empty: Load stops before its columns are made.
-        Assert.Equal({"FORMAT:[M3U]"}, IO.File.ReadAllLines(file))
+        Dim written As String() = IO.File.ReadAllLines(file)
+        IO.File.Delete(file)
+        If made Then Directory.Delete(music)
+        Assert.Equal({"FORMAT:[M3U]"}, written)
     End Sub
 
     <Fact>
