@@ -89,12 +89,12 @@ Public Class Ripper
             End If
 
             If entry.StartsWith("DTITLE") Then
-                Dim localArr() As String = entry.Split("="c)
+                Dim localArr() As String = entry.Split({"="c}, 2)
                 CDDBEntry.DiscTitle = localArr(1)
             End If
 
             If entry.StartsWith("DGENRE") Then
-                Dim localArr() As String = entry.Split("="c)
+                Dim localArr() As String = entry.Split({"="c}, 2)
                 CDDBEntry.DiscGenre = localArr(1)
             End If
 
@@ -102,7 +102,7 @@ Public Class Ripper
             ' numbers beyond the disc's track count are ignored.
             For track = 0 To BassCd.BASS_CD_GetTracks(rippingCDDrive) - 1
                 If entry.StartsWith("TTITLE" & track & "=") Then
-                    Dim localArr() As String = entry.Split("="c)
+                    Dim localArr() As String = entry.Split({"="c}, 2)
                     CDDBEntry.AddTrack(track, localArr(1))
                     Exit For
                 End If
@@ -146,8 +146,9 @@ Public Class Ripper
         Dim client As New Net.WebClient
 
         Try
-            Dim g As New StreamReader(client.OpenRead(cddb_webservice))
-            cddb_result = g.ReadToEnd
+            Using g As New StreamReader(client.OpenRead(cddb_webservice))
+                cddb_result = g.ReadToEnd
+            End Using
         Catch excNet As Net.WebException
         Catch exc As Exception
         Finally
@@ -231,9 +232,10 @@ Public Class Ripper
         Return input
     End Function
     Private Function StartRipping(Track As Integer, tofilename As String) As Integer
-        ' Errors after this line fall through to the next statement. So the result is 0 only when
-        ' the drive is not ready, and 1 whenever the read loop ends.
+        ' Errors after this line fall through to the next statement. The result is 1 only when the
+        ' chosen encoder started and no statement failed, else 0.
         On Error Resume Next
+        Dim started As Boolean
 
         If BassCd.BASS_CD_IsReady(rippingCDDrive) = False Then
             MsgBox("Couldnt create stream for cd drive " & BassCd.BASS_CD_GetInfo(rippingCDDrive).DriveLetter & "." & vbNewLine & _
@@ -263,17 +265,17 @@ Public Class Ripper
                 ' you *should* enable CBR for radio streaming encodings,
                 ' else you can stream only 1st minute and you cannot seek the file!
                 l.LAME_EnforceCBR = True  ' so we enable CBR here. VBR will cause trouble in some decoders.
-                l.Start(Nothing, IntPtr.Zero, False)
+                started = l.Start(Nothing, IntPtr.Zero, False)
             Case ResourceStrings.GetString(320253656)
                 w.InputFile = Nothing 'Stream
                 w.OutputFile = tofilename 'Filename
-                w.Start(Nothing, IntPtr.Zero, False)
+                started = w.Start(Nothing, IntPtr.Zero, False)
             Case ResourceStrings.GetString(320253604)
                 fa.InputFile = Nothing
                 fa.OutputFile = tofilename
                 fa.FAAC_WrapMP4 = True
                 fa.FAAC_Bitrate = CInt(AppSettings.wi.rippingBitrate)
-                fa.Start(Nothing, IntPtr.Zero, False)
+                started = fa.Start(Nothing, IntPtr.Zero, False)
         End Select
 
         ' read from the stream in larger than normal chunks -> faster!
@@ -309,7 +311,7 @@ Public Class Ripper
         ' its source goes away.
         Bass.BASS_StreamFree(rippingStreamHandle)
 
-        StartRipping = 1
+        StartRipping = If(started AndAlso Err.Number = 0, 1, 0)
 
     End Function
 
@@ -431,6 +433,12 @@ Public Class Ripper
                 RippedTrackname = RippedTrackname.Replace("@"c, "-"c)
                 RippedTrackname = RippedTrackname.Replace(":"c, "-"c)
                 RippedTrackname = RippedTrackname.Replace(";"c, "-"c)
+                RippedTrackname = RippedTrackname.Replace(""""c, "-"c)
+                RippedTrackname = RippedTrackname.Replace("*"c, "-"c)
+                RippedTrackname = RippedTrackname.Replace("\"c, "-"c)
+                RippedTrackname = RippedTrackname.Replace("|"c, "-"c)
+                RippedTrackname = RippedTrackname.Replace("<"c, "-"c)
+                RippedTrackname = RippedTrackname.Replace(">"c, "-"c)
                 ' Dots are replaced before the extension is added, so the only dot left in the
                 ' name is the extension's.
                 RippedTrackname = RippedTrackname.Replace("."c, "-"c)
@@ -456,7 +464,8 @@ Public Class Ripper
                     Ripping = True
                     TrackGrid.Rows(i).CellStyle.BackColor = Color.Red
 
-                    ' A drive that is not ready stops the whole batch, not just this track.
+                    ' A drive that is not ready, or a track that fails to encode, stops the whole
+                    ' batch, not just this track.
                     If StartRipping(i, actualRipTarget) = 0 Then
                         StartButton.Text = "Start Ripping"
                         Ripping = False
@@ -508,9 +517,9 @@ Public Class Ripper
         Dim Genre As String = CStr(TrackGrid.Cells(Index, ResourceStrings.GetString(320239360)).Value)
 
         Dim tfile As TagLib.File = TagLib.File.Create(Filename)
-        Dim Performers(1) As String
+        Dim Performers(0) As String
         Performers(0) = Artist
-        tfile.Tag.Album = Genre
+        tfile.Tag.Genres = New String() {Genre}
         tfile.Tag.Performers = Performers
         tfile.Tag.Title = Title
         Dim yearValue As UInteger

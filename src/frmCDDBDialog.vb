@@ -35,7 +35,8 @@ Public Class frmCDDBDialog
 
     Private Sub p_Save(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
-        ' Reads the one selected row, so a row must be selected before Save is pressed.
+        ' Reads the one selected row; with no row selected Save does nothing and the dialog stays open.
+        If CddbGrid.SelectedRows.Count = 0 Then Exit Sub
         v_ChosenCDDBEntry.DiscID = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_DiscId).Value()
         v_ChosenCDDBEntry.DiscTitle = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_Title).Value()
         v_ChosenCDDBEntry.DiscArtist = CddbGrid.SelectedRows(0).Cells(gc_cddb_Table_Artist).Value()

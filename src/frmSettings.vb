@@ -695,7 +695,7 @@ Public Class frmSettings
 
     Private Sub btnAddNewUser_Click(sender As Object, e As EventArgs) Handles AddUserButton.Click
         Dim sPassword As String = InputBox(" Type desired password ", "Password", String.Empty)
-        If DataRoutines.ExistsByName(sPassword) Then
+        If sPassword = String.Empty Then
             MsgBox("Password cannot be empty", MsgBoxStyle.Exclamation, ResourceStrings.GetString(320252530))
             Exit Sub
         End If

@@ -42,16 +42,26 @@ Public Class GridDialogTests
         Dim dialog As New frmCDDBDialog()
         dialog.AllCDDBResults = New List(Of Cddb_Entry) From {Disc("a1", "First", "One", "Two"), Disc("b2", "Second", "Uno", "Dos")}
         Dim shown As New List(Of String)
+        Dim savedUnselected As Exception = Nothing, openAfter As Boolean
         WhenShown(dialog, Sub()
                               For Each row As iGRow In dialog.CddbGrid.Rows
                                   shown.Add(CStr(row.Cells("Title").Value))
                               Next
+                              ' Save before any row is selected does nothing.
+                              Try
+                                  dialog.OkButton.PerformClick()
+                              Catch ex As Exception
+                                  savedUnselected = ex
+                              End Try
+                              openAfter = dialog.Visible
                               ClickRow(dialog.CddbGrid, dialog.CddbGrid.Rows.Cast(Of iGRow).First(Function(r) CStr(r.Cells("Title").Value) = "Second"))
                               dialog.OkButton.PerformClick()
                           End Sub)
 
         Assert.Equal(DialogResult.OK, dialog.ShowDialog())
         Assert.Equal({"Second", "First"}, shown)
+        Assert.Null(savedUnselected)
+        Assert.True(openAfter)
         Assert.Equal("b2", dialog.ChosenCDDBEntry.DiscID)
         Assert.Equal("Artist b2", dialog.ChosenCDDBEntry.DiscArtist)
         Assert.Equal({"Uno", "Dos"}, dialog.ChosenCDDBEntry.Tracks.Select(Function(t) t.TrackTitle))

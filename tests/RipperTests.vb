@@ -76,6 +76,24 @@ Public Class RipperTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LoadTakesTheOnlyCddbEntryWithTitlesHoldingAnEqualsSign()
+        Dim cddb As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Dim discId As String = Un4seen.Bass.AddOn.Cd.BassCd.BASS_CD_GetID(0, Un4seen.Bass.AddOn.Cd.BASSCDId.BASS_CDID_CDDB)
+        Directory.CreateDirectory(Path.Combine(cddb, "misc"))
+        File.WriteAllText(Path.Combine(cddb, "misc", discId), "DISCID=" & discId & vbLf & "DTITLE=Band / Love = Life" & vbLf & "TTITLE0=E=mc2" & vbLf & "TTITLE1=Two" & vbLf & "TTITLE2=Three" & vbLf)
+        Environment.SetEnvironmentVariable("BASS_CDDB_FOLDER", cddb)
+        Try
+            Using ripper As New Ripper()
+                ripper.Show()
+                Assert.Equal("E=mc2", CStr(ripper.TrackGrid.Cells(0, 1).Value))
+                Assert.Equal("Band / Love = Life", CStr(ripper.TrackGrid.Cells(0, 2).Value))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("BASS_CDDB_FOLDER", Nothing)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The rip runs through the encoder; the tagging after it stops at a hidden text: the name format
     ''' (ResourceStrings 320239581) gives the file no extension, so TagLib cannot tell its type.
@@ -95,6 +113,42 @@ Public Class RipperTests
         Assert.Single(ripped)
         ' A 44-byte header and 25 s of 44.1 kHz 16-bit stereo.
         Assert.Equal(44 + 25 * 176400, New FileInfo(ripped(0)).Length)
+    End Sub
+
+    <Fact>
+    Public Sub TaggingWritesTheGenreCellAsTheGenreNotTheAlbum()
+        ' The ripped file given its format's extension, so TagLib can tell its type.
+        Dim wav As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".wav")
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        AppSettings.wi.UpdateBaseDirectory = folder
+        AppSettings.wi.rippingFormat = ResourceStrings.GetString(320253656)
+        Using ripper As New Ripper()
+            ripper.Show()
+            ripper.TrackGrid.Cells(0, 0).Value = True
+            Assert.Throws(Of TagLib.UnsupportedFormatException)(Sub() ripper.StartButton.PerformClick())
+            File.Copy(Directory.GetFiles(folder)(0), wav)
+            ' Column 5 is the genre column that DrawGrid adds. Adding the track to the library stops at its hidden SQL.
+            ripper.TrackGrid.Cells(0, 5).Value = "Jazz"
+            Assert.Throws(Of Reflection.TargetInvocationException)(Sub() GetType(Ripper).GetMethod("TagCurrentTrack", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ripper, {wav, "", 0}))
+        End Using
+        Using tagged As TagLib.File = TagLib.File.Create(wav)
+            Assert.Equal({"Jazz"}, tagged.Tag.Genres)
+            Assert.Null(tagged.Tag.Album)
+        End Using
+        File.Delete(wav)
+    End Sub
+
+    <Fact>
+    Public Sub RipIntoAMissingFolderStopsTheBatchBeforeTagging()
+        AppSettings.wi.UpdateBaseDirectory = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        AppSettings.wi.rippingFormat = ResourceStrings.GetString(320253656)
+        Using ripper As New Ripper()
+            ripper.Show()
+            ripper.TrackGrid.Cells(1, 0).Value = True
+            ' The encoder cannot make its file; the track is neither tagged nor added.
+            ripper.StartButton.PerformClick()
+            Assert.Equal("Start Ripping", ripper.StartButton.Text)
+        End Using
     End Sub
 
 End Class

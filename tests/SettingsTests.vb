@@ -54,6 +54,27 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AddUserWithAnEmptyPasswordIsRefusedWithAMessage()
+        Using settings As New frmSettings()
+            OpenSettings(settings)
+            ' OK on the empty password prompt, then OK on whatever box follows.
+            Dim boxes As New HashSet(Of Form)
+            Dim closer As New Timer With {.Interval = 50}
+            AddHandler closer.Tick, Sub()
+                                        Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot settings AndAlso f.Visible)
+                                        If box Is Nothing Then Return
+                                        boxes.Add(box)
+                                        box.DialogResult = DialogResult.OK
+                                    End Sub
+            closer.Start()
+            ' The sync tab is removed while the licence refuses, so its button is clicked here directly.
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.AddUserButton, {EventArgs.Empty})
+            closer.Dispose()
+            Assert.Equal(2, boxes.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SyncButtonRunsTheLibrarySyncDownloadingAndDeletingTheSitesSongsInTheChosenFolder()
         Dim data As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
         Dim library As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
