@@ -37,7 +37,7 @@ Partial Class DialogOpenPlaylist
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33334!))
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33334!))
         Me.ButtonLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33334!))
-        Me.ButtonLayout.Controls.Add(Me.YesButton, 0, 0)
+        Me.ButtonLayout.Controls.Add(Me.YesButton, 1, 0)
         Me.ButtonLayout.Controls.Add(Me.OkButton, 0, 0)
         Me.ButtonLayout.Controls.Add(Me.CancelDialogButton, 2, 0)
         Me.ButtonLayout.Location = New System.Drawing.Point(2, 71)

@@ -49,7 +49,7 @@ Partial Public Class frmAutoplusDJ
             ' splash passed along; otherwise the status is set directly.
             If splash.InvokeRequired Then
                 Dim d As New SplashStatusHandler(AddressOf UpdateSplashStatus)
-                Me.Invoke(d, New Object() {splash, Status})
+                splash.Invoke(d, New Object() {splash, Status})
             Else
                 splash.UpdateStatus = Status
             End If
@@ -164,7 +164,7 @@ Partial Public Class frmAutoplusDJ
             Select Case vKey
                 ' For the load keys an empty deck first takes the top playlist row, then starts; a
                 ' loaded deck only toggles play and pause.
-                Case "LoadHotKey1"
+                Case "1"
                     Dim s = FindDeckPanel(1)
                     If s.IsLoaded Then
                         s.TogglePlayPause()
@@ -172,7 +172,7 @@ Partial Public Class frmAutoplusDJ
                         MoveFirstRowToPlayer(1)
                         s.TogglePlayPause()
                     End If
-                Case "LoadHotKey2"
+                Case "2"
                     Dim s = FindDeckPanel(2)
                     If s.IsLoaded Then
                         s.TogglePlayPause()
@@ -180,7 +180,7 @@ Partial Public Class frmAutoplusDJ
                         MoveFirstRowToPlayer(2)
                         s.TogglePlayPause()
                     End If
-                Case "LoadHotKey3"
+                Case "3"
                     Dim s = FindDeckPanel(3)
                     If s.IsLoaded Then
                         s.TogglePlayPause()
@@ -188,7 +188,7 @@ Partial Public Class frmAutoplusDJ
                         MoveFirstRowToPlayer(3)
                         s.TogglePlayPause()
                     End If
-                Case "LoadHotKey4"
+                Case "4"
                     Dim s = FindDeckPanel(4)
                     If s.IsLoaded Then
                         s.TogglePlayPause()
@@ -196,17 +196,17 @@ Partial Public Class frmAutoplusDJ
                         MoveFirstRowToPlayer(4)
                         s.TogglePlayPause()
                     End If
-                Case "PlayOutSeqHotKey1" : MoveFirstRowToPlayer(1)
-                Case "PlayOutSeqHotKey2" : MoveFirstRowToPlayer(2)
-                Case "PlayOutSeqHotKey3" : MoveFirstRowToPlayer(3)
-                Case "PlayOutSeqHotKey4" : MoveFirstRowToPlayer(4)
-                Case "PlayHotKey1"
+                Case "5" : MoveFirstRowToPlayer(1)
+                Case "6" : MoveFirstRowToPlayer(2)
+                Case "7" : MoveFirstRowToPlayer(3)
+                Case "8" : MoveFirstRowToPlayer(4)
+                Case "9"
                     FindDeckPanel(1).OnPlayClicked(Sender, e)
-                Case "PlayHotKey2"
+                Case "10"
                     FindDeckPanel(2).OnPlayClicked(Sender, e)
-                Case "PlayHotKey3"
+                Case "11"
                     FindDeckPanel(3).OnPlayClicked(Sender, e)
-                Case "PlayHotKey4"
+                Case "12"
                     FindDeckPanel(4).OnPlayClicked(Sender, e)
 
                 Case ResourceStrings.GetString(320255296)
@@ -218,31 +218,31 @@ Partial Public Class frmAutoplusDJ
                 Case ResourceStrings.GetString(320255271)
                     FindDeckPanel(4).ToggleWaveformView()
 
-                Case "VolumeDownHotKey1"
+                Case "17"
                     FindDeckPanel(1).OnVolumeDownClicked(Sender, e)
-                Case "VolumeDownHotKey2"
+                Case "18"
                     FindDeckPanel(2).OnVolumeDownClicked(Sender, e)
-                Case "VolumeDownHotKey3"
+                Case "19"
                     FindDeckPanel(3).OnVolumeDownClicked(Sender, e)
-                Case "VolumeDownHotKey4"
+                Case "20"
                     FindDeckPanel(4).OnVolumeDownClicked(Sender, e)
 
-                Case "VolumeUpHotKey1"
+                Case "21"
                     FindDeckPanel(1).OnVolumeUpClicked(Sender, e)
-                Case "VolumeUpHotKey2"
+                Case "22"
                     FindDeckPanel(2).OnVolumeUpClicked(Sender, e)
-                Case "VolumeUpHotKey3"
+                Case "23"
                     FindDeckPanel(3).OnVolumeUpClicked(Sender, e)
-                Case "VolumeUpHotKey4"
+                Case "24"
                     FindDeckPanel(4).OnVolumeUpClicked(Sender, e)
 
-                Case "PauseHotKey1"
+                Case "25"
                     FindDeckPanel(1).OnPauseClicked(Sender, e)
-                Case "PauseHotKey2"
+                Case "26"
                     FindDeckPanel(2).OnPauseClicked(Sender, e)
-                Case "PauseHotKey3"
+                Case "27"
                     FindDeckPanel(3).OnPauseClicked(Sender, e)
-                Case "PauseHotKey4"
+                Case "28"
                     FindDeckPanel(4).OnPauseClicked(Sender, e)
 
                 Case ResourceStrings.GetString(320255440)
@@ -372,7 +372,7 @@ Partial Public Class frmAutoplusDJ
 
     Private Sub DeleteEntry(ByVal PlaylistNumber As Integer)
         If MsgBox(ResourceStrings.GetString(320254505), MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Confirmation") = MsgBoxResult.Yes Then
-            Dim SQLcmd As SQLiteCommand = New SQLiteCommand("DELETE FROM tblPlaylist WHERE PlaylistNumber = @PlaylistNumber", DataRoutines.Connection)
+            Dim SQLcmd As SQLiteCommand = New SQLiteCommand("DELETE FROM tblPlaylists WHERE PlaylistNumber = @PlaylistNumber", DataRoutines.Connection)
             ' The command is disposed in Finally, so it is released even when the delete fails.
             Try
                 SQLcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320262798), PlaylistNumber))
@@ -458,10 +458,10 @@ Partial Public Class frmAutoplusDJ
         Dim SQLcmd As SQLiteCommand
 
 
-        ' The column is named by the integer ColumnIndex; only the value and the playlist key are
-        ' passed as parameters.
+        ' The column is named by the slot prefix and the integer ColumnIndex, as RefreshPlayerSlots
+        ' reads it; only the value and the playlist key are passed as parameters.
         strSQLUpdateValues = " UPDATE tblPlaylist " & _
-                       "SET " & ColumnIndex.ToString & " = @Paramq " & _
+                       "SET " & StringsPelsaNix.PelsaNix_004 & ColumnIndex.ToString & " = @Paramq " & _
                        "WHERE PlaylistID = @Paramq1"
         SQLcmd = New SQLiteCommand(strSQLUpdateValues, DataRoutines.Connection)
         SQLcmd.Parameters.AddWithValue("@Paramq", NewValue)

@@ -331,6 +331,7 @@ Partial Public Class frmAutoplusDJ
 
                                     rootPath = Path.GetPathRoot(OFD.FileName)
                                     If File.Exists(rootPath & FileLine) Then
+                                        FileLine = rootPath & FileLine
 
                                         If Not DataRoutines.HasNameEntry(FileLine) Then
                                             LibraryImporter.ImportTrack(FileLine, Nothing)
@@ -355,14 +356,14 @@ Partial Public Class frmAutoplusDJ
 
                     Loop
 
-                    ' close the reader
-                    filecnt.Close()
-                    objReader.Close()
-
                     ShowPlaylistTotal()
 
                 Catch
 
+                Finally
+                    ' close the reader, also when an entry fails
+                    If Not objReader Is Nothing Then objReader.Close()
+                    If Not filecnt Is Nothing Then filecnt.Close()
                 End Try
             End If
 

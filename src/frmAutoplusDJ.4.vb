@@ -221,7 +221,8 @@ Partial Public Class frmAutoplusDJ
         End If
         Dim row_n As Integer = Me.GetDropRowIndex(Me.DragTargetGrid(), point.X, point.Y)
         Me._currentIndex = row_n
-        e.Effect = DragDropEffects.Copy
+        ' Outside the cells area (row_n = -1) there is no insert position, so no drop is offered.
+        e.Effect = If(row_n >= 0, DragDropEffects.Copy, DragDropEffects.None)
         If Me._currentIndex >= CInt(0) AndAlso Me.DragTargetGrid() IsNot Nothing Then
             If Me._currentIndex < Me.DragTargetGrid().Rows.Count Then
                 Me.DragTargetGrid().Invalidate(New Rectangle(CInt(0), CInt(Me.DragTargetGrid().Rows(Me._currentIndex).Y - 2), CInt(Me.DragTargetGrid().Width), CInt(3)))
@@ -235,7 +236,7 @@ Partial Public Class frmAutoplusDJ
 
     Private Sub OnKeyDownDelete(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DragTargetGrid.KeyDown
         If e.KeyData = System.Windows.Forms.Keys.Delete AndAlso Me.DragTargetGrid().Rows.Count > 0 Then
-            For Each iGRow As iGRow In Me.DragTargetGrid().SelectedRows
+            For Each iGRow As iGRow In Me.DragTargetGrid().SelectedRows.Cast(Of iGRow)().ToArray()
                 Me.DragTargetGrid().Rows.RemoveAt(iGRow.Index)
                 Me.ShowPlaylistTotal()
             Next
@@ -315,7 +316,7 @@ Partial Public Class frmAutoplusDJ
         If Me.DragTargetGrid().Rows.Count <= 0 Then
             Return
         End If
-        For Each iGRow As iGRow In Me.DragTargetGrid().SelectedRows
+        For Each iGRow As iGRow In Me.DragTargetGrid().SelectedRows.Cast(Of iGRow)().ToArray()
             Me.DragTargetGrid().Rows.RemoveAt(iGRow.Index)
             Me.ShowPlaylistTotal()
         Next

@@ -135,8 +135,11 @@ Partial Public Class frmAutoplusDJ
 
         If CStr(e.KeyChar) = ResourceStrings.GetString(320257334) Then
 
+            ' Only a single selected row names the song to add; otherwise nothing is added.
             If MainGrid.SelectedRows.Count = 1 Then
                 songId = CInt(MainGrid.SelectedRows(0).Cells(0).Value)
+            Else
+                Return
             End If
 
             Dim gain As Single
@@ -435,6 +438,7 @@ Partial Public Class frmAutoplusDJ
             command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320254820), DeviceComboBox.Text))
             command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320262798), _currentPlaylistId))
             command.ExecuteNonQuery()
+            command.Dispose()
         End If
     End Sub
 

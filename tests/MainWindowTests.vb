@@ -142,8 +142,58 @@ Public Class MainWindowTests
             Assert.Equal(Color.SandyBrown.ToArgb(), Snapshot(queue).GetPixel(20, cells.Y).ToArgb())
             Raise(queue, "OnDragLeave", EventArgs.Empty)
             Assert.NotEqual(Color.SandyBrown.ToArgb(), Snapshot(queue).GetPixel(20, cells.Y).ToArgb())
+            ' Over the header there is no insert position, so no drop is offered.
+            screen = queue.PointToScreen(New Point(cells.X + 10, cells.Y \ 2))
+            Dim overHeader As New DragEventArgs(New DataObject(GetType(Integer).FullName, 5), 0, screen.X, screen.Y, DragDropEffects.Copy, DragDropEffects.None)
+            Raise(queue, "OnDragOver", overHeader)
+            Assert.Equal(DragDropEffects.None, overHeader.Effect)
             window.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub HotkeyIdsRegisteredForTheFirstDeckTurnItsVolumeDownAndUp()
+        Using window As New frmAutoplusDJ()
+            OpenWindow(window)
+            Dim deck As PlayerPanel = window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().First(Function(p) p.GetCueIndex() = 1)
+            Dim before As Integer = deck.VolumeSlider.KnobValue
+            ' Windows posts WM_HOTKEY with the id given to RegisterHotKey: 17 is Alt+B, 21 is Alt+A.
+            Dim wndProc As MethodInfo = GetType(frmAutoplusDJ).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
+            wndProc.Invoke(window, New Object() {Message.Create(window.Handle, frmAutoplusDJ.WM_HOTKEY, New IntPtr(17), IntPtr.Zero)})
+            Assert.Equal(before - 1, deck.VolumeSlider.KnobValue)
+            wndProc.Invoke(window, New Object() {Message.Create(window.Handle, frmAutoplusDJ.WM_HOTKEY, New IntPtr(21), IntPtr.Zero)})
+            Assert.Equal(before, deck.VolumeSlider.KnobValue)
+            window.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoadReportsItsStatusToTheSplashOnTheSplashsOwnThread()
+        Dim splash As SplashScreen = Nothing
+        Dim ready As New Threading.ManualResetEvent(False)
+        Dim splashThread As New Threading.Thread(Sub()
+                                                     splash = New SplashScreen()
+                                                     AddHandler splash.Shown, Sub() ready.Set()
+                                                     Application.Run(splash)
+                                                 End Sub)
+        splashThread.SetApartmentState(Threading.ApartmentState.STA)
+        splashThread.Start()
+        Assert.True(ready.WaitOne(10000))
+        Dim updatedOn As New List(Of Integer)
+        AddHandler splash.VersionLabel.TextChanged, Sub() updatedOn.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+        MyServiceLocator.GetApplication().SplashScreen = splash
+        Try
+            Using window As New frmAutoplusDJ()
+                OpenWindow(window)
+                window.Close()
+            End Using
+        Finally
+            MyServiceLocator.GetApplication().SplashScreen = Nothing
+            splash.Invoke(New MethodInvoker(AddressOf splash.Close))
+            splashThread.Join(10000)
+        End Try
+        Assert.NotEmpty(updatedOn)
+        Assert.All(updatedOn, Sub(id) Assert.Equal(splashThread.ManagedThreadId, id))
     End Sub
 
     Private Shared Function Snapshot(ByVal target As Control) As Bitmap

@@ -41,7 +41,8 @@ Namespace My
                     My.Settings.Upgrade()
                     My.Settings.ApplicationVersion = svinfo
                 End If
-            Catch
+            Catch ex As Exception
+                logger.ErrorException(ex.Message, ex)
             End Try
             logger.Debug("Initialization completed")
 
