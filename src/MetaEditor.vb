@@ -100,7 +100,11 @@ Public Class MetaEditor
                 ' is shown.
                 If pic.Type = TagLib.PictureType.FrontCover Then
                     Dim memoryStream As New MemoryStream(pic.Data.Data)
-                    Dim bmp As New Bitmap(memoryStream)
+                    ' A copy is shown, since a bitmap read from a stream needs that stream open.
+                    Dim bmp As Bitmap
+                    Using streamBitmap As New Bitmap(memoryStream)
+                        bmp = New Bitmap(streamBitmap)
+                    End Using
                     CoverPictureBox.Image = bmp
                     CoverPictureBox.SizeMode = PictureBoxSizeMode.StretchImage
                     memoryStream.Close()
@@ -208,11 +212,11 @@ Public Class MetaEditor
     End Sub
 
     ''' <summary>
-    ''' BASS calls this on its own thread at the end of the stream. This is why StopPlayback sets
-    ''' the picture boxes through SetControlPropertyThreadSafe.
+    ''' BASS calls this on its own thread at the end of the stream, so StopPlayback is posted to
+    ''' the form's thread.
     ''' </summary>
     Public Sub EndSyncProc(handle As Integer, channel As Integer, data As Integer, user As Integer)
-        StopPlayback()
+        BeginInvoke(New MethodInvoker(AddressOf StopPlayback))
     End Sub
 
     Private Sub SaveButton_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
@@ -270,6 +274,9 @@ Public Class MetaEditor
             Dim markerRegion As New Region(trianglePath)
             Dim fillBrush As New SolidBrush(Color.Yellow)
             bGraphics.FillRegion(fillBrush, markerRegion)
+            markerRegion.Dispose()
+            fillBrush.Dispose()
+            trianglePath.Dispose()
 
             'Triangle top
             t1 = New Point(markerX - 5, 0)
@@ -307,7 +314,9 @@ Public Class MetaEditor
             End If
         End Try
 
+        Dim oldImage As Image = WaveformPictureBox.Image
         WaveformPictureBox.Image = bImage
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         WaveformPictureBox.ResumeLayout()
     End Sub
 
@@ -482,8 +491,7 @@ Public Class MetaEditor
         If BassMix.BASS_Mixer_ChannelIsActive(m_decoderHandle) = BASSActive.BASS_ACTIVE_PLAYING Then
             MsgBox(ResourceStrings.GetString(320246599), MsgBoxStyle.Information, ResourceStrings.GetString(320246578))
             e.Cancel = True
-        End If
-        If m_decoderHandle <> 0 Then
+        ElseIf m_decoderHandle <> 0 Then
             Bass.BASS_StreamFree(m_decoderHandle)
             m_decoderHandle = 0
         End If
@@ -496,6 +504,7 @@ Public Class MetaEditor
     Private Sub MetaEditor_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If m_Song.EncryptedAudio Then
             Close()
+            Exit Sub
         End If
         If AppSettings.Current.Output_Type = 0 Then
             WasapiDevices.StartDevice(AppSettings.Current.PlayerPreviewDevice)
@@ -532,12 +541,12 @@ Public Class MetaEditor
         Dim sec As Double = 0.0
         seconds = 0.0
 
-        min = Convert.ToDouble(maskedText.Substring(0, 2))
-        sec = Convert.ToDouble(maskedText.Substring(3, 2))
-        seconds = Convert.ToDouble(maskedText.Substring(6, 2))
-
         Dim result As Double
         Try
+            min = Convert.ToDouble(maskedText.Substring(0, 2))
+            sec = Convert.ToDouble(maskedText.Substring(3, 2))
+            seconds = Convert.ToDouble(maskedText.Substring(6, 2))
+
             ' The hundredths are multiplied by 10 to give milliseconds. TimeSpan carries overflow,
             ' so "00:75.00" gives 75 s.
             Dim ts As New TimeSpan(0, 0, CInt(min), CInt(sec), CInt(seconds * 10))

@@ -74,7 +74,7 @@ Public NotInheritable Class PlaylistEncoder
             fxHandle = Bass.BASS_ChannelSetFX(stream, BASSFXType.BASS_FX_BFX_VOLUME_ENV, 100)
             Bass.BASS_FXSetParameters(fxHandle, envelope)
             ApplyVolume(stream, song.LevelReference, 10)
-            BassMix.BASS_Mixer_ChannelSetPosition(stream, Bass.BASS_ChannelSeconds2Bytes(stream, song.Start))
+            Bass.BASS_ChannelSetPosition(stream, Bass.BASS_ChannelSeconds2Bytes(stream, song.Start))
             ' Each track is placed at mixPosition seconds on the mixer timeline. AUTOFREE releases
             ' the source when it ends.
             BassMix.BASS_Mixer_StreamAddChannelEx(mixer, stream, BASSFlag.BASS_STREAM_AUTOFREE, Bass.BASS_ChannelSeconds2Bytes(mixer, mixPosition), -1L)
@@ -129,6 +129,8 @@ Public NotInheritable Class PlaylistEncoder
                 ogg.Start(Nothing, IntPtr.Zero, False)
                 Utils.DecodeAllData(mixer, True)
                 ogg.Stop()
+            Case Else
+                Bass.BASS_StreamFree(mixer)
         End Select
 
         broadcaster.SendToChannel(ResourceStrings.GetString(320259035), ResourceStrings.GetString(320258170))

@@ -9,13 +9,15 @@ Module PlaylistExporter
         End If
         Dim swStream As StreamWriter
         swStream = File.AppendText(psFile)
-        swStream.WriteLine("FORMAT:[M3U]")
-        For Each loSong As String In Songs
-            swStream.WriteLine("#EXTINF:" & System.IO.Path.GetFileNameWithoutExtension(loSong))
-            swStream.WriteLine(loSong)
-        Next
-
-        swStream.Close()
+        Try
+            swStream.WriteLine("#EXTM3U")
+            For Each loSong As String In Songs
+                swStream.WriteLine("#EXTINF:" & System.IO.Path.GetFileNameWithoutExtension(loSong))
+                swStream.WriteLine(loSong)
+            Next
+        Finally
+            swStream.Close()
+        End Try
 
         Return True
     End Function

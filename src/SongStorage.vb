@@ -8,20 +8,21 @@ Module SongStorage
         Dim lfs As System.IO.FileStream
         If IO.File.Exists(pslabel) = True Then
             lfs = New System.IO.FileStream(pslabel, IO.FileMode.Open)
+            Try
+                Dim lo As Object
 
-            Dim lo As Object
+                Do
+                    Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                    bf.Binder = New SongBinder()
+                    lo = bf.Deserialize(lfs)
 
-            Do
-                Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                bf.Binder = New SongBinder()
-                lo = bf.Deserialize(lfs)
-
-                If lo.GetType() Is GetType(Song) Then
-                    Return CType(lo, Song)
-                End If
-            Loop While (lfs.Position < lfs.Length - 1)
-
-            lfs.Close()
+                    If lo.GetType() Is GetType(Song) Then
+                        Return CType(lo, Song)
+                    End If
+                Loop While (lfs.Position < lfs.Length - 1)
+            Finally
+                lfs.Close()
+            End Try
         End If
 
         Return Nothing
@@ -36,8 +37,11 @@ Module SongStorage
         Dim solFilename As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(poSong.Filename), System.IO.Path.GetFileNameWithoutExtension(poSong.Filename) & ".json")
 
         Dim sw As New IO.StreamWriter(solFilename)
-        sw.Write(Newtonsoft.Json.JsonConvert.SerializeObject(poSong))
-        sw.Close()
+        Try
+            sw.Write(Newtonsoft.Json.JsonConvert.SerializeObject(poSong))
+        Finally
+            sw.Close()
+        End Try
     End Sub
 
     Private NotInheritable Class SongBinder

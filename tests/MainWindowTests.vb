@@ -126,7 +126,34 @@ Public Class MainWindowTests
         Dim written As String() = IO.File.ReadAllLines(file)
         IO.File.Delete(file)
         If made Then Directory.Delete(music)
-        Assert.Equal({"FORMAT:[M3U]"}, written)
+        Assert.Equal({"#EXTM3U"}, written)
+    End Sub
+
+    <Fact>
+    Public Sub PlaylistEncoderStartsEachSongAtItsStartMarker()
+        ' A double-click on the queue header renders the queue through this encoder.
+        ' 20 s of 8 kHz 8-bit mono silence whose start marker is at 5 s.
+        Dim song As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".wav")
+        Using w As New BinaryWriter(IO.File.Create(song))
+            w.Write("RIFF".ToCharArray()) : w.Write(36 + 160000) : w.Write("WAVEfmt ".ToCharArray())
+            w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(1)) : w.Write(8000) : w.Write(8000) : w.Write(CShort(1)) : w.Write(CShort(8))
+            w.Write("data".ToCharArray()) : w.Write(160000) : w.Write(New Byte(159999) {})
+        End Using
+        DataRoutinesTests.OpenEmptyLibrary()
+        DataRoutines.ExecuteSql("INSERT INTO song (songID, filename, start, mix, referencelevel, encrypted, peakscanned, levelscanned) VALUES (1, '" & song & "', 5, 15, 1, 0, 0, 0)")
+        Dim before As Integer = Un4seen.Bass.Bass.BASS_StreamCreateFile(song, 0L, 0L, Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE)
+        Dim encoder As New PlaylistEncoder()
+        encoder.SetPlaylist(New List(Of String) From {song})
+        encoder.SetOutputFile(Path.ChangeExtension(song, ".mp3"))
+        encoder.Start()
+        CType(GetType(PlaylistEncoder).GetField("_encoderThread", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(encoder), Threading.Thread).Join()
+        ' The output types' names are hidden texts that match no extension here, so nothing is
+        ' encoded: the song's source is the mixer source among the handles made meanwhile.
+        Dim after As Integer = Un4seen.Bass.Bass.BASS_StreamCreateFile(song, 0L, 0L, Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE)
+        Dim source As Integer = Enumerable.Range(before + 1, after - before - 1).First(Function(h) Un4seen.Bass.Bass.BASS_ChannelGetLength(h) = 160000 AndAlso Un4seen.Bass.AddOn.Mix.BassMix.BASS_Mixer_ChannelIsActive(h) <> Un4seen.Bass.BASSActive.BASS_ACTIVE_STOPPED)
+        Assert.InRange(Un4seen.Bass.Bass.BASS_ChannelBytes2Seconds(source, Un4seen.Bass.Bass.BASS_ChannelGetPosition(source)), 5.0, 20.0)
+        Un4seen.Bass.Bass.BASS_StreamFree(before)
+        Un4seen.Bass.Bass.BASS_StreamFree(after)
     End Sub
 
     <Fact>

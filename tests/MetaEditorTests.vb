@@ -35,4 +35,60 @@ Public Class MetaEditorTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClosingIsRefusedWhileThePreviewPlaysAndTheSongsEndStopsThePreviewOnTheFormsThread()
+        Dim file As String = MakeSong()
+        WasapiDevices.StartDevice(AppSettings.Current.PlayerPreviewDevice)
+        Dim decoder As Reflection.FieldInfo = GetType(MetaEditor).GetField("m_decoderHandle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim checks As Boolean = Control.CheckForIllegalCrossThreadCalls
+        Using editor As New MetaEditor()
+            editor.Filename = file
+            editor.Show()
+            Control.CheckForIllegalCrossThreadCalls = True
+            Try
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.PlayPictureBox, {EventArgs.Empty})
+                ' Closing while it plays shows a notice (closed here) and is refused; the preview keeps its decoder.
+                Dim closer As New Timer With {.Interval = 50}
+                AddHandler closer.Tick, Sub()
+                                            Dim notice As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f IsNot editor)
+                                            If notice Is Nothing Then Return
+                                            closer.Stop()
+                                            notice.Close()
+                                        End Sub
+                closer.Start()
+                editor.Close()
+                closer.Dispose()
+                Assert.False(editor.IsDisposed)
+                Assert.Equal(176400L, Un4seen.Bass.Bass.BASS_ChannelGetLength(CInt(decoder.GetValue(editor))))
+                ' The song's end, reported on the audio engine's thread, stops the preview's timer.
+                Dim deadline As Date = Date.Now.AddSeconds(5)
+                While editor.PlaybackTimer.Enabled AndAlso Date.Now < deadline
+                    Application.DoEvents()
+                End While
+                Assert.False(editor.PlaybackTimer.Enabled)
+            Finally
+                Control.CheckForIllegalCrossThreadCalls = checks
+            End Try
+            editor.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyOrPartMarkerBoxLeftSetsItsMarkerToZero()
+        Dim file As String = MakeSong()
+        WasapiDevices.StartDevice(AppSettings.Current.PlayerPreviewDevice)
+        Using editor As New MetaEditor()
+            editor.Filename = file
+            editor.Show()
+            ' The boxes' mask is a hidden text; the parser reads minutes, seconds and hundredths as mm:ss.hh.
+            For Each text As String In {"", "02:3"}
+                editor.StartMarkerTextBox.Mask = "00:00.00"
+                editor.StartMarkerTextBox.Text = text
+                GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.StartMarkerTextBox, {EventArgs.Empty})
+                Assert.Equal(0.0, CDbl(GetType(MetaEditor).GetField("m_RefPosStart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(editor)))
+            Next
+            editor.Close()
+        End Using
+    End Sub
+
 End Class

@@ -59,7 +59,10 @@ Namespace Un4seen.Bass.AddOn.Mix
             Return True
         End Function
 
+        ''' <summary>Only a channel plugged into a mixer can be set through it.</summary>
         Public Shared Function BASS_Mixer_ChannelSetPosition(ByVal handle As Integer, ByVal pos As Long) As Boolean
+            Dim ch = Engine.Find(handle)
+            If ch Is Nothing OrElse ch.Mixer Is Nothing Then Return False
             Return Bass.BASS_ChannelSetPosition(handle, pos, BASSMode.BASS_POS_BYTES)
         End Function
 
