@@ -630,6 +630,9 @@ Public NotInheritable Class PlayerPanel
 
             ' Filled a arrow of bottom position.
             tempGRAPH.FillRegion(arrowBrush, region1)
+            region1.Dispose()
+            arrowBrush.Dispose()
+            graphPath.Dispose()
 
             point1 = New Point((offset - 5), 0)
             point2 = New Point(offset, 5)
@@ -672,7 +675,9 @@ Public NotInheritable Class PlayerPanel
             End If
         End Try
 
+        Dim oldImage As Image = WaveformBox.Image
         WaveformBox.Image = bmpWave
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         WaveformBox.ResumeLayout()
     End Sub
 
@@ -957,7 +962,7 @@ Public NotInheritable Class PlayerPanel
         If Not _isCueView Then
             PelsaNix.DataRoutines.RecordPlayed(_songId)
         End If
-        UnloadTrack()
+        Me.Invoke(New ActionHandler(AddressOf UnloadTrack))
     End Sub
 
     ''' <summary>
@@ -974,7 +979,7 @@ Public NotInheritable Class PlayerPanel
 
     Private Sub StopStream()
         Bass.BASS_ChannelStop(_tempoStream)
-        UnloadTrack()
+        Me.Invoke(New ActionHandler(AddressOf UnloadTrack))
     End Sub
 
     ''' <summary>
@@ -1505,6 +1510,7 @@ Public NotInheritable Class PlayerPanel
             Bass.BASS_StreamFree(_decodeStream)
             Bass.BASS_StreamFree(_bpmStream)
             Bass.BASS_StreamFree(_tempoStream)
+            Bass.BASS_StreamFree(_waveStream)
         End If
 
         _song = PelsaNix.DataRoutines.LoadSongById(_songId)
@@ -1608,7 +1614,7 @@ Public NotInheritable Class PlayerPanel
             ' A play request that came in while _isLoading was set (TogglePlayPause, PlayFromCue)
             ' is honoured here.
             If _playWhenLoaded Then
-
+                _playWhenLoaded = False
                 BassMix.BASS_Mixer_ChannelPlay(_tempoStream)
                 ShowPlaying()
             End If
@@ -2085,10 +2091,9 @@ Public NotInheritable Class PlayerPanel
             If BassMix.BASS_Mixer_ChannelIsActive(_tempoStream) = BASSActive.BASS_ACTIVE_PAUSED Then
 
                 BassMix.BASS_Mixer_ChannelRemove(_tempoStream)
-                ShowStopped()
+                If Not _isStopped Then ShowStopped()
 
-            End If
-            If Not _isCueView Then
+            ElseIf Not _isCueView Then
                 PelsaNix.DataRoutines.RecordPlayed(_songId)
             End If
             RaiseCommandSafe(ResourceStrings.GetString(320273022))
@@ -2175,7 +2180,9 @@ Public NotInheritable Class PlayerPanel
         If _renderProgress > 0 Then
 
             Dim progressrect As New Rectangle(0, WaveformBox.Height - 4, _renderProgress, 2)
-            canvas.FillRectangle(New SolidBrush(Color.LimeGreen), progressrect)
+            Dim barBrush As New SolidBrush(Color.LimeGreen)
+            canvas.FillRectangle(barBrush, progressrect)
+            barBrush.Dispose()
             progressrect = Nothing
 
         End If
@@ -2183,7 +2190,9 @@ Public NotInheritable Class PlayerPanel
         If _bpmProgress > 0.0 Then
 
             Dim bpmrect As New Rectangle(0, WaveformBox.Height - 6, WaveformBox.Width / 100 * _bpmProgress, 2)
-            canvas.FillRectangle(New SolidBrush(Color.LimeGreen), bpmrect)
+            Dim barBrush As New SolidBrush(Color.LimeGreen)
+            canvas.FillRectangle(barBrush, bpmrect)
+            barBrush.Dispose()
             bpmrect = Nothing
 
         End If
@@ -2313,12 +2322,15 @@ Public NotInheritable Class PlayerPanel
 
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
         canvas.FillRectangle(bkcolor, songTextrect)
+        bkcolor.Dispose()
 
         Dim drawingcolor As Color = ColorUtil.GetContrastColor(WaveformBox.BackColor)
 
         songTextrect = New Rectangle(New Point(WaveformBox.Width - songTextSize.Width - 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        canvas.DrawString(_titleText, _labelFont, New SolidBrush(drawingcolor), songTextrect)
+        Dim textBrush As New SolidBrush(drawingcolor)
+        canvas.DrawString(_titleText, _labelFont, textBrush, songTextrect)
+        textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
@@ -2334,12 +2346,15 @@ Public NotInheritable Class PlayerPanel
 
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
         canvas.FillRectangle(bkcolor, songTextrect)
+        bkcolor.Dispose()
 
         Dim drawingcolor As Color = ColorUtil.GetContrastColor(WaveformBox.BackColor)
 
         songTextrect = New Rectangle(New Point(WaveformBox.Width / 2 - songTextSize.Width / 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        canvas.DrawString(artistVolume, _labelFont, New SolidBrush(drawingcolor), songTextrect)
+        Dim textBrush As New SolidBrush(drawingcolor)
+        canvas.DrawString(artistVolume, _labelFont, textBrush, songTextrect)
+        textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
@@ -2351,12 +2366,15 @@ Public NotInheritable Class PlayerPanel
         Dim songTextrect As New Rectangle(New Point(1, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
         canvas.FillRectangle(bkcolor, songTextrect)
+        bkcolor.Dispose()
 
         Dim drawingcolor As Color = ColorUtil.GetContrastColor(WaveformBox.BackColor)
 
         songTextrect = New Rectangle(New Point(2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        canvas.DrawString(_artistText, _labelFont, New SolidBrush(drawingcolor), songTextrect)
+        Dim textBrush As New SolidBrush(drawingcolor)
+        canvas.DrawString(_artistText, _labelFont, textBrush, songTextrect)
+        textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
@@ -2375,12 +2393,15 @@ Public NotInheritable Class PlayerPanel
 
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, System.Drawing.Color.Black))
         canvas.FillRectangle(bkcolor, songTextrect)
+        bkcolor.Dispose()
 
         Dim drawingcolor As Color = ColorUtil.GetContrastColor(Me.WaveformBox.BackColor)
 
         songTextrect = New Rectangle(New Point(2, 2), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        canvas.DrawString(songName, _labelFont, New SolidBrush(drawingcolor), songTextrect)
+        Dim textBrush As New SolidBrush(drawingcolor)
+        canvas.DrawString(songName, _labelFont, textBrush, songTextrect)
+        textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
@@ -2398,12 +2419,15 @@ Public NotInheritable Class PlayerPanel
         Dim songTextrect As New Rectangle(1, songTextSize.Height + 2, songTextSize.Width + 2, songTextSize.Height + 2)
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
         canvas.FillRectangle(bkcolor, songTextrect)
+        bkcolor.Dispose()
 
         Dim drawingcolor As Color = ColorUtil.GetContrastColor(Me.WaveformBox.BackColor)
 
         songTextrect = New Rectangle(New Point(2, songTextSize.Height + 2), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
-        canvas.DrawString(artist, _labelFont, New SolidBrush(drawingcolor), songTextrect)
+        Dim textBrush As New SolidBrush(drawingcolor)
+        canvas.DrawString(artist, _labelFont, textBrush, songTextrect)
+        textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
@@ -2440,7 +2464,7 @@ Public NotInheritable Class PlayerPanel
                         If Not Bass.BASS_ChannelIsActive(_tempoStream) = BASSActive.BASS_ACTIVE_PLAYING Then
                             Dim streamratio = BassFx.BASS_FX_TempoGetRateRatio(_tempoStream)
                             If streamratio = 0 Then streamratio = 1
-                            Dim position = Bass.BASS_ChannelBytes2Seconds(_tempoStream, Bass.BASS_ChannelGetLength(_tempoStream))
+                            Dim position = _mixPosition
 
                             Me.SetArtistSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
                             Me.SetTitleSafe(Utils.FixTimespan(position / streamratio, "ms"))

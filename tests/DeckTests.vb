@@ -81,6 +81,89 @@ Public Class DeckTests
         End Try
     End Sub
 
+    ''' <summary>A scanned library song with a BPM for each file, so that loading a deck stores nothing.</summary>
+    Private Shared Sub OpenLibraryOf(ByVal ParamArray files As String())
+        DataRoutinesTests.OpenEmptyLibrary()
+        For i As Integer = 0 To files.Length - 1
+            DataRoutines.ExecuteSql(String.Format("INSERT INTO song (songID, title, artist, start, mix, bpm, encrypted, peakscanned, levelscanned) VALUES ({0}, 'Tone', 'Test Band', 0, 0.5, 120, 0, 1, 1)", i + 4))
+            DataRoutines.ExecuteSql(String.Format("INSERT INTO [grouping] (groupingID, groupingname) VALUES ({0}, '{1}')", i + 4, files(i)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TrackLoadedOverAnotherDrawsItsOwnWaveformAndPlaysOnlyWhenAsked()
+        Dim first As String = MakeWav(3.0)
+        Dim second As String = MakeWav(1.0)
+        OpenLibraryOf(first, second)
+        Using form As New Form()
+            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+            form.Controls.Add(deck)
+            form.Show()
+            Application.DoEvents()
+            ' Loading by song id stops at its hidden SQL with the deck still loading, so a play request waits for the next load.
+            Assert.ThrowsAny(Of SQLiteException)(Sub() deck.LoadSlot(4))
+            deck.TogglePlayPause()
+            deck.SetFilePath(first)
+            Assert.True(deck.IsPlaying())
+            deck.TogglePlayPause()
+            PumpUntil(Function() File.Exists(Path.ChangeExtension(first, ".wf")), 5)
+            deck.SetFilePath(second)
+            Assert.False(deck.IsPlaying())
+            PumpUntil(Function() File.Exists(Path.ChangeExtension(second, ".wf")), 5)
+            ' The cached waveform holds one peak per 10 ms of its own file: a third of the first's.
+            Assert.True(New FileInfo(Path.ChangeExtension(second, ".wf")).Length < New FileInfo(Path.ChangeExtension(first, ".wf")).Length / 2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlayingDeckDisposesThePositionMarkerItReplaces()
+        Dim wav As String = MakeWav(2.0)
+        OpenLibraryOf(wav)
+        Using form As New Form()
+            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+            form.Controls.Add(deck)
+            form.Show()
+            Application.DoEvents()
+            deck.SetFilePath(wav)
+            deck.TogglePlayPause()
+            PumpUntil(Function() deck.WaveformBox.Image IsNot Nothing, 5)
+            Dim marker As Image = deck.WaveformBox.Image
+            PumpUntil(Function() deck.WaveformBox.Image IsNot marker, 5)
+            Assert.NotNull(marker)
+            Assert.Throws(Of ArgumentException)(Function() marker.Width)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeckUnloadsOnItsWindowThreadWhenAFadeOrTheTrackEnds()
+        Dim longer As String = MakeWav(5.0)
+        Dim shorter As String = MakeWav(0.5)
+        OpenLibraryOf(longer, shorter)
+        Using form As New Form()
+            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+            form.Controls.Add(deck)
+            form.Show()
+            Application.DoEvents()
+            Dim windowThread As Integer = Threading.Thread.CurrentThread.ManagedThreadId
+            Dim otherThread As Boolean
+            AddHandler deck.WaveformBox.Invalidated, Sub() otherThread = otherThread OrElse Threading.Thread.CurrentThread.ManagedThreadId <> windowThread
+            ' The fade (2 s by default) ends before the track does.
+            deck.SetFilePath(longer)
+            deck.TogglePlayPause()
+            deck.FadeOut()
+            PumpUntil(Function() Not deck.IsLoaded, 5)
+            Assert.False(deck.IsLoaded)
+            Assert.False(otherThread)
+            ' In cue view the track's end records no play.
+            deck.SetFilePath(shorter)
+            deck.ToggleWaveformView()
+            deck.TogglePlayPause()
+            PumpUntil(Function() Not deck.IsLoaded, 5)
+            Assert.False(deck.IsLoaded)
+            Assert.False(otherThread)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TilePlaysItsFileThroughTheDeviceMixerAndStopsAtTheEnd()
         Dim wav As String = MakeWav(0.3)
