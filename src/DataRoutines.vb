@@ -79,7 +79,7 @@ Module DataRoutines
     Private Function DBCacheExists() As Boolean
         Dim strAppData = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), ResourceStrings.GetString(320267214))
         Dim strDbCacheFolder As String = strAppData & "\DBs"
-        Dim strDbCacheFilename As String = strDbCacheFolder & ResourceStrings.GetString(320267162)
+        Dim strDbCacheFilename As String = strAppData & "\djDB.sqllite"
 
         ' Checking also creates the cache folder when it is missing.
         If Not System.IO.Directory.Exists(strDbCacheFolder) Then
@@ -306,10 +306,11 @@ Module DataRoutines
                 Try
                     cmdUpgrade.ExecuteNonQuery()
                 Catch ex As Exception
+                    Return
                 End Try
 
-                ' Reads the version again. Only a version the 3 step has moved on reaches a later
-                ' case.
+                ' Reads the version again. A failed version bump has returned above, so the version
+                ' stays 3 and the next start runs this step again.
                 UpgradeSchema()
             Case 4
                 CreateColumn(ResourceStrings.GetString(320268526), ResourceStrings.GetString(320263405))
@@ -382,7 +383,7 @@ Module DataRoutines
 
         ' File.Copy does not overwrite, and this is reached only after DBCacheExists found no file
         ' at this target.
-        System.IO.File.Copy(strTemplateFilename, strDbCacheFolder & ResourceStrings.GetString(320267162))
+        System.IO.File.Copy(strTemplateFilename, strAppData & "\djDB.sqllite")
     End Sub
 
     Public Sub OpenDatabase()
@@ -407,7 +408,7 @@ Module DataRoutines
 
         ' Reached for an existing file and after a template copy. A freshly created file is
         ' already open here, so it skips UpgradeSchema. A failed open is only logged, and
-        ' UpgradeSchema still runs afterwards.
+        ' UpgradeSchema is then skipped.
         If Connection.State <> ConnectionState.Open Then
             Connection.ConnectionString = strConnection
             Try
@@ -417,7 +418,7 @@ Module DataRoutines
             Catch ex As Exception
                 log.ErrorException(String.Format(ResourceStrings.GetString(320263454), ex.Message), ex)
             End Try
-            UpgradeSchema()
+            If Connection.State = ConnectionState.Open Then UpgradeSchema()
         End If
     End Sub
 
@@ -465,6 +466,7 @@ Module DataRoutines
         If Connection.State = ConnectionState.Open Then
             Dim sqlCom As New SQLite.SQLiteCommand(strSQLStatement, Connection)
             sqlCom.ExecuteNonQuery()
+            sqlCom.Dispose()
         End If
         Return 0
     End Function
@@ -484,7 +486,7 @@ Module DataRoutines
         existsCmd.Parameters.AddWithValue("@groupingname", name)
         Dim test As Object = existsCmd.ExecuteScalar
         existsCmd.Dispose()
-        If Not IsDBNull(test) Then
+        If test IsNot Nothing AndAlso Not IsDBNull(test) Then
             Return Convert.ToInt32(test)
         End If
 

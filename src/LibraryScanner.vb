@@ -75,9 +75,12 @@ Friend Module LibraryScanner
 		' together at the end.
 		trans = PelsaNix.DataRoutines.Connection.BeginTransaction
 		' NewFiles is evaluated here. Except also drops duplicate paths, so a file reached through
-		' two sync folders is imported once.
+		' two sync folders is imported once. The shared connection is not thread-safe, so each
+		' file's database work here and below takes its turn under a lock on the transaction.
 		Parallel.ForEach(NewFiles, Sub(filename)
-									   LibraryImporter.ImportTrack(filename, trans)
+									   SyncLock trans
+										   LibraryImporter.ImportTrack(filename, trans)
+									   End SyncLock
 								   End Sub)
 
 		log.Debug("Checking for old music files to Delete from the SDL")
@@ -92,7 +95,9 @@ Friend Module LibraryScanner
 										   If Directory.Exists(FileRoot) AndAlso File.Exists(filename) = False Then
 											   'We remove this file from the musicid table.
 											   'We do not remove the actual file, as presumably this file has already been deleted by the user
-											   LibraryImporter.RemoveTrack(filename, trans)
+											   SyncLock trans
+												   LibraryImporter.RemoveTrack(filename, trans)
+											   End SyncLock
 										   End If
 									   End Sub)
 
@@ -107,7 +112,9 @@ Friend Module LibraryScanner
 		Parallel.ForEach(MissingFiles, Sub(filename)
 										   Dim FileRoot As String = Path.GetPathRoot(filename)
 										   If Directory.Exists(FileRoot) Then
-											   LibraryImporter.RemoveTrack(filename, trans)
+											   SyncLock trans
+												   LibraryImporter.RemoveTrack(filename, trans)
+											   End SyncLock
 										   End If
 									   End Sub)
 		log.Debug("Removing missing files from the library.")
@@ -144,12 +151,15 @@ Friend Module LibraryScanner
 		Dim trans As SQLiteTransaction
 		trans = PelsaNix.DataRoutines.Connection.BeginTransaction
 
-		'Add files which are not yet in the library
+		'Add files which are not yet in the library. The shared connection is not thread-safe, so
+		'each import takes its turn under a lock on the transaction.
 		Parallel.ForEach(FilelList, Sub(filename)
 										' This pass only adds tracks. Files deleted from this
 										' folder stay in the library until a full scan runs.
 										If Not DatabaseList.Contains(filename) Then
-											LibraryImporter.ImportTrack(filename, trans)
+											SyncLock trans
+												LibraryImporter.ImportTrack(filename, trans)
+											End SyncLock
 										End If
 									End Sub)
 

@@ -172,7 +172,7 @@ Public NotInheritable Class QueryBuilder
 		If IsConvertible(value) = True Then
 			Dim text As String
 			text = CType(value, String)
-			If VarType(text) = VariantType.String And escapeStrings Then
+			If VarType(value) = VariantType.String And escapeStrings Then
 				text = QuoteString(text)
 			End If
 			values.Add(text)
@@ -369,7 +369,7 @@ Public NotInheritable Class QueryBuilder
 		Dim trimmed As String
 		trimmed = Trim(clause)
 		If Left(clause, 4) = ResourceStrings.GetString(320267574) Then
-			parts = Split(trimmed, ResourceStrings.GetString(320267574), , CompareMethod.Text)
+			parts = Split(trimmed, ResourceStrings.GetString(320267574), 2, CompareMethod.Text)
 			fromClause = Trim(parts(1))
 		Else
 			fromClause = trimmed
@@ -581,7 +581,7 @@ Public NotInheritable Class QueryBuilder
 					statement = statement & ResourceStrings.GetString(320266804)
 				End If
 			Case StatementType.TYPE_UPDATE
-				If columns.Count > 0 And values.Count > 0 And tables(0) <> String.Empty Then
+				If columns.Count > 0 And values.Count > 0 AndAlso tables.Count > 0 AndAlso tables(0) <> String.Empty Then
 					Dim pairCount As Long
 					pairCount = IIf(columns.Count > values.Count, values.Count, columns.Count)
 					statement = ResourceStrings.GetString(320266780) & tables(0) & ResourceStrings.GetString(320266990)

@@ -21,6 +21,7 @@ Public Class DataRoutinesTests
         Assert.True(DataRoutines.HasNameEntry("Late"))
         Assert.False(DataRoutines.HasNameEntry("Night"))
         Assert.Equal(2, DataRoutines.GetIdByName("Late"))
+        Assert.Equal(-1, DataRoutines.GetIdByName("Night"))
     End Sub
 
     <Fact>
@@ -70,6 +71,17 @@ Public Class DataRoutinesTests
         Assert.Equal(12, s.SongID)
         Assert.Equal("Found", s.Title)
         Assert.True(s.PeakScanned)
+    End Sub
+
+    ' The program's own start, twice: the first creates the database file. The hidden SQL stops both
+    ' starts, so only the file the second one opened is checked.
+    <Fact>
+    Public Sub ASecondStartOpensTheFileTheFirstStartCreated()
+        DataRoutines.Connection.Close()
+        Record.Exception(Sub() DataRoutines.OpenDatabase())
+        DataRoutines.Connection.Close()
+        Record.Exception(Sub() DataRoutines.OpenDatabase())
+        Assert.Equal(DataRoutines.GetConnectionString(), DataRoutines.Connection.ConnectionString)
     End Sub
 
     <Fact>

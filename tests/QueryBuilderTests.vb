@@ -52,6 +52,12 @@ Public Class QueryBuilderTests
         q.AddCondition("never used", QueryBuilder.ConnectorType.LOGIC_AND)
         Assert.Equal(K(320266832) & "song" & K(320266815) & "title" & K(320267760) & "bpm" & K(320266804) &
                      K(320266764) & Quote("Tune") & K(320267760) & "120" & K(320266804), q.BuildSql())
+        Dim one As New QueryBuilder
+        one.SetStatementType(QueryBuilder.StatementType.TYPE_INSERT)
+        one.AddTable("song")
+        one.AddValue("Tune")
+        one.AddValue(120)
+        Assert.Equal(K(320266832) & "song" & K(320266764) & Quote("Tune") & K(320267760) & "120" & K(320266804), one.BuildSql())
     End Sub
 
     <Fact>
