@@ -363,7 +363,7 @@ Module DataRoutines
         End Try
 
         If Not IsDBNull(result) Then
-            Return Convert.ToSingle(result)
+            Return Convert.ToSingle(result, Globalization.CultureInfo.InvariantCulture)
         End If
         Return -1
     End Function
