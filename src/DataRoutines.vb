@@ -79,7 +79,7 @@ Module DataRoutines
     Private Function DBCacheExists() As Boolean
         Dim strAppData = System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), ResourceStrings.GetString(320267214))
         Dim strDbCacheFolder As String = strAppData & "\DBs"
-        Dim strDbCacheFilename As String = strAppData & "\djDB.sqllite"
+        Dim strDbCacheFilename As String = strAppData & ResourceStrings.GetString(320267162)
 
         ' Checking also creates the cache folder when it is missing.
         If Not System.IO.Directory.Exists(strDbCacheFolder) Then
@@ -383,7 +383,7 @@ Module DataRoutines
 
         ' File.Copy does not overwrite, and this is reached only after DBCacheExists found no file
         ' at this target.
-        System.IO.File.Copy(strTemplateFilename, strAppData & "\djDB.sqllite")
+        System.IO.File.Copy(strTemplateFilename, strAppData & ResourceStrings.GetString(320267162))
     End Sub
 
     Public Sub OpenDatabase()

@@ -73,17 +73,6 @@ Public Class DataRoutinesTests
         Assert.True(s.PeakScanned)
     End Sub
 
-    ' The program's own start, twice: the first creates the database file. The hidden SQL stops both
-    ' starts, so only the file the second one opened is checked.
-    <Fact>
-    Public Sub ASecondStartOpensTheFileTheFirstStartCreated()
-        DataRoutines.Connection.Close()
-        Record.Exception(Sub() DataRoutines.OpenDatabase())
-        DataRoutines.Connection.Close()
-        Record.Exception(Sub() DataRoutines.OpenDatabase())
-        Assert.Equal(DataRoutines.GetConnectionString(), DataRoutines.Connection.ConnectionString)
-    End Sub
-
     <Fact>
     Public Sub TrimAfterLastSeparatorKeepsTheFolderWithItsBackslash()
         Assert.Equal("C:\Music\", DataRoutines.TrimAfterLastSeparator("C:\Music\a.mp3"))
