@@ -81,7 +81,8 @@ Public NotInheritable Class BackgroundJob
     End Sub
 
     Protected Sub OnDoWork(ByVal b As DoWorkEventArgs)
-        ' Recorded so that StopAsync can abort this thread.
+        ' Recorded so that StopAsync can abort this thread, and cleared once the handler is done,
+        ' so that no stop reaches the pool thread after this run has left it.
         workerThread = Thread.CurrentThread
         Dim workHandler As DoWorkEventHandler = DirectCast(Events(doWorkKey), DoWorkEventHandler)
         If workHandler IsNot Nothing Then
@@ -94,6 +95,7 @@ Public NotInheritable Class BackgroundJob
                 b.Cancel = True
             End Try
         End If
+        workerThread = Nothing
     End Sub
 
     Protected Sub OnProgressChanged(ByVal b As ProgressChangedEventArgs)

@@ -173,10 +173,10 @@ Partial Public Structure BitFlags
     Public Function ToBinaryString() As String
         Dim returnVal As String = String.Empty
         Try
-            ' Convert.ToString takes a base only for signed types, hence the cast to Long. The
-            ' text has no leading zeros, so 5 gives "101". On failure the empty string is
-            ' returned.
-            returnVal = Convert.ToString(CLng(Me.GetBits()), 2)
+            ' Convert.ToString takes a base only for signed types, hence the same 64 bits read as
+            ' a Long, so the top bit gives 64 digits. The text has no leading zeros, so 5 gives
+            ' "101". On failure the empty string is returned.
+            returnVal = Convert.ToString(BitConverter.ToInt64(BitConverter.GetBytes(Me.GetBits()), 0), 2)
         Catch ex As InvalidCastException
             Console.WriteLine(ResourceStrings.GetString(320274061), ex.ToString())
         Catch ex As OverflowException

@@ -36,8 +36,8 @@ Module ComboBoxAutoComplete
 
                 Else
                     If strSearchValue.Length = 1 Or strSearchValue.Length = 0 Then
-                        ' Needs at least one item in the list.
-                        comboBox1.SelectedIndex = 0
+                        ' An empty list has no first item to select.
+                        If comboBox1.Items.Count > 0 Then comboBox1.SelectedIndex = 0
                         comboBox1.SelectionStart = 0
                         comboBox1.SelectionLength = Len(comboBox1.Text)
                         bSuccess = True

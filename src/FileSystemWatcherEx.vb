@@ -50,7 +50,7 @@ Public NotInheritable Class DirectoryMonitor
 	End Sub
 
 	''' <summary>
-	''' Clears the list and remove all the current watchers
+	''' Clears the list and remove all the current watchers, ending their polling
 	''' </summary>
 	Public Sub DisposeWatchers()
 
@@ -58,6 +58,7 @@ Public NotInheritable Class DirectoryMonitor
 		Dim cnt = _watchers.Count - 1
 
 		For i = 0 To cnt
+			_watchers(i).Stop()
 			_watchers(i).Dispose()
 		Next
 
@@ -397,8 +398,8 @@ Public NotInheritable Class DirectoryMonitor
 	Private Sub OnRefreshed(ByVal sender As Object, ByVal e As DirectoryStateEventArgs)
 
 		' Refreshed is raised before the rebuild. When the directory exists, all pollers are
-		' disposed and recreated from the same settings. The new pollers are not started or
-		' enabled by this method.
+		' stopped, disposed and recreated from the same settings, and the new pollers are started
+		' and enabled, as this is raised only while the monitor runs.
 		RaiseEvent Refreshed(Me, _
 		 New MonitorEventArgs(TryCast(sender, DirectoryPoller), e, WatcherEventKind.Dispose))
 
@@ -409,6 +410,7 @@ Public NotInheritable Class DirectoryMonitor
 
 			' Reinitialize the instance.
 			Initialize()
+			StartWatchers()
 
 		End If
 

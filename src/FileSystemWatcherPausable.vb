@@ -88,7 +88,10 @@ Public NotInheritable Class DirectoryPoller
 
     Public Sub Start()
         proceed = True
-        If thExistsChecker IsNot Nothing Then thExistsChecker.Start()
+        ' A thread starts only once: a running one goes on polling, and one whose loop ended after
+        ' Stop is replaced by a new one.
+        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Stopped) Then Constructor()
+        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Unstarted) Then thExistsChecker.Start()
     End Sub
 
     Public Sub [Stop]()

@@ -19,12 +19,12 @@ Public NotInheritable Class GraphicsObjectCache
     Private PenBrushCache As Dictionary(Of Long, Pen)
     Private SolidBrushCache As Dictionary(Of Long, SolidBrush)
     Private TextureBrushCache As Dictionary(Of Long, TextureBrush)
-    Private FontCache As Dictionary(Of Long, Font)
-    Private LinearGradientCache As Dictionary(Of Long, Drawing2D.LinearGradientBrush)
+    Private FontCache As Dictionary(Of Object, Font)
+    Private LinearGradientCache As Dictionary(Of Object, Drawing2D.LinearGradientBrush)
     Private HatchCache As Dictionary(Of Long, Drawing2D.HatchBrush)
     Private PathGradientCache As Dictionary(Of Long, Drawing2D.PathGradientBrush)
-    Private PathGradientCache1 As Dictionary(Of Long, Drawing2D.PathGradientBrush)
-    Private PathGradientCache2 As Dictionary(Of Long, Drawing2D.PathGradientBrush)
+    Private PathGradientCache1 As Dictionary(Of Object, Drawing2D.PathGradientBrush)
+    Private PathGradientCache2 As Dictionary(Of Object, Drawing2D.PathGradientBrush)
 
 #End Region
 
@@ -43,12 +43,12 @@ Public NotInheritable Class GraphicsObjectCache
         PenBrushCache = New Dictionary(Of Long, Pen)()
         SolidBrushCache = New Dictionary(Of Long, SolidBrush)()
         TextureBrushCache = New Dictionary(Of Long, TextureBrush)()
-        FontCache = New Dictionary(Of Long, Font)()
-        LinearGradientCache = New Dictionary(Of Long, Drawing2D.LinearGradientBrush)()
+        FontCache = New Dictionary(Of Object, Font)()
+        LinearGradientCache = New Dictionary(Of Object, Drawing2D.LinearGradientBrush)()
         HatchCache = New Dictionary(Of Long, Drawing2D.HatchBrush)()
         PathGradientCache = New Dictionary(Of Long, Drawing2D.PathGradientBrush)()
-        PathGradientCache1 = New Dictionary(Of Long, Drawing2D.PathGradientBrush)()
-        PathGradientCache2 = New Dictionary(Of Long, Drawing2D.PathGradientBrush)()
+        PathGradientCache1 = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
+        PathGradientCache2 = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
     End Sub
 
 #End Region
@@ -426,7 +426,8 @@ Public NotInheritable Class GraphicsObjectCache
     End Function
 
     ''' <summary>
-    ''' The key is the prototype's hash shifted three bits and mixed with the new style. This
+    ''' The key holds what the new font takes from the prototype (family, size, unit, character
+    ''' set, vertical flag) and the new style, so only an equal request shares its font. This
     ''' overload shares FontCache with the other GetFont overloads.
     ''' </summary>
     Public Function GetFont(ByVal prototype As Font, ByVal newStyle As FontStyle) As Font
@@ -435,7 +436,7 @@ Public NotInheritable Class GraphicsObjectCache
         End If
 
         '// DO the primes aggregation combination
-        Dim hashKey As Long = CLng(prototype.GetHashCode()) << 3 Xor newStyle.GetHashCode()
+        Dim hashKey As Object = Tuple.Create(prototype.FontFamily.Name, prototype.Size, prototype.Unit, prototype.GdiCharSet, prototype.GdiVerticalFont, newStyle)
 
         '// Fetch or add the font
         Dim font As Font = Nothing
@@ -510,7 +511,7 @@ Public NotInheritable Class GraphicsObjectCache
 
     Public Function GetLinearGradientBrush(ByVal point1 As Point, ByVal point2 As Point, ByVal color1 As Color, ByVal color2 As Color) As Drawing2D.LinearGradientBrush
         '// DO the primes aggregation combination
-        Dim hashKey As Long = ((CLng(point1.GetHashCode()) << 3 Xor point2.GetHashCode()) << 3 Xor color1.GetHashCode()) << 3 Xor color2.GetHashCode()
+        Dim hashKey As Object = Tuple.Create(point1, point2, color1, color2)
 
         '// Fetch or add the brush
         Dim brush As Drawing2D.LinearGradientBrush = Nothing
@@ -571,18 +572,18 @@ Public NotInheritable Class GraphicsObjectCache
     End Function
 
     ''' <summary>
-    ''' Each point shifts the running value left three bits before being mixed in, so the key
-    ''' depends on point order. An empty array leaves a_points at 0, which makes the key the
-    ''' wrapMode hash alone. A null array fails at points.Length with a NullReferenceException.
+    ''' Each point's coordinates are written into the key in turn, so the key depends on point
+    ''' order and on every point. An empty array leaves a_points empty, which makes the key the
+    ''' wrapMode alone. A null array fails at points.Length with a NullReferenceException.
     ''' </summary>
     Public Function GetPathGradientBrush(ByVal points As Point(), ByVal wrapMode As System.Drawing.Drawing2D.WrapMode) As Drawing2D.PathGradientBrush
-        Dim a_points As Long = 0
+        Dim a_points As String = String.Empty
         For i As Integer = 0 To points.Length - 1
-            a_points = a_points << 3 Xor points(i).GetHashCode()
+            a_points = a_points & points(i).X & " " & points(i).Y & ";"
         Next
 
         '// DO the primes aggregation combination
-        Dim hashKey As Long = a_points << 3 Xor wrapMode.GetHashCode()
+        Dim hashKey As Object = Tuple.Create(a_points, wrapMode)
 
         '// Fetch or add the brush
         Dim brush As Drawing2D.PathGradientBrush = Nothing
@@ -609,13 +610,13 @@ Public NotInheritable Class GraphicsObjectCache
     End Function
 
     Public Function GetPathGradientBrush(ByVal points As PointF(), ByVal wrapMode As System.Drawing.Drawing2D.WrapMode) As Drawing2D.PathGradientBrush
-        Dim a_points As Long = 0
+        Dim a_points As String = String.Empty
         For i As Integer = 0 To points.Length - 1
-            a_points = a_points << 3 Xor points(i).GetHashCode()
+            a_points = a_points & points(i).X.ToString("R") & " " & points(i).Y.ToString("R") & ";"
         Next
 
         '// DO the primes aggregation combination
-        Dim hashKey As Long = a_points << 3 Xor wrapMode.GetHashCode()
+        Dim hashKey As Object = Tuple.Create(a_points, wrapMode)
 
         '// Fetch or add the brush
         Dim brush As Drawing2D.PathGradientBrush = Nothing

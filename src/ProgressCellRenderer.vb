@@ -43,6 +43,7 @@ Public NotInheritable Class ProgressCellRenderer
 		' Fill the cell interior
 		Dim brush As New SolidBrush(backcolor)
 		e.Graphics.FillRectangle(brush, rect)
+		brush.Dispose()
 
 		' Calculate number of bar pixels
 		Dim numpixels As Int32 = 0
@@ -65,6 +66,7 @@ Public NotInheritable Class ProgressCellRenderer
 
 		Dim valuetext As String = CStr(cellvalue)
 		e.Graphics.DrawString(valuetext, grid.Font, SystemBrushes.ControlText, New Rectangle(rect.X, rect.Y, rect.Width, rect.Height), sf)
+		sf.Dispose()
 	End Sub
 
 

@@ -72,22 +72,27 @@ Public NotInheritable Class RandomStringGenerator
             characterGroupsUsed(i) = i
         Next i
 
-        Dim randomBytes As Byte() = New Byte(3) {}
+        ' Four bytes for each draw: at most one for the length and two for each character.
+        Dim randomBytes As Byte() = New Byte(8 * charGroupPasswordLengthMax + 3) {}
 
 
         Dim rng As New RNGCryptoServiceProvider()
         rng.GetBytes(randomBytes)
 
-        ' Masking the top bit of the first byte keeps the seed between 0 and Int32.MaxValue.
-        Dim seed As Integer = (CInt(randomBytes(0)) And &H7F) << 24 Or CInt(randomBytes(1)) << 16 Or CInt(randomBytes(2)) << 8 Or CInt(randomBytes(3))
-        Dim random As New Random(seed)
+        ' Every draw takes the next four bytes from the cryptographic generator, from low up to
+        ' but not including high; for ranges this small the remainder is as good as uniform.
+        Dim drawn As Integer = 0
+        Dim random As Func(Of Integer, Integer, Integer) = Function(low As Integer, high As Integer)
+                                                               drawn += 4
+                                                               Return low + CInt(BitConverter.ToUInt32(randomBytes, drawn - 4) Mod CUInt(high - low))
+                                                           End Function
 
         Dim password As Char() = Nothing
         If charGroupPasswordLengthMin < charGroupPasswordLengthMax Then
             ' The array bound is drawn from min-1 to max-1, so the length falls between min and
-            ' max. For example, min 8 and max 10 give Next(7, 10), which is 7 to 9, so the length
+            ' max. For example, min 8 and max 10 give random(7, 10), which is 7 to 9, so the length
             ' is 8 to 10.
-            password = New Char(random.Next(charGroupPasswordLengthMin - 1, charGroupPasswordLengthMax)) {}
+            password = New Char(random(charGroupPasswordLengthMin - 1, charGroupPasswordLengthMax)) {}
         Else
             password = New Char(charGroupPasswordLengthMin - 1) {}
         End If
@@ -99,7 +104,7 @@ Public NotInheritable Class RandomStringGenerator
             If nextOrder = 0 Then
                 nextGroup = 0
             Else
-                nextGroup = random.Next(0, nextOrder)
+                nextGroup = random(0, nextOrder)
             End If
 
             ' A chosen group is swapped to the tail of the unused region below, so it is not
@@ -112,7 +117,7 @@ Public NotInheritable Class RandomStringGenerator
             If nextSpace = 0 Then
                 nextChar = 0
             Else
-                nextChar = random.Next(0, nextSpace + 1)
+                nextChar = random(0, nextSpace + 1)
             End If
 
             ' Selected the next character
@@ -149,6 +154,8 @@ Public NotInheritable Class RandomStringGenerator
                 nextOrder = nextOrder - 1
             End If
         Next i
+
+        rng.Dispose()
 
         ' Convert password characters into a string and return the result.
         Dim result As New String(password)

@@ -89,6 +89,46 @@ Public Class BackgroundJobTests
         Assert.All(completions, Sub(e) Assert.True(e.Cancelled AndAlso e.Error Is Nothing))
     End Sub
 
+    ' Runs each posted notice at once on the posting thread, so a completion runs on the thread
+    ' that did the work.
+    Private Class InlineContext
+        Inherits SynchronizationContext
+        Public Overrides Sub Post(ByVal d As SendOrPostCallback, ByVal state As Object)
+            d(state)
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AStopBeforeTheNextRunBeginsLeavesThePreviousRunsThreadAlone()
+        Dim job As New BackgroundJob
+        Dim runs As Integer, aborted As Boolean
+        Dim done As New ManualResetEventSlim()
+        job.AddDoWorkHandler(Sub(s, e) e.Result = 1)
+        job.AddRunWorkerCompletedHandler(Sub(s, e)
+                                             runs += 1
+                                             If runs > 1 Then
+                                                 done.Set()
+                                                 Return
+                                             End If
+                                             Try
+                                                 job.StartWork()
+                                                 job.StopAsync()
+                                             Catch ex As ThreadAbortException
+                                                 aborted = True
+                                                 Thread.ResetAbort()
+                                             End Try
+                                         End Sub)
+        Dim old As SynchronizationContext = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(New InlineContext())
+        Try
+            job.StartWork()
+        Finally
+            SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+        Assert.True(done.Wait(3000))
+        Assert.False(aborted)
+    End Sub
+
     <Fact>
     Public Sub StartingTwiceReportingOrCancellingWhenNotAllowedThrow()
         Dim job As New BackgroundJob

@@ -37,6 +37,10 @@ Public Class BitFlagsTests
     <Fact>
     Public Sub ToBinaryStringWritesTheBitsWithoutLeadingZeros()
         Assert.Equal("1010", New BitFlags(BitFlags.BitFlag.Bit02 Or BitFlags.BitFlag.Bit04).ToBinaryString())
+        Dim all As New BitFlags(0)
+        all.SetAll()
+        Assert.Equal(New String("1"c, 64), all.ToBinaryString())
+        Assert.Equal("1" & New String("0"c, 63), New BitFlags(BitFlags.FromBitPosition(64)).ToBinaryString())
     End Sub
 
 End Class

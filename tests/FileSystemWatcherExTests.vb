@@ -38,17 +38,26 @@ Public Class FileSystemWatcherExTests
     End Sub
 
     <Fact>
-    Public Sub WithRetriesAVanishedFolderIsReportedAsRefreshed()
+    Public Sub WithRetriesAVanishedFolderIsReportedAndWatchedAgainWhenItReturns()
         Dim folder As String = NewFolder()
         Dim refreshed As New BlockingCollection(Of MonitorEventArgs)
+        Dim created As New BlockingCollection(Of MonitorEventArgs)
         Using m As New DirectoryMonitor(New WatcherSettings With {.Path = folder, .RetryCount = 20})
             AddHandler m.Refreshed, Sub(s, e) refreshed.Add(e)
+            AddHandler m.Created, Sub(s, e) created.Add(e)
             m.StartWatchers()
             Directory.Delete(folder)
             Dim args As MonitorEventArgs = Nothing
             Assert.True(refreshed.TryTake(args, 3000))
             Assert.Equal(WatcherEventKind.Dispose, args.Kind)
             Assert.False(CType(args.Argument, DirectoryStateEventArgs).GetExists())
+            ' When the folder is back, the rebuilt watchers go on watching it.
+            Directory.CreateDirectory(folder)
+            Assert.True(refreshed.TryTake(args, 3000))
+            Assert.True(CType(args.Argument, DirectoryStateEventArgs).GetExists())
+            Thread.Sleep(500)
+            File.WriteAllText(Path.Combine(folder, "c.mp3"), "x")
+            Assert.NotNull(WaitFor(created, "c.mp3"))
             m.StopWatchers()
         End Using
     End Sub

@@ -9,6 +9,7 @@ Public Class FileSystemWatcherPausableTests
         Using p As New DirectoryPoller(folder, 20)
             p.AddStateListener(Sub(s, e) states.Add(e.GetExists()))
             p.Start()
+            p.Start()
             Directory.Delete(folder)
             Dim exists As Boolean
             Assert.True(states.TryTake(exists, 3000))
@@ -16,6 +17,13 @@ Public Class FileSystemWatcherPausableTests
             Directory.CreateDirectory(folder)
             Assert.True(states.TryTake(exists, 3000))
             Assert.True(exists)
+            p.Stop()
+            ' Once the stopped loop has ended, Start polls again.
+            Threading.Thread.Sleep(300)
+            p.Start()
+            Directory.Delete(folder)
+            Assert.True(states.TryTake(exists, 3000))
+            Assert.False(exists)
             p.Stop()
         End Using
     End Sub

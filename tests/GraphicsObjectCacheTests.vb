@@ -16,6 +16,22 @@ Public Class GraphicsObjectCacheTests
     End Sub
 
     <Fact>
+    Public Sub GradientsOfDifferentShapesGetTheirOwnBrushes()
+        Dim cache As GraphicsObjectCache = GraphicsObjectCache.GetInstance()
+        Assert.NotSame(cache.GetLinearGradientBrush(New Point(0, 1), New Point(0, 9), Color.Black, Color.White),
+                       cache.GetLinearGradientBrush(New Point(0, 0), New Point(0, 1), Color.Black, Color.White))
+        ' A ring of 30 points, and the same ring with its first point moved.
+        Dim ring(29) As Point
+        For i As Integer = 0 To 29
+            ring(i) = New Point(CInt(50 + 40 * Math.Cos(i / 5)), CInt(50 + 40 * Math.Sin(i / 5)))
+        Next
+        Dim moved As Point() = CType(ring.Clone(), Point())
+        moved(0) = New Point(0, 0)
+        Assert.NotSame(cache.GetPathGradientBrush(ring), cache.GetPathGradientBrush(moved))
+        Assert.Same(cache.GetPathGradientBrush(ring), cache.GetPathGradientBrush(CType(ring.Clone(), Point())))
+    End Sub
+
+    <Fact>
     Public Sub FlushEmptiesTheCacheSoTheNextRequestMakesANewObject()
         Dim cache As GraphicsObjectCache = GraphicsObjectCache.GetInstance()
         Dim pen As Pen = cache.GetPen(Color.Green, 3.0F)

@@ -10,6 +10,16 @@ Public Class MiscellaneousTests
     End Sub
 
     <Fact>
+    Public Sub LongRandomStringsDoNotRepeat()
+        ' Strings drawn from a 31-bit seed repeat within a few ten thousands.
+        Dim seen As New HashSet(Of String)
+        For i As Integer = 1 To 180000
+            seen.Add(RandomStringGenerator.GenerateRandomStringOfLength(20))
+        Next
+        Assert.Equal(180000, seen.Count)
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyOrInvertedLengthRangeGivesNothing()
         Assert.Null(RandomStringGenerator.GenerateRandomStringInRange(0, 5))
         Assert.Null(RandomStringGenerator.GenerateRandomStringInRange(6, 5))

@@ -2,7 +2,7 @@ Public Class TransparentLabelTests
 
     <Fact>
     Public Sub PaintingDrawsTheTextInTheMiddle()
-        Using label As New TransparentLabel With {.Text = "MM", .Size = New Size(200, 60), .BackColor = Color.White, .ForeColor = Color.White},
+        Using label As New TransparentLabel With {.Text = "MM", .Size = New Size(200, 60), .BackColor = Color.White},
               bmp As New Bitmap(200, 60)
             label.DrawToBitmap(bmp, New Rectangle(0, 0, 200, 60))
             Dim left As Integer = 200, right As Integer = -1
