@@ -59,16 +59,16 @@ Module BassEngine
 
     Public Sub ShutdownBass()
         log.Debug(ResourceStrings.GetString(320270972))
+        ' Devices are stopped first: their callbacks read the mixers of the core and mixer
+        ' libraries freed below, and stopping needs BassAsio and BassWasapi.
+        AsioOutputManager.StopAsioOutputs()
+        WasapiDevices.StopAllDevices()
         Bass.BASS_Free()
         Bass.FreeMe()
         BassMix.FreeMe()
         BassCd.FreeMe()
         BassFx.FreeMe()
         BassEnc.FreeMe()
-        ' Devices are stopped before BassAsio and BassWasapi are unloaded below, because stopping
-        ' needs those libraries.
-        AsioOutputManager.StopAsioOutputs()
-        WasapiDevices.StopAllDevices()
         BassAsio.FreeMe()
         BassWasapi.FreeMe()
     End Sub

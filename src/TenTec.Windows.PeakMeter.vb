@@ -198,6 +198,8 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
 
     Public Sub AverageMode(ByVal newValue As AverageKind)
         averageModeValue = newValue
+        sumOfSquares = 0
+        sum = 0
         sampleCount = 0
         ' Short averages over a window of 5 and Long over 100; all other modes use 0.
         ' AverageLevel(0) drops the average to MinValue whenever MinValue is 0 or more.
@@ -341,6 +343,8 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
             currentValue = minValueField
             peakValue = currentValue
             AverageLevel(currentValue)
+            sumOfSquares = 0
+            sum = 0
             sampleCount = 0
             holdCounter = 0
         ElseIf newValue < currentValue Then
@@ -353,7 +357,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
             ElseIf ballisticModeValue = BallisticKind.Hold AndAlso holdTimeValue > 0 AndAlso holdCounter > 0 Then
                 holdCounter -= 1
                 If holdCounter = 0 Then
-                    peakValue = 0
+                    peakValue = minValueField
                 End If
             End If
             ' With SmoothDecay the bar falls only halfway to the new value on each update. From
@@ -381,7 +385,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                 sampleCount = 0
             End If
             sum += currentValue
-            sumOfSquares += currentValue * currentValue
+            sumOfSquares += CDbl(currentValue) * currentValue
             sampleCount += 1
             ' With a single sample, n·(n − 1) is zero, so the level is only updated from the
             ' second sample of a window onward.
@@ -918,7 +922,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
                     ' so the marker lands on a segment start. With 9 and 3 the step is 12, so
                     ' pixel 50 becomes 50 / 12 ≈ 4.17, then 4, then 48. The snapped value is
                     ' written back to peakPosition and stays until positions are recalculated.
-                    peakPosition = CInt(peakPosition / (segmentCountValue + segmentGapValue) * (segmentCountValue + segmentGapValue))
+                    peakPosition = CInt(peakPosition / (segmentCountValue + segmentGapValue)) * (segmentCountValue + segmentGapValue)
                 End If
                 Select Case orientationValue
                     Case OrientationKind.Vertical
@@ -950,7 +954,7 @@ Runtime.InteropServices.Guid("74d502c6-4737-11e5-a151-feff819cdc9f") _
             If averageModeValue <> AverageKind.None AndAlso averageValue > minValueField Then
                 If segmentCountValue > 1 OrElse segmentGapValue > 0 Then
                     ' Same snapping as the peak marker, written back to averagePosition.
-                    averagePosition = CInt(averagePosition / (segmentCountValue + segmentGapValue) * (segmentCountValue + segmentGapValue))
+                    averagePosition = CInt(averagePosition / (segmentCountValue + segmentGapValue)) * (segmentCountValue + segmentGapValue)
                 End If
                 Select Case orientationValue
                     Case OrientationKind.Vertical

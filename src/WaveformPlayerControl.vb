@@ -35,7 +35,16 @@ Public NotInheritable Class WaveformPlayerControl
     Private mixerSlot As Integer = 0
     Private WithEvents updateTimer As Un4seen.Bass.BASSTimer = New Un4seen.Bass.BASSTimer
     Private endSyncProc As Un4seen.Bass.SYNCPROC
+    ''' <summary>
+    ''' Kept with the delegate below, so the gain stays reachable while BASS still calls it.
+    ''' </summary>
+    Private tmpDSPGain As Un4seen.Bass.Misc.DSP_Gain
     Private waveFormRenderer As Un4seen.Bass.Misc.WaveForm
+    ''' <summary>
+    ''' The last waveform load's decode stream. It reads through slot 1, so the next load frees it
+    ''' before it opens that slot again.
+    ''' </summary>
+    Private waveformStream As Integer = 0
     Private waveformImage As System.Drawing.Image = Nothing
     Private renderProgress As Integer = 0
     Private fileProcs As Un4seen.Bass.BASS_FILEPROCS
@@ -55,6 +64,9 @@ Public NotInheritable Class WaveformPlayerControl
     Public Sub SetSongIndex(ByVal value As Integer)
         ' Dropping the image clears the old waveform. invertData must be set before any stream
         ' reads, because FileRead uses it to decide how each block is presented.
+        If Me.waveformImage IsNot Nothing Then
+            Me.waveformImage.Dispose()
+        End If
         Me.waveformImage = Nothing
         Me.songIndex = value
         Me.invertData = PelsaNix.DataRoutines.IsFlagSet(Me.songIndex)
@@ -216,7 +228,8 @@ Public NotInheritable Class WaveformPlayerControl
 
     ''' <summary>
     ''' Runs on a worker thread. It either loads a cached waveform file beside the audio or renders
-    ''' a new one, which is saved when rendering finishes.
+    ''' a new one, which is saved when rendering finishes. Loads take turns on the slot array's
+    ''' lock, and each one's callbacks carry its own renderer and path.
     ''' </summary>
     Private Sub LoadWaveform()
         If Me.filePath Is Nothing Then
@@ -225,60 +238,79 @@ Public NotInheritable Class WaveformPlayerControl
 
         Dim strFilename As String = Me.filePath
         Dim stream As Integer = 0
+        Dim renderer As Un4seen.Bass.Misc.WaveForm = Nothing
 
-        If strFilename.Length = 0 Then
+        ' A missing file has no waveform; opening it would throw on this thread and end the program.
+        If strFilename.Length = 0 OrElse Not System.IO.File.Exists(strFilename) Then
             Return
         End If
 
-        If Me.waveFormRenderer IsNot Nothing Then
-            Me.waveFormRenderer = Nothing
-        End If
-
-        ' Slot 1 matches the IntPtr(1) user pointer below. BASS_STREAM_DECODE means the stream is
-        ' only decoded, never played, and AUTOFREE releases it when decoding ends.
-        Me.fileStreams(1) = New System.IO.FileStream(strFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-
-        stream = Un4seen.Bass.Bass.BASS_StreamCreateFileUser(Un4seen.Bass.BASSStreamSystem.STREAMFILE_NOBUFFER, Un4seen.Bass.BASSFlag.BASS_SAMPLE_FLOAT Or Un4seen.Bass.BASSFlag.BASS_STREAM_AUTOFREE Or Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE, Me.fileProcs, New System.IntPtr(1))
-        Me.waveFormRenderer = New Un4seen.Bass.Misc.WaveForm(CStr(stream), New Un4seen.Bass.Misc.WAVEFORMPROC(AddressOf OnWaveformProgress), Me) With {
-            .ColorBackground = System.Drawing.Color.Transparent,
-            .ColorLeft = System.Drawing.Color.DarkGray,
-            .ColorLeft2 = System.Drawing.Color.DarkGray,
-            .FrameResolution = 0.05F,
-            .CallbackFrequency = 1000,
-            .DrawWaveForm = Un4seen.Bass.Misc.WaveForm.WAVEFORMDRAWTYPE.Mono,
-            .GainFactor = Me.gainFactor
-        }
-        ' The cache file sits in the audio file's folder, named after its base name plus a suffix
-        ' held in resources.
-        Dim FileWF As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(strFilename), System.IO.Path.GetFileNameWithoutExtension(strFilename) + ResourceStrings.GetString(320273278))
-        If (System.IO.File.Exists(FileWF)) Then
-            If (Me.waveFormRenderer.WaveFormLoadFromFile(FileWF)) Then
-                Me.CreateWaveformBitmap()
+        SyncLock Me.fileStreams
+            ' A load not yet finished is dropped together with its progress bar.
+            If Me.waveFormRenderer IsNot Nothing Then
+                Me.waveFormRenderer = Nothing
+                Me.renderProgress = 0
             End If
-        Else
-            Me.waveFormRenderer.RenderStart(stream, True, True)
-        End If
+            Un4seen.Bass.Bass.BASS_StreamFree(Me.waveformStream)
+            If Me.fileStreams(1) IsNot Nothing Then
+                Me.fileStreams(1).Close()
+            End If
+
+            ' Slot 1 matches the IntPtr(1) user pointer below. BASS_STREAM_DECODE means the stream is
+            ' only decoded, never played, and AUTOFREE releases it when decoding ends.
+            Me.fileStreams(1) = New System.IO.FileStream(strFilename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+
+            stream = Un4seen.Bass.Bass.BASS_StreamCreateFileUser(Un4seen.Bass.BASSStreamSystem.STREAMFILE_NOBUFFER, Un4seen.Bass.BASSFlag.BASS_SAMPLE_FLOAT Or Un4seen.Bass.BASSFlag.BASS_STREAM_AUTOFREE Or Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE, Me.fileProcs, New System.IntPtr(1))
+            Me.waveformStream = stream
+            renderer = New Un4seen.Bass.Misc.WaveForm(CStr(stream), New Un4seen.Bass.Misc.WAVEFORMPROC(Sub(CurrentLength, Length, ElapsedTime, Finished) OnWaveformProgress(renderer, strFilename, CurrentLength, Length, ElapsedTime, Finished)), Me) With {
+                .ColorBackground = System.Drawing.Color.Transparent,
+                .ColorLeft = System.Drawing.Color.DarkGray,
+                .ColorLeft2 = System.Drawing.Color.DarkGray,
+                .FrameResolution = 0.05F,
+                .CallbackFrequency = 1000,
+                .DrawWaveForm = Un4seen.Bass.Misc.WaveForm.WAVEFORMDRAWTYPE.Mono,
+                .GainFactor = Me.gainFactor
+            }
+            Me.waveFormRenderer = renderer
+            ' The cache file sits in the audio file's folder, named after its base name plus a suffix
+            ' held in resources.
+            Dim FileWF As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(strFilename), System.IO.Path.GetFileNameWithoutExtension(strFilename) + ResourceStrings.GetString(320273278))
+            If (System.IO.File.Exists(FileWF)) Then
+                If (Me.waveFormRenderer.WaveFormLoadFromFile(FileWF)) Then
+                    Me.CreateWaveformBitmap()
+                End If
+                ' Nothing decodes the stream then, so AUTOFREE never comes; freeing it closes slot 1.
+                Un4seen.Bass.Bass.BASS_StreamFree(stream)
+            Else
+                Me.waveFormRenderer.RenderStart(stream, True, True)
+            End If
+        End SyncLock
     End Sub
 
     ''' <summary>
     ''' Scales rendering progress to pixels. For example, width 300, Length 6000 and CurrentLength
-    ''' 2000 give 100 px.
+    ''' 2000 give 100 px. A load that a later one replaced reports nothing.
     ''' </summary>
-    Private Sub OnWaveformProgress(ByVal CurrentLength As Integer, ByVal Length As Integer, ByVal ElapsedTime As System.TimeSpan, ByVal Finished As Boolean)
-        Me.renderProgress = Convert.ToInt32(Me.Width / Length * CurrentLength)
-        If Finished Then
-            ' Resetting to 0 hides the bar, because Paint only draws it while renderProgress is
-            ' above 0.
-            Me.renderProgress = 0
-            Dim FileWF As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Me.filePath), System.IO.Path.GetFileNameWithoutExtension(Me.filePath) + ResourceStrings.GetString(320273278))
-
-            ' An existing cache file is never overwritten.
-            If (Not System.IO.File.Exists(FileWF)) Then
-                Me.waveFormRenderer.WaveFormSaveToFile(FileWF)
+    Private Sub OnWaveformProgress(ByVal renderer As Un4seen.Bass.Misc.WaveForm, ByVal strFilename As String, ByVal CurrentLength As Integer, ByVal Length As Integer, ByVal ElapsedTime As System.TimeSpan, ByVal Finished As Boolean)
+        SyncLock Me.fileStreams
+            If renderer IsNot Me.waveFormRenderer Then
+                Return
             End If
+            Me.renderProgress = Convert.ToInt32(Me.Width / Length * CurrentLength)
+            If Finished Then
+                ' Resetting to 0 hides the bar, because Paint only draws it while renderProgress is
+                ' above 0.
+                Me.renderProgress = 0
+                Dim FileWF As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(strFilename), System.IO.Path.GetFileNameWithoutExtension(strFilename) + ResourceStrings.GetString(320273278))
 
-            Me.CreateWaveformBitmap()
-        End If
+                ' An existing cache file is never overwritten.
+                If (Not System.IO.File.Exists(FileWF)) Then
+                    Me.waveFormRenderer.WaveFormSaveToFile(FileWF)
+                End If
+
+                Me.CreateWaveformBitmap()
+            End If
+        End SyncLock
 
         Me.Invalidate()
     End Sub
@@ -710,7 +742,7 @@ Public NotInheritable Class WaveformPlayerControl
             Me.streamHandle = Un4seen.Bass.Bass.BASS_StreamCreateFileUser(Un4seen.Bass.BASSStreamSystem.STREAMFILE_NOBUFFER, Un4seen.Bass.BASSFlag.BASS_SAMPLE_FLOAT Or Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE, Me.fileProcs, New System.IntPtr(0))
 
             If Not Me.streamHandle = 0 Then
-                Dim tmpDSPGain As New Un4seen.Bass.Misc.DSP_Gain(Me.streamHandle, 1)
+                Me.tmpDSPGain = New Un4seen.Bass.Misc.DSP_Gain(Me.streamHandle, 1)
                 If Me.endSyncProc IsNot Nothing Then
                     Me.endSyncProc = Nothing
                 End If

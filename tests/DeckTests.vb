@@ -162,4 +162,90 @@ Public Class DeckTests
         End Try
     End Sub
 
+#Region "Waveform tile loads and meter averages"
+
+    Private Shared Function TileImage(ByVal tile As WaveformPlayerControl) As Bitmap
+        Return CType(GetType(WaveformPlayerControl).GetField("waveformImage", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(tile), Bitmap)
+    End Function
+
+    Private Shared Function CacheOf(ByVal wav As String) As String
+        Return Directory.GetFiles(Path.GetDirectoryName(wav), Path.GetFileNameWithoutExtension(wav) & "*").FirstOrDefault(Function(f) f <> wav)
+    End Function
+
+    <Fact>
+    Public Sub TileLoadsACachedWaveformAndLetsGoOfTheFileAndSkipsAMissingFile()
+        Dim wav As String = MakeWav(0.5)
+        AppSettings.GetInstance().PaletteUseWaveform = True
+        Using form As New Form()
+            Dim first As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
+            Dim second As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
+            form.Controls.Add(first)
+            form.Controls.Add(second)
+            form.Show()
+            Application.DoEvents()
+            first.SetFilePath(wav)
+            PumpUntil(Function() TileImage(first) IsNot Nothing, 5)
+            second.SetFilePath(wav)
+            PumpUntil(Function() TileImage(second) IsNot Nothing, 5)
+            Assert.NotNull(TileImage(second))
+            ' The waveform came from the cache, and the file is free again, e.g. for its tags to be written.
+            Using File.Open(wav, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            End Using
+            ' A pad whose file is gone shows no waveform (and the program goes on).
+            second.SetFilePath(wav & ".gone")
+            PumpUntil(Function() False, 0.5)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TileShowsAndCachesTheLastOfTwoOverlappingLoads()
+        Dim silence As String = MakeWav(60.0, 0, 0)
+        Dim tone As String = MakeWav(1.0)
+        Dim sameTone As String = MakeWav(1.0)
+        AppSettings.GetInstance().PaletteUseWaveform = True
+        Using form As New Form()
+            Dim alone As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
+            Dim tile As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
+            form.Controls.Add(alone)
+            form.Controls.Add(tile)
+            form.Show()
+            Application.DoEvents()
+            alone.SetFilePath(sameTone)
+            PumpUntil(Function() TileImage(alone) IsNot Nothing, 5)
+            tile.SetGainFactor(1)
+            ' The tone is set while the long silence still renders.
+            tile.SetFilePath(silence)
+            PumpUntil(Function() False, 0.05)
+            tile.SetFilePath(tone)
+            PumpUntil(Function() TileImage(tile) IsNot Nothing AndAlso CacheOf(tone) IsNot Nothing, 10)
+            PumpUntil(Function() False, 1)
+            Assert.Equal(File.ReadAllBytes(CacheOf(sameTone)), File.ReadAllBytes(CacheOf(tone)))
+            ' The tone's waveform, not the silence's, is shown: it reaches 10 px above the middle.
+            Assert.Equal(Color.DarkGray.ToArgb(), TileImage(tile).GetPixel(150, 20).ToArgb())
+        End Using
+        File.Delete(silence)
+    End Sub
+
+    <Fact>
+    Public Sub PeakMeterAveragesLoudValuesAndStartsItsWindowOverAtTheMinimumAndOnAModeChange()
+        Using meter As New PeakMeter()
+            meter.AverageMode(PeakMeter.AverageKind.Short)
+            ' Squares above the Integer range: two equal values deviate by 0, shown as 1.
+            meter.Value = 50000
+            meter.Value = 50000
+            Assert.Equal(1, meter.AverageLevel())
+            ' After the minimum the window holds 0 and 100 alone: sqrt((2 * 10000 - 100 * 100) / 2) = 70.7, so 72.
+            meter.Value = 0
+            meter.Value = 100
+            Assert.Equal(72, meter.AverageLevel())
+            ' After a change of mode the window holds 200 and 300 alone, 72 again.
+            meter.AverageMode(PeakMeter.AverageKind.Long)
+            meter.Value = 200
+            meter.Value = 300
+            Assert.Equal(72, meter.AverageLevel())
+        End Using
+    End Sub
+
+#End Region
+
 End Class
