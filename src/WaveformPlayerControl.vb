@@ -458,15 +458,19 @@ Public NotInheritable Class WaveformPlayerControl
                 linePen = New System.Drawing.Pen(borderColors(0))
                 bg.DrawLine(linePen, barea.X, (barea.Y + barea.Height) - 1, barea.X, barea.Y)
                 bg.DrawLine(linePen, barea.X, barea.Y, (barea.X + barea.Width) - 1, barea.Y)
+                linePen.Dispose()
                 linePen = New System.Drawing.Pen(borderColors(1))
                 bg.DrawLine(linePen, barea.X + 1, (barea.Y + barea.Height) - 2, barea.X + 1, barea.Y + 1)
                 bg.DrawLine(linePen, barea.X + 1, barea.Y + 1, (barea.X + barea.Width) - 2, barea.Y + 1)
+                linePen.Dispose()
                 linePen = New System.Drawing.Pen(borderColors(2))
                 bg.DrawLine(linePen, barea.X, (barea.Y + barea.Height) - 1, (barea.X + barea.Width) - 1, (barea.Y + barea.Height) - 1)
                 bg.DrawLine(linePen, (barea.X + barea.Width) - 1, (barea.Y + barea.Height) - 1, (barea.X + barea.Width) - 1, barea.Y)
+                linePen.Dispose()
                 linePen = New System.Drawing.Pen(borderColors(3))
                 bg.DrawLine(linePen, barea.X + 1, (barea.Y + barea.Height) - 2, (barea.X + barea.Width) - 2, (barea.Y + barea.Height) - 2)
                 bg.DrawLine(linePen, (barea.X + barea.Width) - 2, (barea.Y + barea.Height) - 2, (barea.X + barea.Width) - 2, barea.Y + 1)
+                linePen.Dispose()
         End Select
 
     End Sub
