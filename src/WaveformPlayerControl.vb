@@ -36,7 +36,7 @@ Public NotInheritable Class WaveformPlayerControl
     Private WithEvents updateTimer As Un4seen.Bass.BASSTimer = New Un4seen.Bass.BASSTimer
     Private endSyncProc As Un4seen.Bass.SYNCPROC
     ''' <summary>
-    ''' Kept with the delegate below, so the gain stays reachable while BASS still calls it.
+    ''' Kept in a field like endSyncProc, so the gain stays reachable while BASS still calls it.
     ''' </summary>
     Private tmpDSPGain As Un4seen.Bass.Misc.DSP_Gain
     Private waveFormRenderer As Un4seen.Bass.Misc.WaveForm
