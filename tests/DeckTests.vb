@@ -31,13 +31,19 @@ Public Class DeckTests
         End While
     End Sub
 
+    ''' <summary>A deck with a label font, shown on the form.</summary>
+    Private Shared Function ShowDeck(ByVal form As Form) As PlayerPanel
+        Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
+        form.Controls.Add(deck)
+        form.Show()
+        Application.DoEvents()
+        Return deck
+    End Function
+
     <Fact>
     Public Sub DeckOpensWithItsMetersAndKnobAndStartsItsOutputMixer()
         Using form As New Form()
-            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
-            form.Controls.Add(deck)
-            form.Show()
-            Application.DoEvents()
+            Dim deck As PlayerPanel = ShowDeck(form)
             Assert.True(deck.LeftLevelMeter.Visible AndAlso deck.RightLevelMeter.Visible AndAlso deck.VolumeSlider.Visible)
             Assert.True(deck.LeftLevelMeter.Width > deck.LeftLevelMeter.Height)
             ' Stream mode 0 (the default) opens the WASAPI device of channel slot 0 on load.
@@ -64,10 +70,7 @@ Public Class DeckTests
                                             box.DialogResult = DialogResult.OK
                                         End Sub
                 closer.Start()
-                Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
-                form.Controls.Add(deck)
-                form.Show()
-                Application.DoEvents()
+                Dim deck As PlayerPanel = ShowDeck(form)
                 deck.SetFilePath(wav)
                 PumpUntil(Function() stopped, 10)
                 Dim field = Function(name As String) GetType(PlayerPanel).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(deck)
@@ -96,10 +99,7 @@ Public Class DeckTests
         Dim second As String = MakeWav(1.0)
         OpenLibraryOf(first, second)
         Using form As New Form()
-            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
-            form.Controls.Add(deck)
-            form.Show()
-            Application.DoEvents()
+            Dim deck As PlayerPanel = ShowDeck(form)
             ' Loading by song id stops at its hidden SQL with the deck still loading, so a play request waits for the next load.
             Assert.ThrowsAny(Of SQLiteException)(Sub() deck.LoadSlot(4))
             deck.TogglePlayPause()
@@ -120,10 +120,7 @@ Public Class DeckTests
         Dim wav As String = MakeWav(2.0)
         OpenLibraryOf(wav)
         Using form As New Form()
-            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
-            form.Controls.Add(deck)
-            form.Show()
-            Application.DoEvents()
+            Dim deck As PlayerPanel = ShowDeck(form)
             deck.SetFilePath(wav)
             deck.TogglePlayPause()
             PumpUntil(Function() deck.WaveformBox.Image IsNot Nothing, 5)
@@ -140,10 +137,7 @@ Public Class DeckTests
         Dim shorter As String = MakeWav(0.5)
         OpenLibraryOf(longer, shorter)
         Using form As New Form()
-            Dim deck As New PlayerPanel With {.LabelFont = New Font(FontFamily.GenericSansSerif, 8)}
-            form.Controls.Add(deck)
-            form.Show()
-            Application.DoEvents()
+            Dim deck As PlayerPanel = ShowDeck(form)
             Dim windowThread As Integer = Threading.Thread.CurrentThread.ManagedThreadId
             Dim otherThread As Boolean
             AddHandler deck.WaveformBox.Invalidated, Sub() otherThread = otherThread OrElse Threading.Thread.CurrentThread.ManagedThreadId <> windowThread
@@ -255,17 +249,21 @@ Public Class DeckTests
         Return Directory.GetFiles(Path.GetDirectoryName(wav), Path.GetFileNameWithoutExtension(wav) & "*").FirstOrDefault(Function(f) f <> wav)
     End Function
 
+    Private Shared Function ShowTile(ByVal form As Form) As WaveformPlayerControl
+        Dim tile As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
+        form.Controls.Add(tile)
+        form.Show()
+        Application.DoEvents()
+        Return tile
+    End Function
+
     <Fact>
     Public Sub TileLoadsACachedWaveformAndLetsGoOfTheFileAndSkipsAMissingFile()
         Dim wav As String = MakeWav(0.5)
         AppSettings.GetInstance().PaletteUseWaveform = True
         Using form As New Form()
-            Dim first As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
-            Dim second As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
-            form.Controls.Add(first)
-            form.Controls.Add(second)
-            form.Show()
-            Application.DoEvents()
+            Dim first As WaveformPlayerControl = ShowTile(form)
+            Dim second As WaveformPlayerControl = ShowTile(form)
             first.SetFilePath(wav)
             PumpUntil(Function() TileImage(first) IsNot Nothing, 5)
             second.SetFilePath(wav)
@@ -287,12 +285,8 @@ Public Class DeckTests
         Dim sameTone As String = MakeWav(1.0)
         AppSettings.GetInstance().PaletteUseWaveform = True
         Using form As New Form()
-            Dim alone As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
-            Dim tile As New WaveformPlayerControl() With {.Size = New Size(300, 60)}
-            form.Controls.Add(alone)
-            form.Controls.Add(tile)
-            form.Show()
-            Application.DoEvents()
+            Dim alone As WaveformPlayerControl = ShowTile(form)
+            Dim tile As WaveformPlayerControl = ShowTile(form)
             alone.SetFilePath(sameTone)
             PumpUntil(Function() TileImage(alone) IsNot Nothing, 5)
             tile.SetGainFactor(1)
