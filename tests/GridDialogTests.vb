@@ -106,7 +106,7 @@ Public Class GridDialogTests
         grid.Rows.Add().Cells("progress").AuxValue = 50
         grid.Rows.Add()
         Using bmp As New Bitmap(300, 100), g As Graphics = Graphics.FromImage(bmp)
-            GetType(Control).GetMethod("OnPaint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New PaintEventArgs(g, grid.ClientRectangle)})
+            MainWindowTests.Raise(grid, "OnPaint", New PaintEventArgs(g, grid.ClientRectangle))
             Dim yellow = Function(y As Integer) Enumerable.Range(0, 300).Count(Function(x) bmp.GetPixel(x, y).ToArgb() = Color.Yellow.ToArgb())
             ' The 104 px cell leaves a 99 px bar area; 50 % of it is 50 px, less the 1 px outline on its left
             ' (read one line below the bar's top, above the text). The row without a percentage gets no bar.

@@ -23,7 +23,7 @@ Public Class MainWindowTests
     End Function
 
     ''' <summary>Raises a control's own event as the user's input would (OnMouseUp, OnDragOver, ...).</summary>
-    Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+    Friend Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {e})
     End Sub
 

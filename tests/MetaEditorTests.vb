@@ -28,7 +28,7 @@ Public Class MetaEditorTests
             Assert.Equal({"Blue Monday", "New Order", "1983"}, {editor.TitleTextBox.Text, editor.ArtistTextBox.Text, editor.YearTextBox.Text})
             ' A double-click looks the song up and shows the first hit's energy.
             Using server As LibraryServerProcess = SongLookupTests.StartServer()
-                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor, {EventArgs.Empty})
+                MainWindowTests.Raise(editor, "OnDoubleClick", EventArgs.Empty)
             End Using
             Assert.Equal(CStr(0.81), editor.IndustryNumberTextBox.Text)
             editor.Close()
@@ -46,7 +46,7 @@ Public Class MetaEditorTests
             editor.Show()
             Control.CheckForIllegalCrossThreadCalls = True
             Try
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.PlayPictureBox, {EventArgs.Empty})
+                MainWindowTests.Raise(editor.PlayPictureBox, "OnClick", EventArgs.Empty)
                 ' Closing while it plays shows a notice (closed here) and is refused; the preview keeps its decoder.
                 Dim closer As New Timer With {.Interval = 50}
                 AddHandler closer.Tick, Sub()
@@ -84,7 +84,7 @@ Public Class MetaEditorTests
             For Each text As String In {"", "02:3"}
                 editor.StartMarkerTextBox.Mask = "00:00.00"
                 editor.StartMarkerTextBox.Text = text
-                GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.StartMarkerTextBox, {EventArgs.Empty})
+                MainWindowTests.Raise(editor.StartMarkerTextBox, "OnLostFocus", EventArgs.Empty)
                 Assert.Equal(0.0, CDbl(GetType(MetaEditor).GetField("m_RefPosStart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(editor)))
             Next
             editor.Close()

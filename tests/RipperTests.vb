@@ -59,7 +59,7 @@ Public Class RipperTests
                                      Dim dialog As frmCDDBDialog = Application.OpenForms.OfType(Of frmCDDBDialog)().FirstOrDefault()
                                      If dialog Is Nothing OrElse Not dialog.Visible Then Return
                                      chooser.Stop()
-                                     GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog.CddbGrid, {New MouseEventArgs(MouseButtons.Left, 1, 20, dialog.CddbGrid.CellsAreaBounds.Top + 2, 0)})
+                                     MainWindowTests.Raise(dialog.CddbGrid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 20, dialog.CddbGrid.CellsAreaBounds.Top + 2, 0))
                                      dialog.OkButton.PerformClick()
                                  End Sub
         chooser.Start()

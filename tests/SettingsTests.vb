@@ -68,7 +68,7 @@ Public Class SettingsTests
                                     End Sub
             closer.Start()
             ' The sync tab is removed while the licence refuses, so its button is clicked here directly.
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.AddUserButton, {EventArgs.Empty})
+            MainWindowTests.Raise(settings.AddUserButton, "OnClick", EventArgs.Empty)
             closer.Dispose()
             Assert.Equal(2, boxes.Count)
         End Using
@@ -93,7 +93,7 @@ Public Class SettingsTests
             settings.BaseDirectoryBox.Text = library
             settings.EndPointCodeBox.Text = code.ToString()
             ' The sync tab is removed while the licence refuses, so its button is clicked here directly.
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(settings.ApplyEndPointButton, {EventArgs.Empty})
+            MainWindowTests.Raise(settings.ApplyEndPointButton, "OnClick", EventArgs.Empty)
             ' Deletions come after the downloads.
             Dim reported As String = Path.Combine(data, site.ToString(), "deleted.txt")
             Dim deadline As Date = Now.AddSeconds(60)
