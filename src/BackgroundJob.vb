@@ -82,7 +82,8 @@ Public NotInheritable Class BackgroundJob
 
     Protected Sub OnDoWork(ByVal b As DoWorkEventArgs)
         ' Recorded so that StopAsync can abort this thread, and cleared once the handler is done,
-        ' so that no stop reaches the pool thread after this run has left it.
+        ' whether it returns, is stopped or fails, so that no stop reaches the pool thread after
+        ' this run has left it.
         workerThread = Thread.CurrentThread
         Dim workHandler As DoWorkEventHandler = DirectCast(Events(doWorkKey), DoWorkEventHandler)
         If workHandler IsNot Nothing Then
@@ -93,6 +94,8 @@ Public NotInheritable Class BackgroundJob
                 ' on to post the completion: cancelled, with no result and no error.
                 Thread.ResetAbort()
                 b.Cancel = True
+            Finally
+                workerThread = Nothing
             End Try
         End If
         workerThread = Nothing

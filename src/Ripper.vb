@@ -519,7 +519,8 @@ Public Class Ripper
         Dim tfile As TagLib.File = TagLib.File.Create(Filename)
         Dim Performers(0) As String
         Performers(0) = Artist
-        tfile.Tag.Genres = New String() {Genre}
+        ' A genre cell left empty leaves the genre tag out.
+        If Not String.IsNullOrEmpty(Genre) Then tfile.Tag.Genres = New String() {Genre}
         tfile.Tag.Performers = Performers
         tfile.Tag.Title = Title
         Dim yearValue As UInteger

@@ -98,12 +98,16 @@ Public Class BackgroundJobTests
         End Sub
     End Class
 
-    <Fact>
-    Public Sub AStopBeforeTheNextRunBeginsLeavesThePreviousRunsThreadAlone()
+    ' The previous run either returns or fails.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub AStopBeforeTheNextRunBeginsLeavesThePreviousRunsThreadAlone(ByVal fails As Boolean)
         Dim job As New BackgroundJob
         Dim runs As Integer, aborted As Boolean
         Dim done As New ManualResetEventSlim()
-        job.AddDoWorkHandler(Sub(s, e) e.Result = 1)
+        job.AddDoWorkHandler(Sub(s, e)
+                                 If fails Then Throw New IOException("disk gone")
+                                 e.Result = 1
+                             End Sub)
         job.AddRunWorkerCompletedHandler(Sub(s, e)
                                              runs += 1
                                              If runs > 1 Then

@@ -119,6 +119,7 @@ Public Class RipperTests
     Public Sub TaggingWritesTheGenreCellAsTheGenreNotTheAlbum()
         ' The ripped file given its format's extension, so TagLib can tell its type.
         Dim wav As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".wav")
+        Dim untyped As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".wav")
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
         AppSettings.wi.UpdateBaseDirectory = folder
         AppSettings.wi.rippingFormat = ResourceStrings.GetString(320253656)
@@ -127,15 +128,25 @@ Public Class RipperTests
             ripper.TrackGrid.Cells(0, 0).Value = True
             Assert.Throws(Of TagLib.UnsupportedFormatException)(Sub() ripper.StartButton.PerformClick())
             File.Copy(Directory.GetFiles(folder)(0), wav)
-            ' Column 5 is the genre column that DrawGrid adds. Adding the track to the library stops at its hidden SQL.
+            File.Copy(wav, untyped)
+            ' Adding the track to the library stops at its hidden SQL.
+            Dim tag = Sub(file As String) Assert.Throws(Of Reflection.TargetInvocationException)(Sub() GetType(Ripper).GetMethod("TagCurrentTrack", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ripper, {file, "", 0}))
+            ' Columns 1 and 5 are the title and genre columns that DrawGrid adds; the genre cell is left empty first.
+            ripper.TrackGrid.Cells(0, 1).Value = "Intro"
+            tag(untyped)
             ripper.TrackGrid.Cells(0, 5).Value = "Jazz"
-            Assert.Throws(Of Reflection.TargetInvocationException)(Sub() GetType(Ripper).GetMethod("TagCurrentTrack", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ripper, {wav, "", 0}))
+            tag(wav)
         End Using
         Using tagged As TagLib.File = TagLib.File.Create(wav)
             Assert.Equal({"Jazz"}, tagged.Tag.Genres)
             Assert.Null(tagged.Tag.Album)
         End Using
+        Using tagged As TagLib.File = TagLib.File.Create(untyped)
+            Assert.Equal("Intro", tagged.Tag.Title)
+            Assert.Empty(tagged.Tag.Genres)
+        End Using
         File.Delete(wav)
+        File.Delete(untyped)
     End Sub
 
     <Fact>
