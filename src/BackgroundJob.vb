@@ -81,12 +81,12 @@ Public NotInheritable Class BackgroundJob
     End Sub
 
     Protected Sub OnDoWork(ByVal b As DoWorkEventArgs)
-        ' Recorded so that StopAsync can abort this thread, and cleared once the handler is done,
-        ' whether it returns, is stopped or fails, so that no stop reaches the pool thread after
-        ' this run has left it.
-        workerThread = Thread.CurrentThread
         Dim workHandler As DoWorkEventHandler = DirectCast(Events(doWorkKey), DoWorkEventHandler)
         If workHandler IsNot Nothing Then
+            ' Recorded so that StopAsync can abort this thread, and cleared once the handler is done,
+            ' whether it returns, is stopped or fails, so that no stop reaches the pool thread after
+            ' this run has left it.
+            workerThread = Thread.CurrentThread
             Try
                 workHandler.Invoke(Me, b)
             Catch ex As ThreadAbortException
@@ -98,7 +98,6 @@ Public NotInheritable Class BackgroundJob
                 workerThread = Nothing
             End Try
         End If
-        workerThread = Nothing
     End Sub
 
     Protected Sub OnProgressChanged(ByVal b As ProgressChangedEventArgs)
