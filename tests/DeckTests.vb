@@ -7,7 +7,7 @@ Imports System.Data.SQLite
 Public Class DeckTests
 
     ''' <summary>A 44.1 kHz 16-bit stereo WAV holding a 440 Hz tone at half scale from soundFrom to soundTo s, silence elsewhere.</summary>
-    Private Shared Function MakeWav(ByVal seconds As Double, Optional ByVal soundFrom As Double = 0, Optional ByVal soundTo As Double = Double.MaxValue) As String
+    Friend Shared Function MakeWav(ByVal seconds As Double, Optional ByVal soundFrom As Double = 0, Optional ByVal soundTo As Double = Double.MaxValue) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".wav")
         Dim frames As Integer = CInt(44100 * seconds)
         Using w As New BinaryWriter(IO.File.Create(file))

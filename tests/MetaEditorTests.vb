@@ -6,12 +6,7 @@
 Public Class MetaEditorTests
 
     Private Shared Function MakeSong() As String
-        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".wav")
-        Using w As New BinaryWriter(IO.File.Create(file))
-            w.Write("RIFF".ToCharArray()) : w.Write(36 + 176400) : w.Write("WAVEfmt ".ToCharArray())
-            w.Write(16) : w.Write(CShort(1)) : w.Write(CShort(2)) : w.Write(44100) : w.Write(176400) : w.Write(CShort(4)) : w.Write(CShort(16))
-            w.Write("data".ToCharArray()) : w.Write(176400) : w.Write(New Byte(176399) {})
-        End Using
+        Dim file As String = DeckTests.MakeWav(1.0, 0, 0)
         DataRoutinesTests.OpenEmptyLibrary()
         DataRoutines.ExecuteSql("INSERT INTO song (songID, title, artist, filename, year, referencelevel, bpm, encrypted, peakscanned, levelscanned) VALUES (3, 'Blue Monday', 'New Order', '" & file & "', '1983', 1.25, 130, 0, 0, 0)")
         Return file
