@@ -25,14 +25,14 @@ Public NotInheritable Class QueryBuilder
 	Private trailingClause As String
 	Public Enum ComparisonOperator
 		Compare_Equal = 0
-		Compare_EqualNoCase = 1
+		Compare_Contains = 1
 		Compare_Less = 2
 		Compare_Greater = 3
 		Compare_LessEqual = 4
 		Compare_GreaterEqual = 5
 		Compare_NotEqual = 6
-		Compare_Like = 7
-		Compare_LikeNoCase = 8
+		Compare_BeginsWith = 7
+		Compare_EndsWith = 8
 	End Enum
 	Public Enum JoinType
 		INNER_JOIN = 1
@@ -124,24 +124,24 @@ Public NotInheritable Class QueryBuilder
 			criterion = FormatName(table) & ResourceStrings.GetString(320267484)
 		End If
 		criterion = criterion & FormatName(column)
-		If isText = False And comparison = ComparisonOperator.Compare_EqualNoCase Then comparison = ComparisonOperator.Compare_Equal
+		If isText = False And comparison = ComparisonOperator.Compare_Contains Then comparison = ComparisonOperator.Compare_Equal
 		criterion = criterion & ResourceStrings.GetString(320267448) & GetOperatorText(comparison)
 		text = value
-		If comparison = ComparisonOperator.Compare_EqualNoCase Then
+		If comparison = ComparisonOperator.Compare_Contains Then
 			If wrapStrings Then
 				text = GetWildcard() & text & GetWildcard()
 				If escapeStrings Then text = QuoteString(text)
 			ElseIf escapeStrings Then
 				text = QuoteString(text)
 			End If
-		ElseIf comparison = ComparisonOperator.Compare_Like Then
+		ElseIf comparison = ComparisonOperator.Compare_BeginsWith Then
 			If wrapStrings Then
 				text = text & GetWildcard()
 				If escapeStrings Then text = QuoteString(text)
 			ElseIf escapeStrings Then
 				text = QuoteString(text)
 			End If
-		ElseIf comparison = ComparisonOperator.Compare_LikeNoCase Then
+		ElseIf comparison = ComparisonOperator.Compare_EndsWith Then
 			If wrapStrings Then
 				text = GetWildcard() & text
 				If escapeStrings Then text = QuoteString(text)
@@ -336,33 +336,25 @@ Public NotInheritable Class QueryBuilder
 		fromClause = String.Empty
 	End Sub
 	Public Function IsQuoteNamesEnabled() As Boolean
-		Dim result As Boolean
-		result = quoteNames
-		IsQuoteNamesEnabled = result
+		Return quoteNames
 	End Function
 	Public Sub SetQuoteNamesEnabled(ByVal enabled As Boolean)
 		quoteNames = enabled
 	End Sub
 	Public Function IsWrapStringsEnabled() As Boolean
-		Dim result As Boolean
-		result = wrapStrings
-		IsWrapStringsEnabled = result
+		Return wrapStrings
 	End Function
 	Public Sub SetWrapStringsEnabled(ByVal enabled As Boolean)
 		wrapStrings = enabled
 	End Sub
 	Public Function IsEscapeStringsEnabled() As Boolean
-		Dim result As Boolean
-		result = escapeStrings
-		IsEscapeStringsEnabled = result
+		Return escapeStrings
 	End Function
 	Public Sub SetEscapeStringsEnabled(ByVal enabled As Boolean)
 		escapeStrings = enabled
 	End Sub
 	Public Function GetFromClause() As String
-		Dim result As String
-		result = fromClause
-		GetFromClause = result
+		Return fromClause
 	End Function
 	Public Sub SetFromClause(ByVal clause As String)
 		Dim parts() As String
@@ -381,9 +373,7 @@ Public NotInheritable Class QueryBuilder
 		joinKind = JoinType.INNER_JOIN
 	End Sub
 	Public Function GetJoinType() As JoinType
-		Dim result As JoinType
-		result = joinKind
-		GetJoinType = result
+		Return joinKind
 	End Function
 	Public Sub SetJoinType(ByVal kind As JoinType)
 		If kind >= JoinType.INNER_JOIN And kind <= JoinType.FULL_JOIN Then
@@ -395,17 +385,13 @@ Public NotInheritable Class QueryBuilder
 		End If
 	End Sub
 	Public Function GetStatementType() As StatementType
-		Dim result As StatementType
-		result = statementKind
-		GetStatementType = result
+		Return statementKind
 	End Function
 	Public Sub SetStatementType(ByVal kind As StatementType)
 		statementKind = IIf(kind <= StatementType.TYPE_SELECTDISTINCT, kind, StatementType.TYPE_SELECT)
 	End Sub
 	Public Function GetSqlSyntax() As SqlSyntax
-		Dim result As SqlSyntax
-		result = syntax
-		GetSqlSyntax = result
+		Return syntax
 	End Function
 	Public Sub SetSqlSyntax(ByVal value As SqlSyntax)
 		If value = SqlSyntax.SERVER_INGRES Or value = SqlSyntax.SERVER_SYBASE Then
@@ -414,18 +400,16 @@ Public NotInheritable Class QueryBuilder
 	End Sub
 	Public Function BuildSql() As String
 		BuildStatement()
-		Dim result As String
-		result = sqlText
-		BuildSql = result
+		Return sqlText
 	End Function
-	Public Function GetColumnCount() As Long
+	Public Function GetTableCount() As Long
 		Dim result As Long
 		If tables.Count = 0 Then
 			result = CountSourceTables()
 		Else
 			result = tables.Count
 		End If
-		GetColumnCount = result
+		GetTableCount = result
 	End Function
 	Private Function GetWildcard() As String
 		GetWildcard = IIf(syntax = SqlSyntax.SERVER_INGRES, ResourceStrings.GetString(320267533), ResourceStrings.GetString(320267525))
@@ -657,7 +641,6 @@ Public NotInheritable Class QueryBuilder
 		Return CType(distinct.ToArray(GetType(String)), String())
 	End Function
 	Private Function FormatName(ByVal name As String) As String
-		Dim result As String
 		Dim index As Integer
 		Dim formatted As String
 		formatted = String.Empty
@@ -681,8 +664,7 @@ Public NotInheritable Class QueryBuilder
 			If InStr(formatted, ResourceStrings.GetString(320267448), CompareMethod.Text) > 0 And InStr(formatted, ResourceStrings.GetString(320266905), CompareMethod.Text) = 0 _
 				And Left(formatted, 1) <> ResourceStrings.GetString(320266897) And quoteNames Then formatted = ResourceStrings.GetString(320266897) & formatted & ResourceStrings.GetString(320267113)
 		End If
-		result = formatted
-		Return result
+		Return formatted
 	End Function
 	Private Function QuoteString(ByVal text As String) As String
 		Dim result As String
@@ -697,7 +679,6 @@ Public NotInheritable Class QueryBuilder
 		names = New ArrayList
 		Dim distinct() As Object
 		Dim count As Long
-		Dim result As Long
 		If fromClause <> String.Empty Then
 			parts = Split(fromClause, ResourceStrings.GetString(320267448))
 			names.Add(parts(0))
@@ -716,8 +697,7 @@ Public NotInheritable Class QueryBuilder
 				count = UBound(distinct) + 1
 			End If
 		End If
-		result = count
-		CountSourceTables = result
+		Return count
 	End Function
 	Private Function ContainsTable(ByVal name As String) As Boolean
 		Dim found As Boolean
@@ -736,7 +716,7 @@ Public NotInheritable Class QueryBuilder
 		Select Case comparison
 			Case ComparisonOperator.Compare_Equal
 				text = ResourceStrings.GetString(320267077)
-			Case ComparisonOperator.Compare_EqualNoCase, ComparisonOperator.Compare_Like, ComparisonOperator.Compare_LikeNoCase
+			Case ComparisonOperator.Compare_Contains, ComparisonOperator.Compare_BeginsWith, ComparisonOperator.Compare_EndsWith
 				text = ResourceStrings.GetString(320267101)
 			Case ComparisonOperator.Compare_Less
 				text = ResourceStrings.GetString(320267088)

@@ -374,7 +374,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub FilterLibrary()
         Dim xmlquery As New QueryBuilder, qdata As New DataSet
         Dim filtertext As String = Me.SearchTextBox.Text
-        Dim filtertype As QueryBuilder.ComparisonOperator = QueryBuilder.ComparisonOperator.Compare_EqualNoCase, sp As String, ep As String
+        Dim filtertype As QueryBuilder.ComparisonOperator = QueryBuilder.ComparisonOperator.Compare_Contains, sp As String, ep As String
 
         ' Markers are parsed only when the text has at least two characters. A single character is
         ' searched as typed, with MatchIn.
@@ -386,14 +386,14 @@ Partial Public Class frmAutoplusDJ
             ' MatchEndsWith. A marker at both ends selects MatchIn. Markers are stripped in every
             ' case, so text that is only two markers becomes an empty search.
             If sp = StringsPelsaNix.PelsaNix_022 And ep <> StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.Compare_Like
+                filtertype = QueryBuilder.ComparisonOperator.Compare_BeginsWith
                 filtertext = Mid(filtertext, 2)
             ElseIf ep = StringsPelsaNix.PelsaNix_022 And sp <> StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.Compare_LikeNoCase
+                filtertype = QueryBuilder.ComparisonOperator.Compare_EndsWith
                 filtertext = Mid(filtertext, 1, filtertext.Length - 1)
             End If
             If sp = StringsPelsaNix.PelsaNix_022 And ep = StringsPelsaNix.PelsaNix_022 Then
-                filtertype = QueryBuilder.ComparisonOperator.Compare_EqualNoCase
+                filtertype = QueryBuilder.ComparisonOperator.Compare_Contains
                 filtertext = Mid(filtertext, 2, filtertext.Length - 2)
             End If
 

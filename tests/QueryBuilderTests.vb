@@ -17,8 +17,8 @@ Public Class QueryBuilderTests
         q.AddTable("song")
         q.AddColumn("title", String.Empty)
         q.AddColumn("artist", String.Empty)
-        q.AddCriteria("title", "abc", String.Empty, QueryBuilder.ComparisonOperator.Compare_EqualNoCase, QueryBuilder.ConnectorType.LOGIC_OR)
-        q.AddCriteria("artist", "abc", String.Empty, QueryBuilder.ComparisonOperator.Compare_EqualNoCase, QueryBuilder.ConnectorType.LOGIC_OR)
+        q.AddCriteria("title", "abc", String.Empty, QueryBuilder.ComparisonOperator.Compare_Contains, QueryBuilder.ConnectorType.LOGIC_OR)
+        q.AddCriteria("artist", "abc", String.Empty, QueryBuilder.ComparisonOperator.Compare_Contains, QueryBuilder.ConnectorType.LOGIC_OR)
         q.AddOrderBy("title", True, String.Empty)
         Dim matchIn As String = K(320267448) & K(320267101) & K(320267448) & Quote(K(320267525) & "abc" & K(320267525))
         Dim expected As String = K(320267549) & "title" & K(320267748) & K(320267448) & "artist" & K(320267448) & K(320267772) & "song" &
@@ -32,9 +32,9 @@ Public Class QueryBuilderTests
     Public Sub CriteriaWrapTextForBeginsAndEndsWithAndLeaveNumbersUnquoted()
         Dim q As New QueryBuilder
         q.AddTable("song")
-        q.AddCriteria("title", "ab", String.Empty, QueryBuilder.ComparisonOperator.Compare_Like, QueryBuilder.ConnectorType.LOGIC_AND)
-        q.AddCriteria("artist", "cd", String.Empty, QueryBuilder.ComparisonOperator.Compare_LikeNoCase, QueryBuilder.ConnectorType.LOGIC_AND)
-        q.AddCriteria("bpm", 120, "s", QueryBuilder.ComparisonOperator.Compare_EqualNoCase, QueryBuilder.ConnectorType.LOGIC_AND)
+        q.AddCriteria("title", "ab", String.Empty, QueryBuilder.ComparisonOperator.Compare_BeginsWith, QueryBuilder.ConnectorType.LOGIC_AND)
+        q.AddCriteria("artist", "cd", String.Empty, QueryBuilder.ComparisonOperator.Compare_EndsWith, QueryBuilder.ConnectorType.LOGIC_AND)
+        q.AddCriteria("bpm", 120, "s", QueryBuilder.ComparisonOperator.Compare_Contains, QueryBuilder.ConnectorType.LOGIC_AND)
         Dim where As String = K(320266951) & K(320266815) & "title" & K(320267448) & K(320267101) & K(320267448) & Quote("ab" & K(320267525)) & K(320266804) &
             K(320266971) & K(320266815) & "artist" & K(320267448) & K(320267101) & K(320267448) & Quote(K(320267525) & "cd") & K(320266804) &
             K(320266971) & K(320266815) & "s" & K(320267484) & "bpm" & K(320267448) & K(320267077) & K(320267448) & "120" & K(320266804)
