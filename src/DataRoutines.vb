@@ -343,7 +343,6 @@ Module DataRoutines
         Catch ex As Exception
         Finally
             cmdCreate.Dispose()
-            cmdCreate.Dispose()
         End Try
     End Sub
 
@@ -474,20 +473,19 @@ Module DataRoutines
     Public Function HasNameEntry(name As String) As Boolean
         Dim existsCmd As New SQLite.SQLiteCommand("select exists (select * from [grouping] where groupingname = @groupingname)", Connection)
         existsCmd.Parameters.AddWithValue("@groupingname", name)
-        ' EXISTS gives 0 or 1. VB turns True into -1, and CBool(-1) and CBool(0) give back True
-        ' and False.
-        Dim test As Integer = CInt(Convert.ToBoolean(existsCmd.ExecuteScalar()))
+        ' EXISTS gives 0 or 1, which Convert.ToBoolean reads as False or True.
+        Dim exists As Boolean = Convert.ToBoolean(existsCmd.ExecuteScalar())
         existsCmd.Dispose()
-        Return CBool(test)
+        Return exists
     End Function
 
     Public Function GetIdByName(name As String) As Integer
         Dim existsCmd As New SQLite.SQLiteCommand("select groupingID from [grouping] where groupingname = @groupingname", Connection)
         existsCmd.Parameters.AddWithValue("@groupingname", name)
-        Dim test As Object = existsCmd.ExecuteScalar
+        Dim id As Object = existsCmd.ExecuteScalar
         existsCmd.Dispose()
-        If test IsNot Nothing AndAlso Not IsDBNull(test) Then
-            Return Convert.ToInt32(test)
+        If id IsNot Nothing AndAlso Not IsDBNull(id) Then
+            Return Convert.ToInt32(id)
         End If
 
         Return -1
@@ -496,11 +494,10 @@ Module DataRoutines
     Public Function IsRecordPresent(group As Integer) As Boolean
         Dim existsCmd As New SQLite.SQLiteCommand(ResourceStrings.GetString(320262857), Connection)
         existsCmd.Parameters.AddWithValue(ResourceStrings.GetString(320262798), group)
-        ' The 0 or 1 scalar makes the same round trip as in HasNameEntry: True becomes -1, then
-        ' True again.
-        Dim test As Integer = CInt(Convert.ToBoolean(existsCmd.ExecuteScalar()))
+        ' The 0 or 1 scalar is read as in HasNameEntry.
+        Dim exists As Boolean = Convert.ToBoolean(existsCmd.ExecuteScalar())
         existsCmd.Dispose()
-        Return CBool(test)
+        Return exists
     End Function
 
     Public Function IsGuidPresent(id As Guid, transaction As SQLite.SQLiteTransaction) As Boolean
@@ -511,21 +508,21 @@ Module DataRoutines
         ' Pass the open transaction, or Nothing outside one. The GUID is sent as Guid.ToString()
         ' text: lowercase hex in hyphenated 8-4-4-4-12 groups.
         existsCmd.Parameters.AddWithValue(ResourceStrings.GetString(320262798), id.ToString())
-        Dim test As Integer = CInt(Convert.ToBoolean(existsCmd.ExecuteScalar()))
+        Dim exists As Boolean = Convert.ToBoolean(existsCmd.ExecuteScalar())
         existsCmd.Dispose()
-        Return CBool(test)
+        Return exists
     End Function
 
-    Public Function GetStringById(gID As Integer) As String
+    Public Function GetFilenameById(songId As Integer) As String
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320262985), Connection)
-        cmdG.Parameters.AddWithValue(ResourceStrings.GetString(320262798), gID)
-        Dim test As Object = cmdG.ExecuteScalar()
+        cmdG.Parameters.AddWithValue(ResourceStrings.GetString(320262798), songId)
+        Dim filename As Object = cmdG.ExecuteScalar()
         cmdG.Dispose()
 
         ' A missing row and a NULL both give an empty string, since Convert.ToString(Nothing) is
         ' empty as well.
-        If Not IsDBNull(test) Then
-            Return Convert.ToString(test)
+        If Not IsDBNull(filename) Then
+            Return Convert.ToString(filename)
         End If
         Return String.Empty
 
@@ -534,10 +531,10 @@ Module DataRoutines
     Public Function IsFlagSet(recordID As Integer) As Boolean
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320262922), Connection)
         cmdG.Parameters.AddWithValue(ResourceStrings.GetString(320262798), recordID)
-        Dim test As Object = cmdG.ExecuteScalar()
+        Dim flag As Object = cmdG.ExecuteScalar()
         cmdG.Dispose()
         ' A missing row and a NULL both read as False.
-        Return Not IsDBNull(test) AndAlso Convert.ToBoolean(test)
+        Return Not IsDBNull(flag) AndAlso Convert.ToBoolean(flag)
     End Function
 
     Public Function TrimAfterLastSeparator(FilenameToStrip As String) As String
@@ -697,11 +694,11 @@ Module DataRoutines
         Return New Date(1970, 1, 1)
     End Function
 
-    Public Sub UpdateSongDouble(songID As Integer, duration As Double)
+    Public Sub UpdateSongBpm(songID As Integer, bpm As Double)
         Dim cmdSng As New SQLite.SQLiteCommand(ResourceStrings.GetString(320266162), Connection)
 
         With cmdSng.Parameters
-            .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265339), duration))
+            .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265339), bpm))
             .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), songID))
         End With
 
@@ -711,16 +708,16 @@ Module DataRoutines
 
     End Sub
 
-    Public Sub UpdateSongRange(songID As Integer, start As Double, stop1 As Double)
+    Public Sub UpdateSongRange(songID As Integer, start As Double, mix As Double)
         Dim cmdSng As New SQLite.SQLiteCommand(ResourceStrings.GetString(320265294), Connection)
 
         With cmdSng.Parameters
             .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265469), start))
-            .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265422), stop1))
+            .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265422), mix))
             .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), songID))
         End With
 
-        ' Errors are shown in a message box and not thrown, unlike UpdateSongDouble.
+        ' Errors are shown in a message box and not thrown, unlike UpdateSongBpm.
         Try
             cmdSng.ExecuteNonQuery()
         Catch ex As Exception
@@ -739,7 +736,7 @@ Module DataRoutines
             .Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), songID))
         End With
 
-        ' Errors are shown in a message box and not thrown, unlike UpdateSongDouble.
+        ' Errors are shown in a message box and not thrown, unlike UpdateSongBpm.
         Try
             cmdSng.ExecuteNonQuery()
         Catch ex As Exception
@@ -795,22 +792,22 @@ Module DataRoutines
     End Function
 
     Public Function GetCategoryName(groupID As Integer) As String
-        Dim test As String
+        Dim name As String
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320264800), Connection)
         cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), groupID))
         ' No matching row gives Nothing.
-        test = CType(cmdG.ExecuteScalar, String)
+        name = CType(cmdG.ExecuteScalar, String)
         cmdG.Dispose()
-        Return test
+        Return name
     End Function
 
     Public Function GetCountForId(groupID As Integer) As Integer
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320264790), Connection)
         cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), groupID))
         ' No matching row gives 0.
-        Dim test As Integer = CType(cmdG.ExecuteScalar, Integer)
+        Dim count As Integer = CType(cmdG.ExecuteScalar, Integer)
         cmdG.Dispose()
-        Return test
+        Return count
     End Function
 
 #End Region

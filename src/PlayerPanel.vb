@@ -1484,7 +1484,7 @@ Public NotInheritable Class PlayerPanel
         ' _filePath must not be Nothing here because .Length is read. LoadSlot and Load set it to
         ' String.Empty first.
         If _filePath.Length = 0 Then
-            _filePath = PelsaNix.DataRoutines.GetStringById(_songId)
+            _filePath = PelsaNix.DataRoutines.GetFilenameById(_songId)
         Else
             If System.IO.File.Exists(_filePath) Then
                 _songId = PelsaNix.DataRoutines.GetIdByName(_filePath)
@@ -1870,7 +1870,7 @@ Public NotInheritable Class PlayerPanel
 
         SetTimeTextSafe(String.Format("{0}bpm", Bpm))
 
-        PelsaNix.DataRoutines.UpdateSongDouble(_songId, CDbl(Bpm))
+        PelsaNix.DataRoutines.UpdateSongBpm(_songId, CDbl(Bpm))
 
     End Sub
 

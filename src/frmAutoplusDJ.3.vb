@@ -235,7 +235,7 @@ Partial Public Class frmAutoplusDJ
         ' Every row is exported in grid order, whatever is selected. Ids are resolved before the
         ' dialog opens, so cancelling writes nothing.
         For Each r As iGRow In Me.DragTargetGrid.Rows
-            Dim pf As String = DataRoutines.GetStringById(CInt(r.Cells(StringsPelsaNix.PelsaNix_017).Value))
+            Dim pf As String = DataRoutines.GetFilenameById(CInt(r.Cells(StringsPelsaNix.PelsaNix_017).Value))
             idx.Add(pf)
         Next
 

@@ -648,7 +648,7 @@ Partial Public Class frmAutoplusDJ
 
     Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles TabMenuItem.Click
         Dim editor As New MetaEditor()
-        editor.Filename = DataRoutines.GetStringById(_contextSongId)
+        editor.Filename = DataRoutines.GetFilenameById(_contextSongId)
         editor.ShowDialog()
         editor.Close()
         editor.Dispose()
@@ -707,7 +707,7 @@ Partial Public Class frmAutoplusDJ
             ' File paths are collected in queue order before the dialog opens. An empty queue
             ' gives the encoder an empty list.
             For rowIndex As Integer = 0 To DragTargetGrid.Rows.Count - 1
-                files.Add(DataRoutines.GetStringById(CInt(DragTargetGrid.Cells(rowIndex, 0).Value)))
+                files.Add(DataRoutines.GetFilenameById(CInt(DragTargetGrid.Cells(rowIndex, 0).Value)))
             Next
         End If
 
