@@ -74,16 +74,16 @@ Public Class MetaEditor
         If Cue1NameTextBox.Text.Length = 0 Then Cue1NameTextBox.Text = ResourceStrings.GetString(320273388)
         If Cue2NameTextBox.Text.Length = 0 Then Cue2NameTextBox.Text = ResourceStrings.GetString(320273353)
         If Cue3NameTextBox.Text.Length = 0 Then Cue3NameTextBox.Text = ResourceStrings.GetString(320273313)
-        m_RefPosStart = m_Song.Start
-        m_StartPosMix = m_Song.Mix
+        m_StartMarker = m_Song.Start
+        m_MixMarker = m_Song.Mix
         m_MarkerCue1 = m_Song.CueMarker1
         m_MarkerCue2 = m_Song.CueMarker2
         m_MarkerCue3 = m_Song.CueMarker3
-        StartMarkerTextBox.Text = Utils.FixTimespan(m_RefPosStart, ResourceStrings.GetString(320271487))
+        StartMarkerTextBox.Text = Utils.FixTimespan(m_StartMarker, ResourceStrings.GetString(320271487))
         Cue1MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue1, ResourceStrings.GetString(320271487))
         Cue2MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue2, ResourceStrings.GetString(320271487))
         Cue3MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue3, ResourceStrings.GetString(320271487))
-        MixMarkerTextBox.Text = Utils.FixTimespan(m_StartPosMix, ResourceStrings.GetString(320271487))
+        MixMarkerTextBox.Text = Utils.FixTimespan(m_MixMarker, ResourceStrings.GetString(320271487))
         m_LevelReference = m_Song.LevelReference
         ' The knob holds the level in hundredths, so 1.25 becomes 125. The designer Maximum of
         ' 1000 covers levels up to 10.0.
@@ -120,7 +120,7 @@ Public Class MetaEditor
     ''' The database row is updated before the file tags are written. A failed tag save leaves the
     ''' database change in place.
     ''' </summary>
-    Private Sub SaveToDals()
+    Private Sub SaveToDatabaseAndTags()
         Dim sqlcmd As New SQLiteCommand(ResourceStrings.GetString(320247728), DataRoutines.Connection)
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247110), TitleTextBox.Text))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247131), ArtistTextBox.Text))
@@ -130,8 +130,8 @@ Public Class MetaEditor
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247047), IndustryNumberTextBox.Text))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247063), CommentTextBox.Text))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320265339), BpmTextBox.Text))
-        sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247271), m_RefPosStart))
-        sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247245), m_StartPosMix))
+        sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247271), m_StartMarker))
+        sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247245), m_MixMarker))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247253), m_MarkerCue1))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247227), m_MarkerCue2))
         sqlcmd.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247169), m_MarkerCue3))
@@ -165,8 +165,8 @@ Public Class MetaEditor
 
         ' The row is read back after the update, so SongStorage gets the stored values rather than
         ' the raw form fields.
-        Dim m_SelectedSong As DataRoutines.Song = DataRoutines.LoadSongByFilename(m_Filename)
-        SongStorage.SaveSong(m_SelectedSong)
+        Dim savedSong As DataRoutines.Song = DataRoutines.LoadSongByFilename(m_Filename)
+        SongStorage.SaveSong(savedSong)
     End Sub
 
     Private m_decoderHandle As Integer
@@ -220,11 +220,11 @@ Public Class MetaEditor
     End Sub
 
     Private Sub SaveButton_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
-        ' The stream is freed before SaveToDals opens the file for writing. Zeroing the handle
-        ' makes FormClosing skip a second free.
+        ' The stream is freed before SaveToDatabaseAndTags opens the file for writing. Zeroing the
+        ' handle makes FormClosing skip a second free.
         Bass.BASS_StreamFree(m_decoderHandle)
         m_decoderHandle = 0
-        SaveToDals()
+        SaveToDatabaseAndTags()
         Me.Close()
     End Sub
 
@@ -233,7 +233,7 @@ Public Class MetaEditor
     ''' Draws the playhead as a transparent overlay in Image, on top of the waveform in
     ''' BackgroundImage. A length of 0 or a negative position removes the overlay.
     ''' </summary>
-    Private Sub DoPaint(position As Long, length As Long)
+    Private Sub DrawPlayhead(position As Long, length As Long)
         Dim pColor As Color = Color.Yellow
 
         If WaveformPictureBox Is Nothing Then
@@ -354,11 +354,11 @@ Public Class MetaEditor
         Dim waveFile As String = Mid(audioFile, 1, audioFile.Length - 3) & ResourceStrings.GetString(320246606)
         If File.Exists(waveFile) Then
             If m_waveForm.WaveFormLoadFromFile(waveFile) Then
-                Dim ft As Font = New Font(ResourceStrings.GetString(320273194), 8, FontStyle.Bold)
-                m_waveForm.MarkerFont = ft
+                Dim markerFont As Font = New Font(ResourceStrings.GetString(320273194), 8, FontStyle.Bold)
+                m_waveForm.MarkerFont = markerFont
                 m_waveForm.ClearAllMarker()
-                m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_RefPosStart)
-                m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_StartPosMix)
+                m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_StartMarker)
+                m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
                 ' A cue at 0 counts as unset and gets no marker. Start and mix are always drawn.
                 If m_MarkerCue1 <> 0 Then
                     If Cue1NameTextBox.Text.Length = 0 Then
@@ -402,15 +402,15 @@ Public Class MetaEditor
             m_waveForm.ClearAllMarker()
 
             ' get the cue points
-            m_waveForm.GetCuePoints(m_RefPosStart, m_StartPosMix, AppSettings.Current.startMarkerThreshold, AppSettings.Current.mixMarkerThreshold)
+            m_waveForm.GetCuePoints(m_StartMarker, m_MixMarker, AppSettings.Current.startMarkerThreshold, AppSettings.Current.mixMarkerThreshold)
 
-            Dim ft As New Font(ResourceStrings.GetString(320273194), 8, FontStyle.Bold)
-            StartMarkerTextBox.Text = Utils.FixTimespan(m_RefPosStart, ResourceStrings.GetString(320271487))
-            MixMarkerTextBox.Text = Utils.FixTimespan(m_StartPosMix, ResourceStrings.GetString(320271487))
+            Dim markerFont As New Font(ResourceStrings.GetString(320273194), 8, FontStyle.Bold)
+            StartMarkerTextBox.Text = Utils.FixTimespan(m_StartMarker, ResourceStrings.GetString(320271487))
+            MixMarkerTextBox.Text = Utils.FixTimespan(m_MixMarker, ResourceStrings.GetString(320271487))
 
-            m_waveForm.MarkerFont = ft
-            m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_RefPosStart)
-            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_StartPosMix)
+            m_waveForm.MarkerFont = markerFont
+            m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_StartMarker)
+            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
             If m_MarkerCue1 <> 0 Then
                 If Cue1NameTextBox.Text.Length = 0 Then
                     Cue1NameTextBox.Text = ResourceStrings.GetString(320273388)
@@ -457,8 +457,8 @@ Public Class MetaEditor
     ''' </summary>
     Private Sub DoPaint()
         If WaveformPictureBox.InvokeRequired Then
-            Dim d As New WaveformRefreshHandler(AddressOf DoPaint)
-            WaveformPictureBox.Invoke(d)
+            Dim refresh As New WaveformRefreshHandler(AddressOf DoPaint)
+            WaveformPictureBox.Invoke(refresh)
         Else
             Try
                 'here we set the waveform as a background image
@@ -480,8 +480,8 @@ Public Class MetaEditor
     Private Sub MetaEditor_DoubleClick(sender As Object, e As EventArgs) Handles Me.DoubleClick
         Dim tracks As SearchEnvelope = SongLookup.GetSongSearch(TitleTextBox.Text, ArtistTextBox.Text)
         If tracks.response.songs.Count >= 1 Then
-            Dim k As String = tracks.response.songs(0).SongId
-            Dim meta As AnalysisEnvelope = SongLookup.GetSongInfo(k)
+            Dim songId As String = tracks.response.songs(0).SongId
+            Dim meta As AnalysisEnvelope = SongLookup.GetSongInfo(songId)
             IndustryNumberTextBox.Text = CStr(meta.response.songs(0).audio_summary.energy)
         End If
     End Sub
@@ -536,20 +536,20 @@ Public Class MetaEditor
     ''' are not checked. "02:35.40" gives 2 min, 35 s and 400 ms, which is 155.4 s.
     ''' </summary>
     Private Function ParseMaskedToSpan(maskedText As String) As Double
-        Dim seconds As Double
+        Dim hundredths As Double
         Dim min As Double = 0.0
         Dim sec As Double = 0.0
-        seconds = 0.0
+        hundredths = 0.0
 
         Dim result As Double
         Try
             min = Convert.ToDouble(maskedText.Substring(0, 2))
             sec = Convert.ToDouble(maskedText.Substring(3, 2))
-            seconds = Convert.ToDouble(maskedText.Substring(6, 2))
+            hundredths = Convert.ToDouble(maskedText.Substring(6, 2))
 
             ' The hundredths are multiplied by 10 to give milliseconds. TimeSpan carries overflow,
             ' so "00:75.00" gives 75 s.
-            Dim ts As New TimeSpan(0, 0, CInt(min), CInt(sec), CInt(seconds * 10))
+            Dim ts As New TimeSpan(0, 0, CInt(min), CInt(sec), CInt(hundredths * 10))
             result = ts.TotalSeconds
         Catch ex As Exception
             result = 0
@@ -557,8 +557,8 @@ Public Class MetaEditor
         Return result
     End Function
 
-    Private m_RefPosStart As Double
-    Private m_StartPosMix As Double
+    Private m_StartMarker As Double
+    Private m_MixMarker As Double
     Private m_MarkerCue1 As Double
     Private m_MarkerCue2 As Double
     Private m_MarkerCue3 As Double
@@ -568,9 +568,9 @@ Public Class MetaEditor
     ''' The marker only takes the typed value when the box loses focus, and not while typing.
     ''' </summary>
     Private Sub StartMarkerTextBox_LostFocus(sender As Object, e As EventArgs) Handles StartMarkerTextBox.LostFocus
-        m_RefPosStart = ParseMaskedToSpan(StartMarkerTextBox.Text)
+        m_StartMarker = ParseMaskedToSpan(StartMarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
-            m_waveForm.AddMarker(ResourceStrings.GetString(320246556), m_RefPosStart)
+            m_waveForm.AddMarker(ResourceStrings.GetString(320246556), m_StartMarker)
             DoPaint()
         End If
     End Sub
@@ -612,9 +612,9 @@ Public Class MetaEditor
     End Sub
 
     Private Sub MixMarkerTextBox_LostFocus(sender As Object, e As EventArgs) Handles MixMarkerTextBox.LostFocus
-        m_StartPosMix = ParseMaskedToSpan(MixMarkerTextBox.Text)
+        m_MixMarker = ParseMaskedToSpan(MixMarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
-            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_StartPosMix)
+            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
             DoPaint()
         End If
     End Sub
@@ -628,7 +628,7 @@ Public Class MetaEditor
             BassMix.BASS_Mixer_ChannelPause(m_decoderHandle)
             SetControlPropertyThreadSafe(PlayPictureBox, ResourceStrings.GetString(320253258), True)
             SetControlPropertyThreadSafe(PausePictureBox, ResourceStrings.GetString(320253258), False)
-            DoPaint(0L, Bass.BASS_ChannelGetLength(m_decoderHandle, BASSMode.BASS_POS_BYTES))
+            DrawPlayhead(0L, Bass.BASS_ChannelGetLength(m_decoderHandle, BASSMode.BASS_POS_BYTES))
             m_waveForm.ColorBackground = Color.Black
             DoPaint()
             PlaybackTimer.Enabled = False
@@ -638,7 +638,7 @@ Public Class MetaEditor
     Private Sub PlayPictureBox_Click(sender As Object, e As EventArgs) Handles PlayPictureBox.Click
         If Not m_decoderHandle = 0 Then
             ' Playback always restarts at the start marker, not at the paused position.
-            Bass.BASS_ChannelSetPosition(m_decoderHandle, Bass.BASS_ChannelSeconds2Bytes(m_decoderHandle, m_RefPosStart))
+            Bass.BASS_ChannelSetPosition(m_decoderHandle, Bass.BASS_ChannelSeconds2Bytes(m_decoderHandle, m_StartMarker))
             BassMix.BASS_Mixer_ChannelPlay(m_decoderHandle)
             PlayPictureBox.Enabled = False
             PausePictureBox.Enabled = True
@@ -653,7 +653,7 @@ Public Class MetaEditor
     Private Sub PlaybackTimer_Tick(sender As Object, e As EventArgs) Handles PlaybackTimer.Tick
         ' Runs every 40 ms, about 25 redraws per second.
         Dim pos As Long = Bass.BASS_ChannelGetPosition(m_decoderHandle, BASSMode.BASS_POS_BYTES)
-        DoPaint(pos, Bass.BASS_ChannelGetLength(m_decoderHandle, BASSMode.BASS_POS_BYTES))
+        DrawPlayhead(pos, Bass.BASS_ChannelGetLength(m_decoderHandle, BASSMode.BASS_POS_BYTES))
     End Sub
 
     Private Sub WaveformPictureBox_Click(sender As Object, e As EventArgs) Handles WaveformPictureBox.Click
@@ -680,18 +680,18 @@ Public Class MetaEditor
     ''' </summary>
     Private Sub SetStartButton_Click(sender As Object, e As EventArgs) Handles SetStartButton.Click
         If BassMix.BASS_Mixer_ChannelIsActive(m_decoderHandle) = BASSActive.BASS_ACTIVE_PLAYING Then
-            m_RefPosStart = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
-            StartMarkerTextBox.Text = Utils.FixTimespan(m_RefPosStart, ResourceStrings.GetString(320271487))
-            m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_RefPosStart)
+            m_StartMarker = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
+            StartMarkerTextBox.Text = Utils.FixTimespan(m_StartMarker, ResourceStrings.GetString(320271487))
+            m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_StartMarker)
             DoPaint()
         End If
     End Sub
 
     Private Sub SetMixButton_Click(sender As Object, e As EventArgs) Handles SetMixButton.Click
         If BassMix.BASS_Mixer_ChannelIsActive(m_decoderHandle) = BASSActive.BASS_ACTIVE_PLAYING Then
-            m_StartPosMix = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
-            MixMarkerTextBox.Text = Utils.FixTimespan(m_StartPosMix, ResourceStrings.GetString(320271487))
-            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_StartPosMix)
+            m_MixMarker = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
+            MixMarkerTextBox.Text = Utils.FixTimespan(m_MixMarker, ResourceStrings.GetString(320271487))
+            m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
             DoPaint()
         End If
     End Sub
@@ -728,18 +728,18 @@ Public Class MetaEditor
     ''' are left as they are.
     ''' </summary>
     Private Sub NormalizeButton_Click(sender As Object, e As EventArgs) Handles NormalizeButton.Click
-        Dim levelcheck As Single
+        Dim peakLevel As Single
 
-        m_LevelReference = m_waveForm.GetNormalizationGain(-1, -1, levelcheck)
+        m_LevelReference = m_waveForm.GetNormalizationGain(-1, -1, peakLevel)
         m_waveForm.GainFactor = m_LevelReference
-        m_waveForm.GetCuePoints(m_RefPosStart, m_StartPosMix, AppSettings.Current.startMarkerThreshold,
+        m_waveForm.GetCuePoints(m_StartMarker, m_MixMarker, AppSettings.Current.startMarkerThreshold,
                                 AppSettings.Current.mixMarkerThreshold)
 
-        StartMarkerTextBox.Text = Utils.FixTimespan(m_RefPosStart, ResourceStrings.GetString(320271487))
-        m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_RefPosStart)
+        StartMarkerTextBox.Text = Utils.FixTimespan(m_StartMarker, ResourceStrings.GetString(320271487))
+        m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_StartMarker)
 
-        MixMarkerTextBox.Text = Utils.FixTimespan(m_StartPosMix, ResourceStrings.GetString(320271487))
-        m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_StartPosMix)
+        MixMarkerTextBox.Text = Utils.FixTimespan(m_MixMarker, ResourceStrings.GetString(320271487))
+        m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
 
         GainKnob.Value = CInt(m_LevelReference * 100)
         GainKnob.Text = String.Format(ResourceStrings.GetString(320247565), Utils.LevelToDB(m_LevelReference, 1.0))

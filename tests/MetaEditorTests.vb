@@ -80,7 +80,7 @@ Public Class MetaEditorTests
                 editor.StartMarkerTextBox.Mask = "00:00.00"
                 editor.StartMarkerTextBox.Text = text
                 MainWindowTests.Raise(editor.StartMarkerTextBox, "OnLostFocus", EventArgs.Empty)
-                Assert.Equal(0.0, CDbl(GetType(MetaEditor).GetField("m_RefPosStart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(editor)))
+                Assert.Equal(0.0, CDbl(GetType(MetaEditor).GetField("m_StartMarker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(editor)))
             Next
             editor.Close()
         End Using
