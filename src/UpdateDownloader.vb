@@ -5,35 +5,35 @@ Imports NLog
 
 Module UpdateDownloader
 
-    Private l As Logger = LogManager.GetLogger(ResourceStrings.GetString(320267391))
+    Private log As Logger = LogManager.GetLogger(ResourceStrings.GetString(320267391))
 
 
 #Region "Credentials"
 
-    Private _Part1 As String
-    Private _Part2 As String
-    Private _Part3 As String
-    Private srcObject As PelsaNix.GalmedexLibraryService.GalmedexLibrarySoapClient
+    Private _accessKey As String
+    Private _secretKey As String
+    Private _bucketName As String
+    Private client As PelsaNix.GalmedexLibraryService.GalmedexLibrarySoapClient
 
     ''' <summary>
     ''' Credentials are requested again on every download.
     ''' </summary>
     Private Sub GetCredentials()
 
-        l.Debug(ResourceStrings.GetString(320267340))
+        log.Debug(ResourceStrings.GetString(320267340))
 
-        srcObject = New PelsaNix.GalmedexLibraryService.GalmedexLibrarySoapClient
+        client = New PelsaNix.GalmedexLibraryService.GalmedexLibrarySoapClient
 
-        Dim SiteGuid As Guid = srcObject.Request_SiteID_FromHash(TripleDesCipher.Encrypt(AppSettings.CurrentEndPoint.EndPointCode.ToString))
+        Dim SiteGuid As Guid = client.Request_SiteID_FromHash(TripleDesCipher.Encrypt(AppSettings.CurrentEndPoint.EndPointCode.ToString))
 
         Dim cred As New PelsaNix.GalmedexLibraryService.Credential
 
-        cred = srcObject.Request_Credentials(SiteGuid)
+        cred = client.Request_Credentials(SiteGuid)
 
-        _Part1 = TripleDesCipher.Decrypt(cred.Part1).Trim()
-        _Part2 = TripleDesCipher.Decrypt(cred.Part2).Trim()
-        _Part3 = TripleDesCipher.Decrypt(cred.Part3).Trim()
-        srcObject = Nothing
+        _accessKey = TripleDesCipher.Decrypt(cred.Part1).Trim()
+        _secretKey = TripleDesCipher.Decrypt(cred.Part2).Trim()
+        _bucketName = TripleDesCipher.Decrypt(cred.Part3).Trim()
+        client = Nothing
 
     End Sub
 
@@ -42,28 +42,28 @@ Module UpdateDownloader
 
     Public Function DownloadFile(packagename As String) As Boolean
 
-        l.Debug(ResourceStrings.GetString(320267353))
+        log.Debug(ResourceStrings.GetString(320267353))
 
         GetCredentials()
 
-        l.Debug(ResourceStrings.GetString(320267323))
+        log.Debug(ResourceStrings.GetString(320267323))
 
 
-        ' _Part1 and _Part2 are the access key and secret key; the region is fixed.
-        Dim S3Client As TransferUtility = New TransferUtility(_Part1, _Part2, RegionEndpoint.EUWest1)
+        ' The region is fixed.
+        Dim S3Client As TransferUtility = New TransferUtility(_accessKey, _secretKey, RegionEndpoint.EUWest1)
 
         Try
 
-            ' Per the TransferUtility.Download signature, _Part3 is the bucket, and packagename is
-            ' both the object key and the local file name.
-            S3Client.Download(Path.Combine(AppSettings.CurrentEndPoint.UpdateBaseDirectory, packagename), _Part3, packagename)
+            ' Per the TransferUtility.Download signature, packagename is both the object key and the
+            ' local file name.
+            S3Client.Download(Path.Combine(AppSettings.CurrentEndPoint.UpdateBaseDirectory, packagename), _bucketName, packagename)
 
         Catch ex As Exception
-            l.InfoException(ResourceStrings.GetString(320267286) + ex.Message, ex)
+            log.InfoException(ResourceStrings.GetString(320267286) + ex.Message, ex)
             Return False
         End Try
 
-        l.Debug(ResourceStrings.GetString(320267508))
+        log.Debug(ResourceStrings.GetString(320267508))
 
 
         Dim filename As String = Path.Combine(AppSettings.CurrentEndPoint.UpdateBaseDirectory, packagename)
