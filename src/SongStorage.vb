@@ -4,20 +4,20 @@ Imports PelsaNix.DataRoutines
 
 Module SongStorage
 
-    Private Function Load(ByVal pslabel As String) As Song
+    Private Function Load(ByVal psFilename As String) As Song
         Dim lfs As System.IO.FileStream
-        If IO.File.Exists(pslabel) = True Then
-            lfs = New System.IO.FileStream(pslabel, IO.FileMode.Open)
+        If IO.File.Exists(psFilename) = True Then
+            lfs = New System.IO.FileStream(psFilename, IO.FileMode.Open)
             Try
-                Dim lo As Object
+                Dim loGraph As Object
 
                 Do
                     Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                     bf.Binder = New SongBinder()
-                    lo = bf.Deserialize(lfs)
+                    loGraph = bf.Deserialize(lfs)
 
-                    If lo.GetType() Is GetType(Song) Then
-                        Return CType(lo, Song)
+                    If loGraph.GetType() Is GetType(Song) Then
+                        Return CType(loGraph, Song)
                     End If
                 Loop While (lfs.Position < lfs.Length - 1)
             Finally
