@@ -32,9 +32,9 @@ Friend Module LibraryScanner
 
 		Else
 			'We only scan the specified directory. (Ie. We add a new folder to the musicpath table)
-			Dim worker2 As New Thread(AddressOf ProcessFolderChangeSingleSubFolder)
-			worker2.Priority = ThreadPriority.Normal
-			worker2.Start()
+			Dim worker As New Thread(AddressOf ProcessFolderChangeSingleSubFolder)
+			worker.Priority = ThreadPriority.Normal
+			worker.Start()
 
 		End If
 
@@ -54,12 +54,12 @@ Friend Module LibraryScanner
 		'Get a list of the files in the database
 		Dim DatabaseList As List(Of String) = PelsaNix.DataRoutines.GetNameList()
 		'Get a list of actual files
-		Dim FilelList As New List(Of String)
+		Dim FileList As New List(Of String)
 		' SyncFolderList holds folder paths separated by '|'. Empty segments, such as one left by
 		' a trailing separator, are skipped.
 		For Each foldername As String In AppSettings.Instance.SyncFolderList.Split(New Char() {"|"c})
 			If foldername.Length <> 0 Then
-				FilelList.AddRange(FileCollector.ListFilesRecursively(foldername))
+				FileList.AddRange(FileCollector.ListFilesRecursively(foldername))
 			End If
 		Next
 		'Begin a big transaction to add everything in
@@ -67,9 +67,9 @@ Friend Module LibraryScanner
 		'NOTE: records will only added to the database if the folders were marked as "sync" folders when added to the data store
 
 		'Get the files NOT in the library by subtracting the existing library files from Actual 
-		Dim NewFiles = FilelList.Except(DatabaseList)
+		Dim NewFiles = FileList.Except(DatabaseList)
 
-		log.Debug("Found {0} music files starting at the selected path", FilelList.Count)
+		log.Debug("Found {0} music files starting at the selected path", FileList.Count)
 
 		' One transaction covers the imports and both removal passes, and they are committed
 		' together at the end.
@@ -105,7 +105,7 @@ Friend Module LibraryScanner
 		DatabaseList = PelsaNix.DataRoutines.GetNameList()
 
 		'Remove folders which are no longer present from the musicPath table (and remove all their files - unless these are in a subfolder of a Sync Folder
-		Dim MissingFiles = DatabaseList.Except(FilelList)
+		Dim MissingFiles = DatabaseList.Except(FileList)
 		' Anything in the library that the folder walk did not find is removed, again only when
 		' its drive is present. This also drops tracks whose folder is no longer listed in
 		' SyncFolderList.
@@ -144,16 +144,16 @@ Friend Module LibraryScanner
 		'Get a list of the files in the database
 		Dim DatabaseList As List(Of String) = PelsaNix.DataRoutines.GetNameList()
 		'Get the files in the specified directory
-		Dim FilelList As New List(Of String)
-		FilelList.AddRange(FileCollector.ListFilesRecursively(PendingFolder))
-		log.Debug("Found {0} music files starting at the selected path", FilelList.Count)
+		Dim FileList As New List(Of String)
+		FileList.AddRange(FileCollector.ListFilesRecursively(PendingFolder))
+		log.Debug("Found {0} music files starting at the selected path", FileList.Count)
 		'Begin a big transaction to add everything in
 		Dim trans As SQLiteTransaction
 		trans = PelsaNix.DataRoutines.Connection.BeginTransaction
 
 		'Add files which are not yet in the library. The shared connection is not thread-safe, so
 		'each import takes its turn under a lock on the transaction.
-		Parallel.ForEach(FilelList, Sub(filename)
+		Parallel.ForEach(FileList, Sub(filename)
 										' This pass only adds tracks. Files deleted from this
 										' folder stay in the library until a full scan runs.
 										If Not DatabaseList.Contains(filename) Then
