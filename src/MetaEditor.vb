@@ -378,7 +378,7 @@ Public Class MetaEditor
                     End If
                     m_waveForm.AddMarker(Cue3NameTextBox.Text & ResourceStrings.GetString(320273328), m_MarkerCue3)
                 End If
-                DoPaint()
+                RefreshWaveform()
                 ' The stored start, mix and gain are kept on this path. Only a fresh render
                 ' replaces them with detected values.
                 m_waveForm.SyncPlayback(m_decoderHandle)
@@ -438,7 +438,7 @@ Public Class MetaEditor
             GainKnob.Value = CInt(m_LevelReference * 100)
             GainKnob.Text = String.Format(ResourceStrings.GetString(320247565), Utils.LevelToDB(m_LevelReference, 1.0))
 
-            DoPaint()
+            RefreshWaveform()
             m_waveForm.SyncPlayback(m_decoderHandle)
 
             ' An existing cache file is never overwritten here.
@@ -455,9 +455,9 @@ Public Class MetaEditor
     ''' Sets the waveform as the background image. It is marshalled to the UI thread because the
     ''' render callback can call it. If the bitmap fails, the background is cleared.
     ''' </summary>
-    Private Sub DoPaint()
+    Private Sub RefreshWaveform()
         If WaveformPictureBox.InvokeRequired Then
-            Dim refresh As New WaveformRefreshHandler(AddressOf DoPaint)
+            Dim refresh As New WaveformRefreshHandler(AddressOf RefreshWaveform)
             WaveformPictureBox.Invoke(refresh)
         Else
             Try
@@ -523,7 +523,7 @@ Public Class MetaEditor
         GainKnob.Text = String.Format(ResourceStrings.GetString(320247565), Utils.LevelToDB(m_LevelReference, 1.0))
         If Not IsNothing(m_waveForm) Then
             m_waveForm.GainFactor = m_LevelReference
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -571,7 +571,7 @@ Public Class MetaEditor
         m_StartMarker = ParseMaskedToSpan(StartMarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
             m_waveForm.AddMarker(ResourceStrings.GetString(320246556), m_StartMarker)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -582,7 +582,7 @@ Public Class MetaEditor
         m_MarkerCue1 = ParseMaskedToSpan(Cue1MarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
             m_waveForm.AddMarker(Cue1NameTextBox.Text & ResourceStrings.GetString(320273407), m_MarkerCue1)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -593,7 +593,7 @@ Public Class MetaEditor
         m_MarkerCue2 = ParseMaskedToSpan(Cue2MarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
             m_waveForm.AddMarker(Cue2NameTextBox.Text & ResourceStrings.GetString(320273368), m_MarkerCue2)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -604,7 +604,7 @@ Public Class MetaEditor
         m_MarkerCue3 = ParseMaskedToSpan(Cue3MarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
             m_waveForm.AddMarker(Cue3NameTextBox.Text & ResourceStrings.GetString(320273328), m_MarkerCue3)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -615,7 +615,7 @@ Public Class MetaEditor
         m_MixMarker = ParseMaskedToSpan(MixMarkerTextBox.Text)
         If m_waveForm IsNot Nothing Then
             m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -630,7 +630,7 @@ Public Class MetaEditor
             SetControlPropertyThreadSafe(PausePictureBox, ResourceStrings.GetString(320253258), False)
             DrawPlayhead(0L, Bass.BASS_ChannelGetLength(m_decoderHandle, BASSMode.BASS_POS_BYTES))
             m_waveForm.ColorBackground = Color.Black
-            DoPaint()
+            RefreshWaveform()
             PlaybackTimer.Enabled = False
         End If
     End Sub
@@ -646,7 +646,7 @@ Public Class MetaEditor
             ' A dark red background marks the preview as playing, and StopPlayback sets it back to
             ' black.
             m_waveForm.ColorBackground = Color.DarkRed
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -683,7 +683,7 @@ Public Class MetaEditor
             m_StartMarker = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
             StartMarkerTextBox.Text = Utils.FixTimespan(m_StartMarker, ResourceStrings.GetString(320271487))
             m_waveForm.AddMarker(ResourceStrings.GetString(320273213), m_StartMarker)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -692,7 +692,7 @@ Public Class MetaEditor
             m_MixMarker = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
             MixMarkerTextBox.Text = Utils.FixTimespan(m_MixMarker, ResourceStrings.GetString(320271487))
             m_waveForm.AddMarker(ResourceStrings.GetString(320273155), m_MixMarker)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -701,7 +701,7 @@ Public Class MetaEditor
             m_MarkerCue1 = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
             Cue1MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue1, ResourceStrings.GetString(320271487))
             m_waveForm.AddMarker(Cue1NameTextBox.Text & ResourceStrings.GetString(320273407), m_MarkerCue1)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -710,7 +710,7 @@ Public Class MetaEditor
             m_MarkerCue2 = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
             Cue2MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue2, ResourceStrings.GetString(320271487))
             m_waveForm.AddMarker(Cue2NameTextBox.Text & ResourceStrings.GetString(320273368), m_MarkerCue2)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -719,7 +719,7 @@ Public Class MetaEditor
             m_MarkerCue3 = Bass.BASS_ChannelBytes2Seconds(m_decoderHandle, Bass.BASS_ChannelGetPosition(m_decoderHandle))
             Cue3MarkerTextBox.Text = Utils.FixTimespan(m_MarkerCue3, ResourceStrings.GetString(320271487))
             m_waveForm.AddMarker(Cue3NameTextBox.Text & ResourceStrings.GetString(320273328), m_MarkerCue3)
-            DoPaint()
+            RefreshWaveform()
         End If
     End Sub
 
@@ -743,6 +743,6 @@ Public Class MetaEditor
 
         GainKnob.Value = CInt(m_LevelReference * 100)
         GainKnob.Text = String.Format(ResourceStrings.GetString(320247565), Utils.LevelToDB(m_LevelReference, 1.0))
-        DoPaint()
+        RefreshWaveform()
     End Sub
 End Class
