@@ -735,10 +735,8 @@ Public NotInheritable Class QueryBuilder
 	End Function
 	Private Function IsConvertible(ByVal value As Object) As Boolean
 		Dim result As Boolean
-		Dim knownTypes As Integer() = New Integer() {9, 36, 8192}
 		result = True
 		Dim index As Integer
-		UBound(knownTypes)
 		If TypeOf value Is Collection Then
 			Try
 				Dim item As Object
