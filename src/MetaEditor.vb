@@ -91,7 +91,7 @@ Public Class MetaEditor
         GainKnob.Text = String.Format(ResourceStrings.GetString(320247565), Utils.LevelToDB(m_LevelReference, 1.0))
         BpmTextBox.Text = String.Format(ResourceStrings.GetString(320247791), m_Song.BPM)
         ' Tags are read from m_Filename as given, without the default audio path fallback that
-        ' InitSingle uses.
+        ' CreatePreviewDecoder uses.
         Dim file = TagLib.File.Create(m_Filename)
         InfoLabel.Text = ResourceStrings.GetString(320247800) & file.Properties.AudioBitrate & ResourceStrings.GetString(320247752) & file.Properties.Description & ResourceStrings.GetString(320247771) & Utils.FixTimespan(file.Properties.Duration.TotalSeconds, ResourceStrings.GetString(320271487)) & ResourceStrings.GetString(320247718) & file.Properties.AudioSampleRate
         If file.Tag.Pictures.Count <> 0 Then
@@ -112,7 +112,7 @@ Public Class MetaEditor
             Next
         End If
         file.Dispose()
-        InitSingle(m_Filename)
+        CreatePreviewDecoder(m_Filename)
         LoadWaveForm(m_Filename)
     End Sub
 
@@ -178,7 +178,7 @@ Public Class MetaEditor
     ''' looked up under defaultAudioPath. A missing or empty file is only logged, and
     ''' m_decoderHandle stays 0.
     ''' </summary>
-    Private Sub InitSingle(audioFile As String)
+    Private Sub CreatePreviewDecoder(audioFile As String)
         If Not File.Exists(audioFile) Then
             audioFile = Path.Combine(AppSettings.Current.defaultAudioPath, audioFile)
         End If
