@@ -313,7 +313,6 @@ Public NotInheritable Class QueryBuilder
 		statementKind = StatementType.TYPE_SELECT
 	End Sub
 	Public Sub SetJoin(ByVal leftTable As String, ByVal leftField As String, ByVal rightTable As String, ByVal rightField As String, ByVal comparison As ComparisonOperator, ByVal kind As JoinType)
-		Dim requested As JoinType
 		Dim firstField, secondField As String
 		Dim firstTable As String = FormatName(leftTable)
 		Dim secondTable As String = FormatName(rightTable)
@@ -322,12 +321,11 @@ Public NotInheritable Class QueryBuilder
 		joinTables = firstTable & ResourceStrings.GetString(320267553) & secondTable
 		joinFields = firstField & ResourceStrings.GetString(320267553) & secondField
 		joinOperator = comparison
-		requested = kind
-		If requested <= 0 OrElse requested > 4 Then
+		If kind <= 0 OrElse kind > JoinType.FULL_JOIN Then
 			If joinKind = Nothing Then
 				joinKind = JoinType.INNER_JOIN
 			End If
-		ElseIf requested = JoinType.FULL_JOIN Then
+		ElseIf kind = JoinType.FULL_JOIN Then
 			joinKind = IIf(syntax = SqlSyntax.SERVER_SYBASE, JoinType.FULL_JOIN, IIf(joinKind = Nothing, JoinType.INNER_JOIN, joinKind))
 		Else
 			joinKind = kind
@@ -454,7 +452,7 @@ Public NotInheritable Class QueryBuilder
 						fieldParts = Split(joinFields, ResourceStrings.GetString(320267553), , CompareMethod.Text)
 						statement = statement & tableParts(0)
 						statement = statement & ResourceStrings.GetString(320267448)
-						If joinKind < 1 Or joinKind > 4 Then joinKind = JoinType.INNER_JOIN
+						If joinKind < JoinType.INNER_JOIN Or joinKind > JoinType.FULL_JOIN Then joinKind = JoinType.INNER_JOIN
 						Select Case joinKind
 							Case JoinType.INNER_JOIN
 								If syntax = SqlSyntax.SERVER_INGRES Then
@@ -511,7 +509,7 @@ Public NotInheritable Class QueryBuilder
 						fieldParts = Split(joinFields, ResourceStrings.GetString(320267553), , CompareMethod.Text)
 						statement = statement & tableParts(0)
 						statement = statement & ResourceStrings.GetString(320267448)
-						If joinKind < 1 Or joinKind > 4 Then joinKind = JoinType.INNER_JOIN
+						If joinKind < JoinType.INNER_JOIN Or joinKind > JoinType.FULL_JOIN Then joinKind = JoinType.INNER_JOIN
 						Select Case joinKind
 							Case JoinType.INNER_JOIN
 								If syntax = SqlSyntax.SERVER_INGRES Then
