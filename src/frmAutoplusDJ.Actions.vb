@@ -204,7 +204,7 @@ Partial Public Class frmAutoplusDJ
     ''' <summary>
     ''' Clears a QuickPlay button, per popup menu.
     ''' </summary>
-    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
+    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearPadMenuItem.Click
 
         _contextTarget.SetSongIndex(0)
         _contextTarget.SetTitleText(String.Empty)
@@ -222,7 +222,7 @@ Partial Public Class frmAutoplusDJ
         UpdateWindowTitle()
     End Sub
 
-    Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles GetMenuSettings.Click
+    Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles SettingsMenuItem.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._autoStartEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -379,7 +379,7 @@ Partial Public Class frmAutoplusDJ
         WaveContextMenu.Show(CType(sender, Control), e.Location)
     End Sub
 
-    Private Sub OnFirstFeatureClick(sender As Object, e As EventArgs) Handles ExportMenuItem.Click
+    Private Sub OnOpenPlaylistFileClick(sender As Object, e As EventArgs) Handles OpenPlaylistFileMenuItem.Click
         ' Each feature handler shows the same message and stops when IsFeatureLicensed returns
         ' True while that feature's flag is off.
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._telemetryEnabled Then
@@ -390,7 +390,7 @@ Partial Public Class frmAutoplusDJ
         OpenPlaylistFile()
     End Sub
 
-    Private Sub OnSecondFeatureClick(sender As Object, e As EventArgs) Handles ImportMenuItem.Click
+    Private Sub OnSavePlaylistFileClick(sender As Object, e As EventArgs) Handles SavePlaylistFileMenuItem.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._cacheEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -442,7 +442,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnExitClick(sender As Object, e As EventArgs) Handles ShuffleMenuItem.Click
+    Private Sub OnExitClick(sender As Object, e As EventArgs) Handles ExitMenuItem.Click
         If MsgBox(ResourceStrings.GetString(320256749), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ResourceStrings.GetString(320256754)) = MsgBoxResult.Yes Then
             Application.Exit()
         End If
@@ -458,7 +458,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnLoginClick(sender As Object, e As EventArgs) Handles WaveMenuItem.Click
+    Private Sub OnLoginClick(sender As Object, e As EventArgs) Handles LoginMenuItem.Click
         Dim loginForm As New Login()
         loginForm.ShowDialog()
     End Sub
@@ -560,7 +560,7 @@ Partial Public Class frmAutoplusDJ
         ShowNotification(message, 2000)
     End Sub
 
-    Private Sub OnAddFilesClick(sender As Object, e As EventArgs) Handles GetMenuImport.Click
+    Private Sub OnAddFilesClick(sender As Object, e As EventArgs) Handles AddFilesMenuItem.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -646,7 +646,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles TabMenuItem.Click
+    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles EditTagsMenuItem.Click
         Dim editor As New MetaEditor()
         editor.Filename = DataRoutines.GetStringById(_contextSongId)
         editor.ShowDialog()
@@ -658,12 +658,12 @@ Partial Public Class frmAutoplusDJ
     ''' The library menu's Rip and Scan open what WndProc opens when a CD or a removable drive
     ''' arrives; Scan first asks for the device's folder.
     ''' </summary>
-    Private Sub OnRipClick(sender As Object, e As EventArgs) Handles GetMenuRip.Click
+    Private Sub OnRipClick(sender As Object, e As EventArgs) Handles RipCdMenuItem.Click
         Dim driverip As New Ripper()
         driverip.ShowDialog()
     End Sub
 
-    Private Sub OnScanClick(sender As Object, e As EventArgs) Handles GetMenuScan.Click
+    Private Sub OnScanClick(sender As Object, e As EventArgs) Handles ScanDeviceMenuItem.Click
         Dim folderDialog As New FolderBrowserDialog()
         If folderDialog.ShowDialog() = DialogResult.OK Then
             Dim Dlg As New DialogScanDevice

@@ -14,10 +14,10 @@ Partial Class frmAutoplusDJ
     Friend WithEvents FooterCellStyle As TenTec.Windows.iGridLib.iGCellStyle
     Friend WithEvents SecondarySplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents GridContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearPadMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents TrackContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TrackMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveSelectedMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ActionButton As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents SearchTextBox As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents HintToolTip As System.Windows.Forms.ToolTip
@@ -40,17 +40,17 @@ Partial Class frmAutoplusDJ
     Friend WithEvents ListContextMenu As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
     Friend WithEvents ListMenuHeading As ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading
     Friend WithEvents ListMenuItems As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
-    Friend WithEvents ExportMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
-    Friend WithEvents ImportMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents OpenPlaylistFileMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents SavePlaylistFileMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
     Friend WithEvents TabContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TabMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditTagsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LogoPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents CoverPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents WavePictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents ArtPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents WaveContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents WaveMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ShuffleMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoginMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PlayPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents StopPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents DeviceComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox

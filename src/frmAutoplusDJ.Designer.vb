@@ -48,26 +48,26 @@ Partial Class frmAutoplusDJ
     Me.ColumnHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
     Me.AlternateCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.GridContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ClearPadMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
     Me.TrackContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.GetMenuImport = New System.Windows.Forms.ToolStripMenuItem()
+    Me.AddFilesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
-    Me.TrackMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.RemoveSelectedMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorFour = New System.Windows.Forms.ToolStripSeparator()
-    Me.GetMenuAbout = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ClearQueueMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.ActionButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
     Me.HintToolTip = New System.Windows.Forms.ToolTip(Me._components)
     Me.TabContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.TabMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.EditTagsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorThree = New System.Windows.Forms.ToolStripSeparator()
-    Me.GetMenuRip = New System.Windows.Forms.ToolStripMenuItem()
-    Me.GetMenuScan = New System.Windows.Forms.ToolStripMenuItem()
+    Me.RipCdMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ScanDeviceMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.WaveContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.WaveMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-    Me.GetMenuSettings = New System.Windows.Forms.ToolStripMenuItem()
+    Me.LoginMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.SettingsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
-    Me.ShuffleMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetLayoutTop = New System.Windows.Forms.TableLayoutPanel()
     Me.GetLayoutBottom = New System.Windows.Forms.TableLayoutPanel()
     Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me._components)
@@ -81,8 +81,8 @@ Partial Class frmAutoplusDJ
     Me.ListContextMenu = New ComponentFactory.Krypton.Toolkit.KryptonContextMenu()
     Me.ListMenuHeading = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading()
     Me.ListMenuItems = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems()
-    Me.ExportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
-    Me.ImportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    Me.OpenPlaylistFileMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    Me.SavePlaylistFileMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
     CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.MainSplitContainer.Panel1.SuspendLayout()
     Me.MainSplitContainer.Panel2.SuspendLayout()
@@ -468,13 +468,13 @@ Partial Class frmAutoplusDJ
     'GridContextMenu
     '
     resources.ApplyResources(Me.GridContextMenu, "cxm_Key")
-    Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem})
+    Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClearPadMenuItem})
     Me.GridContextMenu.Name = "cxm_Key"
     '
-    'FileMenuItem
+    'ClearPadMenuItem
     '
-    Me.FileMenuItem.Name = "cxmi383_Key1"
-    resources.ApplyResources(Me.FileMenuItem, "cxmi383_Key1")
+    Me.ClearPadMenuItem.Name = "cxmi383_Key1"
+    resources.ApplyResources(Me.ClearPadMenuItem, "cxmi383_Key1")
     '
     'RefreshTimer
     '
@@ -483,35 +483,35 @@ Partial Class frmAutoplusDJ
     'TrackContextMenu
     '
     resources.ApplyResources(Me.TrackContextMenu, "cxm_Source")
-    Me.TrackContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetMenuImport, Me.GetSeparatorTwo, Me.TrackMenuItem, Me.GetSeparatorFour, Me.GetMenuAbout})
+    Me.TrackContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddFilesMenuItem, Me.GetSeparatorTwo, Me.RemoveSelectedMenuItem, Me.GetSeparatorFour, Me.ClearQueueMenuItem})
     Me.TrackContextMenu.Name = "cxm_Source"
     '
-    'GetMenuImport
+    'AddFilesMenuItem
     '
-    Me.GetMenuImport.Image = CType(ImageResources.ImportImage(), System.Drawing.Image)
-    Me.GetMenuImport.Name = "cxmi_BPM"
-    resources.ApplyResources(Me.GetMenuImport, "cxmi_BPM")
+    Me.AddFilesMenuItem.Image = CType(ImageResources.ImportImage(), System.Drawing.Image)
+    Me.AddFilesMenuItem.Name = "cxmi_BPM"
+    resources.ApplyResources(Me.AddFilesMenuItem, "cxmi_BPM")
     '
     'GetSeparatorTwo
     '
     Me.GetSeparatorTwo.Name = "ToolStripSeparator6"
     resources.ApplyResources(Me.GetSeparatorTwo, "ToolStripSeparator6")
     '
-    'TrackMenuItem
+    'RemoveSelectedMenuItem
     '
-    Me.TrackMenuItem.Image = CType(ImageResources.TrackImage(), System.Drawing.Image)
-    Me.TrackMenuItem.Name = "cxmiSearchSource3"
-    resources.ApplyResources(Me.TrackMenuItem, "cxmiSearchSource3")
+    Me.RemoveSelectedMenuItem.Image = CType(ImageResources.TrackImage(), System.Drawing.Image)
+    Me.RemoveSelectedMenuItem.Name = "cxmiSearchSource3"
+    resources.ApplyResources(Me.RemoveSelectedMenuItem, "cxmiSearchSource3")
     '
     'GetSeparatorFour
     '
     Me.GetSeparatorFour.Name = "ToolStripSeparator1"
     resources.ApplyResources(Me.GetSeparatorFour, "ToolStripSeparator1")
     '
-    'GetMenuAbout
+    'ClearQueueMenuItem
     '
-    Me.GetMenuAbout.Name = "cxmi383_Filesystem"
-    resources.ApplyResources(Me.GetMenuAbout, "cxmi383_Filesystem")
+    Me.ClearQueueMenuItem.Name = "cxmi383_Filesystem"
+    resources.ApplyResources(Me.ClearQueueMenuItem, "cxmi383_Filesystem")
     '
     'ActionButton
     '
@@ -539,59 +539,59 @@ Partial Class frmAutoplusDJ
     'TabContextMenu
     '
     resources.ApplyResources(Me.TabContextMenu, "cxm_Previous")
-    Me.TabContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TabMenuItem, Me.GetSeparatorThree, Me.GetMenuRip, Me.GetMenuScan})
+    Me.TabContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditTagsMenuItem, Me.GetSeparatorThree, Me.RipCdMenuItem, Me.ScanDeviceMenuItem})
     Me.TabContextMenu.Name = "cxm_Previous"
     '
-    'TabMenuItem
+    'EditTagsMenuItem
     '
-    Me.TabMenuItem.Image = CType(ImageResources.TabImage(), System.Drawing.Image)
-    Me.TabMenuItem.Name = "cxmiPrevious1"
-    resources.ApplyResources(Me.TabMenuItem, "cxmiPrevious1")
+    Me.EditTagsMenuItem.Image = CType(ImageResources.TabImage(), System.Drawing.Image)
+    Me.EditTagsMenuItem.Name = "cxmiPrevious1"
+    resources.ApplyResources(Me.EditTagsMenuItem, "cxmiPrevious1")
     '
     'GetSeparatorThree
     '
     Me.GetSeparatorThree.Name = "ToolStripSeparator9"
     resources.ApplyResources(Me.GetSeparatorThree, "ToolStripSeparator9")
     '
-    'GetMenuRip
+    'RipCdMenuItem
     '
-    Me.GetMenuRip.Image = CType(ImageResources.RipImage(), System.Drawing.Image)
-    Me.GetMenuRip.Name = "cxmiPrevious3"
-    resources.ApplyResources(Me.GetMenuRip, "cxmiPrevious3")
+    Me.RipCdMenuItem.Image = CType(ImageResources.RipImage(), System.Drawing.Image)
+    Me.RipCdMenuItem.Name = "cxmiPrevious3"
+    resources.ApplyResources(Me.RipCdMenuItem, "cxmiPrevious3")
     '
-    'GetMenuScan
+    'ScanDeviceMenuItem
     '
-    Me.GetMenuScan.Image = CType(ImageResources.ScanImage(), System.Drawing.Image)
-    Me.GetMenuScan.Name = "cxmiPrevious2"
-    resources.ApplyResources(Me.GetMenuScan, "cxmiPrevious2")
+    Me.ScanDeviceMenuItem.Image = CType(ImageResources.ScanImage(), System.Drawing.Image)
+    Me.ScanDeviceMenuItem.Name = "cxmiPrevious2"
+    resources.ApplyResources(Me.ScanDeviceMenuItem, "cxmiPrevious2")
     '
     'WaveContextMenu
     '
     resources.ApplyResources(Me.WaveContextMenu, "cxm_PlayMode")
-    Me.WaveContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WaveMenuItem, Me.GetMenuSettings, Me.GetSeparatorOne, Me.ShuffleMenuItem})
+    Me.WaveContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoginMenuItem, Me.SettingsMenuItem, Me.GetSeparatorOne, Me.ExitMenuItem})
     Me.WaveContextMenu.Name = "cxm_PlayMode"
     '
-    'WaveMenuItem
+    'LoginMenuItem
     '
-    Me.WaveMenuItem.Image = CType(ImageResources.WaveMenuImage(), System.Drawing.Image)
-    Me.WaveMenuItem.Name = "cxmiPlayMode3"
-    resources.ApplyResources(Me.WaveMenuItem, "cxmiPlayMode3")
+    Me.LoginMenuItem.Image = CType(ImageResources.WaveMenuImage(), System.Drawing.Image)
+    Me.LoginMenuItem.Name = "cxmiPlayMode3"
+    resources.ApplyResources(Me.LoginMenuItem, "cxmiPlayMode3")
     '
-    'GetMenuSettings
+    'SettingsMenuItem
     '
-    Me.GetMenuSettings.Name = "cxmiPlayMode4"
-    resources.ApplyResources(Me.GetMenuSettings, "cxmiPlayMode4")
+    Me.SettingsMenuItem.Name = "cxmiPlayMode4"
+    resources.ApplyResources(Me.SettingsMenuItem, "cxmiPlayMode4")
     '
     'GetSeparatorOne
     '
     Me.GetSeparatorOne.Name = "ToolStripSeparator10"
     resources.ApplyResources(Me.GetSeparatorOne, "ToolStripSeparator10")
     '
-    'ShuffleMenuItem
+    'ExitMenuItem
     '
-    Me.ShuffleMenuItem.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
-    Me.ShuffleMenuItem.Name = "ToolStripMenuItem3"
-    resources.ApplyResources(Me.ShuffleMenuItem, "ToolStripMenuItem3")
+    Me.ExitMenuItem.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.ExitMenuItem.Name = "ToolStripMenuItem3"
+    resources.ApplyResources(Me.ExitMenuItem, "ToolStripMenuItem3")
     '
     'GetLayoutTop
     '
@@ -643,17 +643,17 @@ Partial Class frmAutoplusDJ
     '
     'ListMenuItems
     '
-    Me.ListMenuItems.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.ExportMenuItem, Me.ImportMenuItem})
+    Me.ListMenuItems.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.OpenPlaylistFileMenuItem, Me.SavePlaylistFileMenuItem})
     '
-    'ExportMenuItem
+    'OpenPlaylistFileMenuItem
     '
-    resources.ApplyResources(Me.ExportMenuItem, "kryptonContextMenuItem1")
-    Me.ExportMenuItem.Tag = "LoadBEList"
+    resources.ApplyResources(Me.OpenPlaylistFileMenuItem, "kryptonContextMenuItem1")
+    Me.OpenPlaylistFileMenuItem.Tag = "LoadBEList"
     '
-    'ImportMenuItem
+    'SavePlaylistFileMenuItem
     '
-    Me.ImportMenuItem.Tag = ResourceStrings.GetString(320255972)
-    resources.ApplyResources(Me.ImportMenuItem, "kcmi_HookSave")
+    Me.SavePlaylistFileMenuItem.Tag = ResourceStrings.GetString(320255972)
+    resources.ApplyResources(Me.SavePlaylistFileMenuItem, "kcmi_HookSave")
     '
     'frmAutoplusDJ
     '

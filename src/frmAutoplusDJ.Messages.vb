@@ -14,13 +14,13 @@ Partial Public Class frmAutoplusDJ
     Friend WithEvents GetSeparatorOne As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents GetSeparatorTwo As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents GetSeparatorThree As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents GetMenuRip As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RipCdMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GetRefreshButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
     Friend WithEvents GetSeparatorFour As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents GetMenuAbout As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuImport As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuScan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearQueueMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddFilesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScanDeviceMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 #Region "Private Routines"
     ''' <summary>

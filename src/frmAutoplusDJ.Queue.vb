@@ -312,7 +312,7 @@ Partial Public Class frmAutoplusDJ
         Me.DragTargetGrid().DoDragDrop(CInt(id), DragDropEffects.Copy)
     End Sub
 
-    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackMenuItem.Click
+    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveSelectedMenuItem.Click
         If Me.DragTargetGrid().Rows.Count <= 0 Then
             Return
         End If
@@ -507,7 +507,7 @@ Partial Public Class frmAutoplusDJ
     ''' <summary>
     ''' The timer is stopped before the rows are cleared.
     ''' </summary>
-    Private Sub ClearPlaylist(sender As Object, e As EventArgs) Handles GetMenuAbout.Click
+    Private Sub ClearPlaylist(sender As Object, e As EventArgs) Handles ClearQueueMenuItem.Click
         Me.RefreshTimer().Enabled = False
         Me.DragTargetGrid().Rows.Clear()
         Me.ShowPlaylistTotal()

@@ -36,8 +36,8 @@ Public Class MainWindowTests
         Assert.Equal(20, window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().Count())
         Assert.Same(window.SecondarySplitContainer.Panel1, window.MainGrid.Parent)
         Assert.Same(window.MainSplitContainer.Panel1, window.DragTargetGrid.Parent)
-        Assert.Contains(window.GetMenuRip, window.TabContextMenu.Items.Cast(Of ToolStripItem)())
-        Assert.Contains(window.GetMenuSettings, window.WaveContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Contains(window.RipCdMenuItem, window.TabContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Contains(window.SettingsMenuItem, window.WaveContextMenu.Items.Cast(Of ToolStripItem)())
         Assert.Null(Record.Exception(Sub() window.Close()))
         Assert.True(window.IsDisposed)
     End Sub

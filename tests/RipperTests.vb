@@ -33,7 +33,7 @@ Public Class RipperTests
                 ' Load stops at the database's hidden SQL; the menus are built before it.
             End Try
             closer.Start()
-            window.GetMenuRip.PerformClick()
+            window.RipCdMenuItem.PerformClick()
             closer.Dispose()
             window.Close()
         End Using
