@@ -340,7 +340,7 @@ Partial Public Class frmAutoplusDJ
         MarkRowPlayed(songId)
     End Sub
 
-    Private Sub OnClearSearch(sender As Object, e As EventArgs) Handles LogoPictureBox.Click
+    Private Sub OnRescanClick(sender As Object, e As EventArgs) Handles RescanPictureBox.Click
         LibraryScanner.PendingFolder = String.Empty
         LibraryScanner.StartScan()
     End Sub
@@ -375,7 +375,7 @@ Partial Public Class frmAutoplusDJ
         Me.Text = caption
     End Sub
 
-    Private Sub OnPlaylistRightClick(sender As Object, e As MouseEventArgs) Handles WavePictureBox.MouseUp
+    Private Sub OnSetupPictureMouseUp(sender As Object, e As MouseEventArgs) Handles SetupPictureBox.MouseUp
         WaveContextMenu.Show(CType(sender, Control), e.Location)
     End Sub
 
@@ -399,7 +399,7 @@ Partial Public Class frmAutoplusDJ
         SaveSelectedPlaylist()
     End Sub
 
-    Private Sub OnPasswordProtectedClick(sender As Object, e As EventArgs) Handles GetPlayBoxOne.Click
+    Private Sub OnNewPlaylistClick(sender As Object, e As EventArgs) Handles NewPlaylistPictureBox.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._loggingEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -414,7 +414,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnRemoveCurrentClick(sender As Object, e As EventArgs) Handles PlayPictureBox.Click
+    Private Sub OnDeletePlaylistClick(sender As Object, e As EventArgs) Handles DeletePlaylistPictureBox.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._notificationsEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -426,11 +426,11 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnHotkeyTriggered(sender As Object, e As EventArgs) Handles CoverPictureBox.Click
+    Private Sub OnSearchClick(sender As Object, e As EventArgs) Handles SearchPictureBox.Click
         FilterLibrary()
     End Sub
 
-    Private Sub OnSaveNoteClick(sender As Object, e As EventArgs) Handles StopPictureBox.Click
+    Private Sub OnSavePlaylistNameClick(sender As Object, e As EventArgs) Handles SavePlaylistNamePictureBox.Click
         ' Nothing is written when the combo text is empty. The text is stored against
         ' _currentPlaylistId.
         If DeviceComboBox.Text.Length > 0 Then
@@ -528,7 +528,7 @@ Partial Public Class frmAutoplusDJ
         reader.Close()
     End Sub
 
-    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs) Handles GetPlayBoxTwo.Click
+    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs) Handles OpenPlaylistPictureBox.Click
         Dim openDialog As New DialogOpen_DB_Playlist()
         ' A negative SelectedPlaylist means nothing was picked, even after OK.
         If openDialog.ShowDialog() = DialogResult.OK AndAlso openDialog.SelectedPlaylist >= 0 Then
@@ -586,7 +586,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFilesClick(sender As Object, e As EventArgs) Handles NextPictureBox.Click
+    Private Sub OnImportFilesClick(sender As Object, e As EventArgs) Handles ImportFilesPictureBox.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -612,7 +612,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFolderClick(sender As Object, e As EventArgs) Handles GetPlayBoxThree.Click
+    Private Sub OnImportFolderClick(sender As Object, e As EventArgs) Handles ImportFolderPictureBox.Click
         Dim row As iGRow
         Dim fileName As String
         Dim folderDialog As New FolderBrowserDialog()

@@ -44,15 +44,15 @@ Partial Class frmAutoplusDJ
     Friend WithEvents SavePlaylistFileMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
     Friend WithEvents TabContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents EditTagsMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents LogoPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents CoverPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents WavePictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents ArtPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents RescanPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents SearchPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents SetupPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ShufflePictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents WaveContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents LoginMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PlayPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents StopPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents DeletePlaylistPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents SavePlaylistNamePictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents DeviceComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
-    Friend WithEvents NextPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ImportFilesPictureBox As System.Windows.Forms.PictureBox
 End Class

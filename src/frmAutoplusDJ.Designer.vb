@@ -17,27 +17,27 @@ Partial Class frmAutoplusDJ
     Dim UltraToolTipInfo10 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320262012), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
     Dim UltraToolTipInfo11 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261983), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
     Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
-    Me.ArtPictureBox = New System.Windows.Forms.PictureBox()
-    Me.WavePictureBox = New System.Windows.Forms.PictureBox()
+    Me.ShufflePictureBox = New System.Windows.Forms.PictureBox()
+    Me.SetupPictureBox = New System.Windows.Forms.PictureBox()
     Me.TopHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
     Me.ButtonSpec = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
     Me.ThemePalette = New ComponentFactory.Krypton.Toolkit.KryptonPalette(Me._components)
     Me.DragTargetGrid = New TenTec.Windows.iGridLib.iGrid()
     Me.SecondarySplitContainer = New System.Windows.Forms.SplitContainer()
-    Me.GetPlayBoxThree = New System.Windows.Forms.PictureBox()
-    Me.GetPlayBoxTwo = New System.Windows.Forms.PictureBox()
-    Me.NextPictureBox = New System.Windows.Forms.PictureBox()
-    Me.CoverPictureBox = New System.Windows.Forms.PictureBox()
-    Me.LogoPictureBox = New System.Windows.Forms.PictureBox()
+    Me.ImportFolderPictureBox = New System.Windows.Forms.PictureBox()
+    Me.OpenPlaylistPictureBox = New System.Windows.Forms.PictureBox()
+    Me.ImportFilesPictureBox = New System.Windows.Forms.PictureBox()
+    Me.SearchPictureBox = New System.Windows.Forms.PictureBox()
+    Me.RescanPictureBox = New System.Windows.Forms.PictureBox()
     Me.BottomHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
     Me.SelectorComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
     Me.SearchTextBox = New ComponentFactory.Krypton.Toolkit.KryptonTextBox()
     Me.MainGrid = New TenTec.Windows.iGridLib.iGrid()
     Me.IconList = New System.Windows.Forms.ImageList(Me._components)
-    Me.GetPlayBoxOne = New System.Windows.Forms.PictureBox()
+    Me.NewPlaylistPictureBox = New System.Windows.Forms.PictureBox()
     Me.DeviceComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
-    Me.StopPictureBox = New System.Windows.Forms.PictureBox()
-    Me.PlayPictureBox = New System.Windows.Forms.PictureBox()
+    Me.SavePlaylistNamePictureBox = New System.Windows.Forms.PictureBox()
+    Me.DeletePlaylistPictureBox = New System.Windows.Forms.PictureBox()
     Me.MainPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
     Me.SideHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
     Me.GetRefreshButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
@@ -87,24 +87,24 @@ Partial Class frmAutoplusDJ
     Me.MainSplitContainer.Panel1.SuspendLayout()
     Me.MainSplitContainer.Panel2.SuspendLayout()
     Me.MainSplitContainer.SuspendLayout()
-    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ShufflePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SetupPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.SecondarySplitContainer.Panel1.SuspendLayout()
     Me.SecondarySplitContainer.Panel2.SuspendLayout()
     Me.SecondarySplitContainer.SuspendLayout()
-    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ImportFolderPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.OpenPlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ImportFilesPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SearchPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.RescanPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.GridContextMenu.SuspendLayout()
     Me.TrackContextMenu.SuspendLayout()
@@ -121,8 +121,8 @@ Partial Class frmAutoplusDJ
     'MainSplitContainer.Panel1
     '
     Me.MainSplitContainer.Panel1.BackColor = System.Drawing.Color.Black
-    Me.MainSplitContainer.Panel1.Controls.Add(Me.ArtPictureBox)
-    Me.MainSplitContainer.Panel1.Controls.Add(Me.WavePictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.ShufflePictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.SetupPictureBox)
     Me.MainSplitContainer.Panel1.Controls.Add(Me.TopHeader)
     Me.MainSplitContainer.Panel1.Controls.Add(Me.DragTargetGrid)
     '
@@ -131,25 +131,25 @@ Partial Class frmAutoplusDJ
     Me.MainSplitContainer.Panel2.BackColor = System.Drawing.Color.Orange
     Me.MainSplitContainer.Panel2.Controls.Add(Me.SecondarySplitContainer)
     '
-    'ArtPictureBox
+    'ShufflePictureBox
     '
-    resources.ApplyResources(Me.ArtPictureBox, "pbx383_Logo")
-    Me.ArtPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.ArtPictureBox.Image = CType(ImageResources.ArtImage(), System.Drawing.Image)
-    Me.ArtPictureBox.Name = "pbx383_Logo"
-    Me.ArtPictureBox.TabStop = False
+    resources.ApplyResources(Me.ShufflePictureBox, "pbx383_Logo")
+    Me.ShufflePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ShufflePictureBox.Image = CType(ImageResources.ArtImage(), System.Drawing.Image)
+    Me.ShufflePictureBox.Name = "pbx383_Logo"
+    Me.ShufflePictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo1, ResourceStrings.GetString(320261915))
-    Me.ToolTipManager.SetUltraToolTip(Me.ArtPictureBox, UltraToolTipInfo1)
+    Me.ToolTipManager.SetUltraToolTip(Me.ShufflePictureBox, UltraToolTipInfo1)
     '
-    'WavePictureBox
+    'SetupPictureBox
     '
-    resources.ApplyResources(Me.WavePictureBox, "pbx383_DJSETUP")
-    Me.WavePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.WavePictureBox.Image = CType(ImageResources.WaveImage(), System.Drawing.Image)
-    Me.WavePictureBox.Name = "pbx383_DJSETUP"
-    Me.WavePictureBox.TabStop = False
+    resources.ApplyResources(Me.SetupPictureBox, "pbx383_DJSETUP")
+    Me.SetupPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SetupPictureBox.Image = CType(ImageResources.WaveImage(), System.Drawing.Image)
+    Me.SetupPictureBox.Name = "pbx383_DJSETUP"
+    Me.SetupPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo2, ResourceStrings.GetString(320262131))
-    Me.ToolTipManager.SetUltraToolTip(Me.WavePictureBox, UltraToolTipInfo2)
+    Me.ToolTipManager.SetUltraToolTip(Me.SetupPictureBox, UltraToolTipInfo2)
     '
     'TopHeader
     '
@@ -205,11 +205,11 @@ Partial Class frmAutoplusDJ
     'SecondarySplitContainer.Panel1
     '
     Me.SecondarySplitContainer.Panel1.BackColor = System.Drawing.Color.Black
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxThree)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxTwo)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.NextPictureBox)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.CoverPictureBox)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.LogoPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.ImportFolderPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.OpenPlaylistPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.ImportFilesPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SearchPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.RescanPictureBox)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.BottomHeader)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SelectorComboBox)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SearchTextBox)
@@ -218,62 +218,62 @@ Partial Class frmAutoplusDJ
     'SecondarySplitContainer.Panel2
     '
     Me.SecondarySplitContainer.Panel2.BackColor = System.Drawing.Color.Black
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.GetPlayBoxOne)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.NewPlaylistPictureBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeviceComboBox)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.StopPictureBox)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.PlayPictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SavePlaylistNamePictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeletePlaylistPictureBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.MainPanel)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SideHeader)
     '
-    'GetPlayBoxThree
+    'ImportFolderPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxThree, "pbx383_AddAsFolder")
-    Me.GetPlayBoxThree.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxThree.Image = CType(ImageResources.FolderImage(), System.Drawing.Image)
-    Me.GetPlayBoxThree.Name = "pbx383_AddAsFolder"
-    Me.GetPlayBoxThree.TabStop = False
+    resources.ApplyResources(Me.ImportFolderPictureBox, "pbx383_AddAsFolder")
+    Me.ImportFolderPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ImportFolderPictureBox.Image = CType(ImageResources.FolderImage(), System.Drawing.Image)
+    Me.ImportFolderPictureBox.Name = "pbx383_AddAsFolder"
+    Me.ImportFolderPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo4, ResourceStrings.GetString(320261483))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxThree, UltraToolTipInfo4)
+    Me.ToolTipManager.SetUltraToolTip(Me.ImportFolderPictureBox, UltraToolTipInfo4)
     '
-    'GetPlayBoxTwo
+    'OpenPlaylistPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxTwo, "pbx383_Playlists")
-    Me.GetPlayBoxTwo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxTwo.Image = CType(ImageResources.PlaylistsImage(), System.Drawing.Image)
-    Me.GetPlayBoxTwo.Name = "pbx383_Playlists"
-    Me.GetPlayBoxTwo.TabStop = False
+    resources.ApplyResources(Me.OpenPlaylistPictureBox, "pbx383_Playlists")
+    Me.OpenPlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.OpenPlaylistPictureBox.Image = CType(ImageResources.PlaylistsImage(), System.Drawing.Image)
+    Me.OpenPlaylistPictureBox.Name = "pbx383_Playlists"
+    Me.OpenPlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo5, ResourceStrings.GetString(320261442))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxTwo, UltraToolTipInfo5)
+    Me.ToolTipManager.SetUltraToolTip(Me.OpenPlaylistPictureBox, UltraToolTipInfo5)
     '
-    'NextPictureBox
+    'ImportFilesPictureBox
     '
-    resources.ApplyResources(Me.NextPictureBox, "pbx383_History")
-    Me.NextPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.NextPictureBox.Image = CType(ImageResources.HistoryImage(), System.Drawing.Image)
-    Me.NextPictureBox.Name = "pbx383_History"
-    Me.NextPictureBox.TabStop = False
+    resources.ApplyResources(Me.ImportFilesPictureBox, "pbx383_History")
+    Me.ImportFilesPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ImportFilesPictureBox.Image = CType(ImageResources.HistoryImage(), System.Drawing.Image)
+    Me.ImportFilesPictureBox.Name = "pbx383_History"
+    Me.ImportFilesPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo6, ResourceStrings.GetString(320261426))
-    Me.ToolTipManager.SetUltraToolTip(Me.NextPictureBox, UltraToolTipInfo6)
+    Me.ToolTipManager.SetUltraToolTip(Me.ImportFilesPictureBox, UltraToolTipInfo6)
     '
-    'CoverPictureBox
+    'SearchPictureBox
     '
-    resources.ApplyResources(Me.CoverPictureBox, "pbx383_Suche")
-    Me.CoverPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.CoverPictureBox.Image = CType(ImageResources.SearchImage(), System.Drawing.Image)
-    Me.CoverPictureBox.Name = "pbx383_Suche"
-    Me.CoverPictureBox.TabStop = False
+    resources.ApplyResources(Me.SearchPictureBox, "pbx383_Suche")
+    Me.SearchPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SearchPictureBox.Image = CType(ImageResources.SearchImage(), System.Drawing.Image)
+    Me.SearchPictureBox.Name = "pbx383_Suche"
+    Me.SearchPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo7, ResourceStrings.GetString(320261628))
-    Me.ToolTipManager.SetUltraToolTip(Me.CoverPictureBox, UltraToolTipInfo7)
+    Me.ToolTipManager.SetUltraToolTip(Me.SearchPictureBox, UltraToolTipInfo7)
     '
-    'LogoPictureBox
+    'RescanPictureBox
     '
-    resources.ApplyResources(Me.LogoPictureBox, "krypton_BrowserHeader")
-    Me.LogoPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.LogoPictureBox.Image = CType(ImageResources.ReloadImage(), System.Drawing.Image)
-    Me.LogoPictureBox.Name = "krypton_BrowserHeader"
-    Me.LogoPictureBox.TabStop = False
+    resources.ApplyResources(Me.RescanPictureBox, "krypton_BrowserHeader")
+    Me.RescanPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.RescanPictureBox.Image = CType(ImageResources.ReloadImage(), System.Drawing.Image)
+    Me.RescanPictureBox.Name = "krypton_BrowserHeader"
+    Me.RescanPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo8, ResourceStrings.GetString(320261588))
-    Me.ToolTipManager.SetUltraToolTip(Me.LogoPictureBox, UltraToolTipInfo8)
+    Me.ToolTipManager.SetUltraToolTip(Me.RescanPictureBox, UltraToolTipInfo8)
     '
     'BottomHeader
     '
@@ -376,15 +376,15 @@ Partial Class frmAutoplusDJ
     Me.IconList.Images.SetKeyName(0, "Info-Icon-filled.jpg")
     Me.IconList.Images.SetKeyName(1, "Info-Icon-filled.png")
     '
-    'GetPlayBoxOne
+    'NewPlaylistPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxOne, "pbx383_Previous")
-    Me.GetPlayBoxOne.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxOne.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
-    Me.GetPlayBoxOne.Name = "pbx383_Previous"
-    Me.GetPlayBoxOne.TabStop = False
+    resources.ApplyResources(Me.NewPlaylistPictureBox, "pbx383_Previous")
+    Me.NewPlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.NewPlaylistPictureBox.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.NewPlaylistPictureBox.Name = "pbx383_Previous"
+    Me.NewPlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo9, ResourceStrings.GetString(320260864))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxOne, UltraToolTipInfo9)
+    Me.ToolTipManager.SetUltraToolTip(Me.NewPlaylistPictureBox, UltraToolTipInfo9)
     '
     'DeviceComboBox
     '
@@ -422,25 +422,25 @@ Partial Class frmAutoplusDJ
     Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
     Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     '
-    'StopPictureBox
+    'SavePlaylistNamePictureBox
     '
-    resources.ApplyResources(Me.StopPictureBox, "pbx383_Repeat")
-    Me.StopPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.StopPictureBox.Image = CType(ImageResources.RepeatImage(), System.Drawing.Image)
-    Me.StopPictureBox.Name = "pbx383_Repeat"
-    Me.StopPictureBox.TabStop = False
+    resources.ApplyResources(Me.SavePlaylistNamePictureBox, "pbx383_Repeat")
+    Me.SavePlaylistNamePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SavePlaylistNamePictureBox.Image = CType(ImageResources.RepeatImage(), System.Drawing.Image)
+    Me.SavePlaylistNamePictureBox.Name = "pbx383_Repeat"
+    Me.SavePlaylistNamePictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo10, ResourceStrings.GetString(320261085))
-    Me.ToolTipManager.SetUltraToolTip(Me.StopPictureBox, UltraToolTipInfo10)
+    Me.ToolTipManager.SetUltraToolTip(Me.SavePlaylistNamePictureBox, UltraToolTipInfo10)
     '
-    'PlayPictureBox
+    'DeletePlaylistPictureBox
     '
-    resources.ApplyResources(Me.PlayPictureBox, "pbx383_Shuffle")
-    Me.PlayPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.PlayPictureBox.Image = CType(ImageResources.ShuffleImage(), System.Drawing.Image)
-    Me.PlayPictureBox.Name = "pbx383_Shuffle"
-    Me.PlayPictureBox.TabStop = False
+    resources.ApplyResources(Me.DeletePlaylistPictureBox, "pbx383_Shuffle")
+    Me.DeletePlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.DeletePlaylistPictureBox.Image = CType(ImageResources.ShuffleImage(), System.Drawing.Image)
+    Me.DeletePlaylistPictureBox.Name = "pbx383_Shuffle"
+    Me.DeletePlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo11, ResourceStrings.GetString(320261041))
-    Me.ToolTipManager.SetUltraToolTip(Me.PlayPictureBox, UltraToolTipInfo11)
+    Me.ToolTipManager.SetUltraToolTip(Me.DeletePlaylistPictureBox, UltraToolTipInfo11)
     '
     'MainPanel
     '
@@ -667,25 +667,25 @@ Partial Class frmAutoplusDJ
     Me.MainSplitContainer.Panel2.ResumeLayout(False)
     CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
     Me.MainSplitContainer.ResumeLayout(False)
-    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ShufflePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SetupPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).EndInit()
     Me.SecondarySplitContainer.Panel1.ResumeLayout(False)
     Me.SecondarySplitContainer.Panel1.PerformLayout()
     Me.SecondarySplitContainer.Panel2.ResumeLayout(False)
     CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
     Me.SecondarySplitContainer.ResumeLayout(False)
-    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ImportFolderPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.OpenPlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ImportFilesPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SearchPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.RescanPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).EndInit()
     Me.GridContextMenu.ResumeLayout(False)
     Me.TrackContextMenu.ResumeLayout(False)

@@ -6,9 +6,9 @@ Imports Quartz
 Partial Public Class frmAutoplusDJ
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents GetPlayBoxOne As System.Windows.Forms.PictureBox
-    Friend WithEvents GetPlayBoxTwo As System.Windows.Forms.PictureBox
-    Friend WithEvents GetPlayBoxThree As System.Windows.Forms.PictureBox
+    Friend WithEvents NewPlaylistPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents OpenPlaylistPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ImportFolderPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents GetLayoutTop As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents GetLayoutBottom As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents GetSeparatorOne As System.Windows.Forms.ToolStripSeparator

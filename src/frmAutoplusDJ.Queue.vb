@@ -602,7 +602,7 @@ Partial Public Class frmAutoplusDJ
         End While
     End Sub
 
-    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArtPictureBox.Click
+    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShufflePictureBox.Click
         Me.ShuffleRows()
     End Sub
 End Class

@@ -649,11 +649,11 @@ Partial Public Class frmAutoplusDJ
         ReloadList()
 
         If LicenseChecker.IsFeatureLicensed Then
-            Me.GetPlayBoxThree.Visible = True
+            Me.ImportFolderPictureBox.Visible = True
 
             FeatureFlags.LoadFlags(0)
         Else
-            Me.GetPlayBoxThree.Visible = False
+            Me.ImportFolderPictureBox.Visible = False
         End If
 
         ReportSplashStatus(ResourceStrings.GetString(320258028))

@@ -73,7 +73,7 @@ Public Class MainWindowTests
     Public Sub SetupPictureOpensTheSetupMenu()
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
-            Raise(window.WavePictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Raise(window.SetupPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
             Assert.True(window.WaveContextMenu.Visible)
             window.WaveContextMenu.Close()
             window.Close()
