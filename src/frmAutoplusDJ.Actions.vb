@@ -123,7 +123,7 @@ Partial Public Class frmAutoplusDJ
         ShowPlaylistTotal()
     End Sub
 
-    Private Sub OnKeyPressed(sender As Object, e As KeyPressEventArgs) Handles SearchTextBox.KeyPress
+    Private Sub OnSearchKeyPress(sender As Object, e As KeyPressEventArgs) Handles SearchTextBox.KeyPress
         If CStr(e.KeyChar) = ResourceStrings.GetString(320257334) Then
             FilterLibrary()
         End If
@@ -280,8 +280,8 @@ Partial Public Class frmAutoplusDJ
 
     Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles DeviceComboBox.SelectedIndexChanged
         If _isLoading Then Return
-        ' _hotKeyMap turns the selected combo item into a playlist id.
-        Dim playlistId As Integer = CInt(_hotKeyMap(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
+        ' _playlistNumbers turns the selected combo item into a playlist id.
+        Dim playlistId As Integer = CInt(_playlistNumbers(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
         RefreshPlayerSlots(playlistId)
     End Sub
 
@@ -332,11 +332,11 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnReloadClick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
+    Private Sub OnRefreshTimerTick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
         UpdateTotalDuration()
     End Sub
 
-    Private Sub OnSongIdChanged(sender As Object, songId As Integer)
+    Private Sub OnDeckPlaybackStopped(sender As Object, songId As Integer)
         MarkRowPlayed(songId)
     End Sub
 
@@ -354,7 +354,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub HandleNoOp(sender As Object, e As EventArgs) Handles SelectorComboBox.SelectedIndexChanged
+    Private Sub OnFilterComboChanged(sender As Object, e As EventArgs) Handles SelectorComboBox.SelectedIndexChanged
     End Sub
 
     Private Sub UpdateWindowTitle()
@@ -466,7 +466,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnQuickPanelPaint(sender As Object, e As PaintEventArgs) Handles MainPanel.Paint
     End Sub
 
-    Private Sub OnTimePanelPaint(sender As Object, e As PaintEventArgs) Handles SideHeader.Paint
+    Private Sub OnSideHeaderPaint(sender As Object, e As PaintEventArgs) Handles SideHeader.Paint
     End Sub
 
     Private Sub OnGridPaint(sender As Object, e As PaintEventArgs) Handles MainGrid.Paint
@@ -475,7 +475,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnEmptyClick(sender As Object, e As EventArgs) Handles BottomHeader.Click
     End Sub
 
-    Private Sub OnSplitterMoved2(sender As Object, e As SplitterEventArgs) Handles MainSplitContainer.SplitterMoved
+    Private Sub OnMainSplitterMoved(sender As Object, e As SplitterEventArgs) Handles MainSplitContainer.SplitterMoved
     End Sub
 
     Private Sub OnSplitPanelPaint(sender As Object, e As PaintEventArgs) Handles SecondarySplitContainer.Paint

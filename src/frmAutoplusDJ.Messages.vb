@@ -429,9 +429,9 @@ Partial Public Class frmAutoplusDJ
         ' changes from user selections.
         _isLoading = True
 
-        ' The combo box and the hotkey map are cleared and refilled together so they stay in step.
+        ' The combo box and the playlist number map are cleared and refilled together so they stay in step.
         Me.DeviceComboBox.Items.Clear()
-        _hotKeyMap.Clear()
+        _playlistNumbers.Clear()
 
         SQL = "SELECT * FROM tblPlaylists"
 
@@ -442,7 +442,7 @@ Partial Public Class frmAutoplusDJ
             For Each drRow In ds.Tables(0).Rows
                 ' Hashtable.Add throws on a repeated PlaylistID, so IDs must stay unique in
                 ' tblPlaylists; AddEntry checks this with EntryExists before inserting.
-                _hotKeyMap.Add(drRow("PlaylistID"), drRow("PlaylistNumber"))
+                _playlistNumbers.Add(drRow("PlaylistID"), drRow("PlaylistNumber"))
                 Me.DeviceComboBox.Items.Add(drRow("PlaylistID"))
             Next
         End If

@@ -70,7 +70,7 @@ Partial Public Class frmAutoplusDJ
         Me.DragTargetGrid().Cols(ResourceStrings.GetString(320254195)).Visible = False
     End Sub
 
-    Private Sub OnResizeGrid(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OnFormResize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.GetLayoutTop().Width = Me.Width
     End Sub
 
@@ -298,7 +298,7 @@ Partial Public Class frmAutoplusDJ
         End Try
     End Sub
 
-    Private Sub OnIdleEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTimer.Tick
+    Private Sub OnScanTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTimer.Tick
 
     End Sub
 
@@ -334,7 +334,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnDeckIdChanged(ByVal deck As PlayerPanel)
+    Private Sub OnDeckPlaybackStarted(ByVal deck As PlayerPanel)
         Me._activeDeck = deck.GetCueIndex()
     End Sub
 
@@ -472,7 +472,7 @@ Partial Public Class frmAutoplusDJ
             End If
         Next
     End Sub
-    Private Sub OnLayoutRefresh(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub OnFormShown(sender As Object, e As EventArgs) Handles Me.Shown
         Me.LayoutPads()
     End Sub
 
@@ -492,15 +492,15 @@ Partial Public Class frmAutoplusDJ
             autoplusview.SetBadgeText(String.Empty)
         Next
     End Sub
-    Private Sub OnLoadNoOp(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub OnFormActivated(sender As Object, e As EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub EnableDeckOnMouseEnter(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseEnter
+    Private Sub StartRefreshOnMouseEnter(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseEnter
         Me.RefreshTimer().Enabled = True
     End Sub
 
-    Private Sub DisableDeckOnMouseLeave(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseLeave
+    Private Sub StopRefreshOnMouseLeave(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseLeave
         Me.RefreshTimer().Enabled = False
     End Sub
 

@@ -592,8 +592,8 @@ Partial Public Class frmAutoplusDJ
             AddHandler ctrl.PositionProgress, AddressOf InsertSongByMode
             AddHandler ctrl.PlayRequested, AddressOf RemoveFirstIfAutoMode
             AddHandler ctrl.ViewToggled, AddressOf SendToPlayer
-            AddHandler ctrl.PlaybackStopped, AddressOf OnSongIdChanged
-            AddHandler ctrl.PlaybackStarted, AddressOf OnDeckIdChanged
+            AddHandler ctrl.PlaybackStopped, AddressOf OnDeckPlaybackStopped
+            AddHandler ctrl.PlaybackStarted, AddressOf OnDeckPlaybackStarted
             AddHandler ctrl.TrackLoaded, AddressOf TransferTopTrack
 
             ' Column l1 - 1 puts deck 1 in column 0 and deck 2 in column 1.
@@ -687,9 +687,9 @@ Partial Public Class frmAutoplusDJ
             Dim d As New ProgressDialog2(5000, String.Format(StringsPelsaNix.PelsaNix_063, My.Computer.FileSystem.SpecialDirectories.MyMusic))
             d.Show()
 
-            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().UpdateBaseDirectory)
-            Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().EndPointCode)
-            Me.GetSyncClient.Save()
+            Me.SyncClient.SetSyncSetting(AppSettings.GetSettings().UpdateBaseDirectory)
+            Me.SyncClient.SetSyncSetting(AppSettings.GetSettings().EndPointCode)
+            Me.SyncClient.Save()
         End If
 
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class frmAutoplusDJ
     Private WithEvents controller As SongUpdater = New SongUpdater()
 
     ''' <summary>The library sync's settings are kept through the controller.</summary>
-    Private ReadOnly Property GetSyncClient As SongUpdater
+    Private ReadOnly Property SyncClient As SongUpdater
         Get
             Return controller
         End Get
@@ -34,7 +34,7 @@ Partial Public Class frmAutoplusDJ
     Private _isAutoPlaying As Boolean
     Private _currentIndex As Integer
     Private _currentPlaylistId As Integer
-    Private _hotKeyMap As Hashtable = New Hashtable()
+    Private _playlistNumbers As Hashtable = New Hashtable()
     Private _isLoading As Boolean = False
     Private _volumeLevel As Integer
     Private _contextSongId As Integer = 0
