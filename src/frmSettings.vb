@@ -48,13 +48,13 @@ Public Class frmSettings
 
 
         ' The combo items added above must exist before these loaders set SelectedIndex or
-        ' SelectedItem on them. LoadSyncFolders defines the grid columns, so it must run before
-        ' LoadSyncRights fills the grid.
+        ' SelectedItem on them. SetUpUsersGrid defines the grid columns, so it must run before
+        ' LoadUsers fills the grid.
         Call LoadSettingsIntoDevices()
         Call LoadSettingsIntoColors()
         Call LoadSettingsIntoAutomix()
-        Call LoadSyncFolders()
-        Call LoadSyncRights()
+        Call SetUpUsersGrid()
+        Call LoadUsers()
 
 
         Dim l As CryptoLicense = New CryptoLicense(LicenseStorageMode.ToFile, ResourceStrings.GetString(320259787))
@@ -90,7 +90,7 @@ Public Class frmSettings
     ''' <summary>
     ''' Sets up the columns of the users grid
     ''' </summary>
-    Private Sub LoadSyncFolders()
+    Private Sub SetUpUsersGrid()
         ' The hidden columns hold the values read back by key in GridUsers_CellClick: the row ID,
         ' the rights value and the encrypted user name. Their keys must stay in step with that
         ' handler.
@@ -127,7 +127,7 @@ Public Class frmSettings
     ''' <summary>
     ''' Loads the users from the database into the grid
     ''' </summary>
-    Private Sub LoadSyncRights()
+    Private Sub LoadUsers()
 
         ' Load from DB
         Dim ds As DataSet
@@ -387,7 +387,7 @@ Public Class frmSettings
 
         Dim value As Guid
         AppSettings.GetInstance.UpdateBaseDirectory = BaseDirectoryBox.Text
-        ' A code that does not parse as a GUID is saved as Guid.Empty. Button4_Click instead
+        ' A code that does not parse as a GUID is saved as Guid.Empty. ApplyEndPointButton_Click instead
         ' refuses to start a sync with it.
         If Guid.TryParse(Me.EndPointCodeBox.Text, value) Then
             AppSettings.GetInstance.EndPointCode = value
@@ -482,7 +482,7 @@ Public Class frmSettings
 
 #Region "Buttons"
 
-    Private Sub btnSetQuickButtonTimerForegroundColor_Click(sender As Object, e As EventArgs) Handles PlayerFontButton.Click
+    Private Sub PlayerFontButton_Click(sender As Object, e As EventArgs) Handles PlayerFontButton.Click
         FontDialog.Font = PlayerFontButton.Font
         FontDialog.FontMustExist = True
         FontDialog.ShowDialog()
@@ -490,7 +490,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles GridFontButton.Click
+    Private Sub GridFontButton_Click(sender As Object, e As EventArgs) Handles GridFontButton.Click
         FontDialog.Font = GridFontButton.Font
         FontDialog.FontMustExist = True
         FontDialog.ShowDialog()
@@ -498,7 +498,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles QuickFontButton.Click
+    Private Sub QuickFontButton_Click(sender As Object, e As EventArgs) Handles QuickFontButton.Click
         FontDialog.Font = QuickFontButton.Font
         FontDialog.FontMustExist = True
         FontDialog.ShowDialog()
@@ -509,17 +509,17 @@ Public Class frmSettings
     ''' <summary>
     ''' Adjusts colors on a button for HC
     ''' </summary>
-    Private Sub SetForeColorFromBackColor(b)
+    Private Sub SetForeColorFromBackColor(button)
         Dim expectedForeColor As Color = Color.Black
-        Dim CurrentBackColor As Color = b.BackColor
+        Dim CurrentBackColor As Color = button.BackColor
         ' A contrast level of 3 is above any possible brightness difference, which is at most 1,
         ' so the adjustment always runs. Black has zero saturation, so the result is pure white on
         ' backs darker than 0.5 and pure black otherwise.
         AdjustForeColorBrightnessForBackColor(expectedForeColor, CurrentBackColor, 3)
-        b.ForeColor = expectedForeColor
+        button.ForeColor = expectedForeColor
     End Sub
 
-    Private Sub Button22_Click(sender As Object, e As EventArgs) Handles QuickTimeBackButton.Click
+    Private Sub QuickTimeBackButton_Click(sender As Object, e As EventArgs) Handles QuickTimeBackButton.Click
         ColorDialog.Color = QuickTimeBackButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             QuickTimeBackButton.BackColor = ColorDialog.Color
@@ -527,7 +527,7 @@ Public Class frmSettings
         SetForeColorFromBackColor(sender)
     End Sub
 
-    Private Sub Button21_Click(sender As Object, e As EventArgs) Handles QuickTimeForeButton.Click
+    Private Sub QuickTimeForeButton_Click(sender As Object, e As EventArgs) Handles QuickTimeForeButton.Click
         ColorDialog.Color = QuickTimeForeButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             QuickTimeForeButton.BackColor = ColorDialog.Color
@@ -535,7 +535,7 @@ Public Class frmSettings
         SetForeColorFromBackColor(sender)
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles QuickColorButton.Click
+    Private Sub QuickColorButton_Click(sender As Object, e As EventArgs) Handles QuickColorButton.Click
         ColorDialog.Color = QuickColorButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             QuickColorButton.BackColor = ColorDialog.Color
@@ -543,7 +543,7 @@ Public Class frmSettings
         SetForeColorFromBackColor(sender)
     End Sub
 
-    Private Sub Button17_Click(sender As Object, e As EventArgs) Handles QuickPlayingButton.Click
+    Private Sub QuickPlayingButton_Click(sender As Object, e As EventArgs) Handles QuickPlayingButton.Click
         ColorDialog.Color = QuickPlayingButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             QuickPlayingButton.BackColor = ColorDialog.Color
@@ -552,11 +552,11 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub btnFrontCol_Click(sender As Object, e As EventArgs) Handles TabPageQuickButtons.Click
+    Private Sub TabPageQuickButtons_Click(sender As Object, e As EventArgs) Handles TabPageQuickButtons.Click
 
     End Sub
 
-    Private Sub btnBackCol_Click(sender As Object, e As EventArgs) Handles QuickProgressButton.Click
+    Private Sub QuickProgressButton_Click(sender As Object, e As EventArgs) Handles QuickProgressButton.Click
         ColorDialog.Color = QuickProgressButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             QuickProgressButton.BackColor = ColorDialog.Color
@@ -565,7 +565,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub KryptonButton1_Click(sender As Object, e As EventArgs) Handles DeactivateButton.Click
+    Private Sub DeactivateButton_Click(sender As Object, e As EventArgs) Handles DeactivateButton.Click
         If MsgBox(ResourceStrings.GetString(320253164), MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, ResourceStrings.GetString(320253136)) = MsgBoxResult.Yes Then
             Dim licFile As CryptoLicense = New CryptoLicense(LicenseStorageMode.ToFile, ResourceStrings.GetString(320259787))
             licFile.LicenseServiceURL = ResourceStrings.GetString(320259850)
@@ -583,7 +583,7 @@ Public Class frmSettings
         End If
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BrowseBaseDirectoryButton.Click
+    Private Sub BrowseBaseDirectoryButton_Click(sender As Object, e As EventArgs) Handles BrowseBaseDirectoryButton.Click
         FolderBrowser.Description = "Select directory"
         If BaseDirectoryBox.Text.Length > 0 Then
             FolderBrowser.SelectedPath = BaseDirectoryBox.Text
@@ -594,7 +594,7 @@ Public Class frmSettings
         End If
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles ApplyEndPointButton.Click
+    Private Sub ApplyEndPointButton_Click(sender As Object, e As EventArgs) Handles ApplyEndPointButton.Click
 
         mSongUpdater.LibraryDirectory = BaseDirectoryBox.Text
         Dim ep As Guid
@@ -634,14 +634,14 @@ Public Class frmSettings
     ''' ignoring case. An unknown name changes nothing. A value of the wrong type makes SetValue
     ''' throw.
     ''' </summary>
-    Private Sub ControlText(p0 As Control, p1 As String, p2 As Object)
-        If p0.InvokeRequired Then
-            p0.Invoke(New ControlPropertySetter(AddressOf ControlText), p0, p1, p2)
+    Private Sub ControlText(control As Control, propertyName As String, value As Object)
+        If control.InvokeRequired Then
+            control.Invoke(New ControlPropertySetter(AddressOf ControlText), control, propertyName, value)
         Else
-            Dim t As Type = p0.[GetType]()
+            Dim t As Type = control.[GetType]()
             Dim properties As PropertyInfo() = t.GetProperties()
             For Each prop As PropertyInfo In properties
-                If prop.Name.ToUpper = p1.ToUpper Then prop.SetValue(p0, p2, Nothing)
+                If prop.Name.ToUpper = propertyName.ToUpper Then prop.SetValue(control, value, Nothing)
             Next
         End If
     End Sub
@@ -690,7 +690,7 @@ Public Class frmSettings
         sqlCN.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320253391), Convert.ToInt16(Rights.ToDisplayString)))
         sqlCN.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320262798), gridSelectedRowID))
         sqlCN.ExecuteNonQuery()
-        LoadSyncRights()
+        LoadUsers()
     End Sub
 
     Private Sub btnAddNewUser_Click(sender As Object, e As EventArgs) Handles AddUserButton.Click
@@ -706,10 +706,10 @@ Public Class frmSettings
         sqlCN.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320252649), sPassword))
         sqlCN.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320253439), String.Empty))
         sqlCN.ExecuteNonQuery()
-        LoadSyncRights()
+        LoadUsers()
     End Sub
 
-    Private Sub txtPublicationID_TextChanged(sender As Object, e As EventArgs) Handles CronExpressionBox.TextChanged
+    Private Sub CronExpressionBox_TextChanged(sender As Object, e As EventArgs) Handles CronExpressionBox.TextChanged
         Dim descript As CronExpressionDescriptor.Options = New CronExpressionDescriptor.Options()
         ' Parse errors throw, so an invalid expression shows the parser's message in place of a
         ' description.
@@ -721,7 +721,7 @@ Public Class frmSettings
         End Try
     End Sub
 
-    Private Sub btnSetLeadInColor_Click(sender As Object, e As EventArgs) Handles WaveformColorButton.Click
+    Private Sub WaveformColorButton_Click(sender As Object, e As EventArgs) Handles WaveformColorButton.Click
         ColorDialog.Color = WaveformColorButton.BackColor
         If ColorDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             WaveformColorButton.BackColor = ColorDialog.Color
@@ -729,7 +729,7 @@ Public Class frmSettings
         SetForeColorFromBackColor(sender)
     End Sub
 
-    Private Sub KryptonButton5_Click(sender As Object, e As EventArgs) Handles PreviewFlagsBox.SelectedIndexChanged
+    Private Sub PreviewFlagsBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles PreviewFlagsBox.SelectedIndexChanged
 
     End Sub
 
@@ -749,10 +749,10 @@ Public Class frmSettings
         PopulateDevices()
     End Sub
 
-    Private Sub PopulateChannelComboBox(p1 As Integer, cbChannel As ComboBox)
+    Private Sub PopulateChannelComboBox(deviceIndex As Integer, cbChannel As ComboBox)
         ' The index is -1 when nothing is selected, which happens when a device box's DataSource
         ' is cleared.
-        If p1 < 0 Then Exit Sub
+        If deviceIndex < 0 Then Exit Sub
 
         cbChannel.DataSource = Nothing
 
@@ -762,9 +762,9 @@ Public Class frmSettings
         Dim wasinitialised As Boolean = False
         ' SetDevice fails when the device is not initialised. It is then initialised only for
         ' reading its info and freed again below, so the dialog does not keep the device open.
-        If Un4seen.BassAsio.BassAsio.BASS_ASIO_SetDevice(p1) = False Then
+        If Un4seen.BassAsio.BassAsio.BASS_ASIO_SetDevice(deviceIndex) = False Then
             ' Asio not initialised - Do it!
-            Un4seen.BassAsio.BassAsio.BASS_ASIO_Init(p1, Un4seen.BassAsio.BASSASIOInit.BASS_ASIO_THREAD)
+            Un4seen.BassAsio.BassAsio.BASS_ASIO_Init(deviceIndex, Un4seen.BassAsio.BASSASIOInit.BASS_ASIO_THREAD)
             wasinitialised = True
         End If
 
@@ -820,7 +820,7 @@ Public Class frmSettings
     ''' Only SaveSettingsFromAutomix calls AppSettings Save, so it must run after the device and
     ''' colour savers, or their values would not be persisted.
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles CloseButton.Click
+    Private Sub CloseButton_Click(sender As Object, e As EventArgs) Handles CloseButton.Click
         SaveSettingsFromDevices()
         SaveSettingsFromColor()
         SaveSettingsFromAutomix()
@@ -828,7 +828,7 @@ Public Class frmSettings
 
     End Sub
 
-    Private Sub Button21_Click_1(sender As Object, e As EventArgs) Handles AddFolderButton.Click
+    Private Sub AddFolderButton_Click(sender As Object, e As EventArgs) Handles AddFolderButton.Click
 
         FolderBrowser.Description = "Please Select the Folder to Synchronise"
 
@@ -845,7 +845,7 @@ Public Class frmSettings
         End If
     End Sub
 
-    Private Sub Button20_Click_1(sender As Object, e As EventArgs) Handles RemoveFolderButton.Click
+    Private Sub RemoveFolderButton_Click(sender As Object, e As EventArgs) Handles RemoveFolderButton.Click
         ' SelectedIndex is used only when something is selected, so an empty selection removes
         ' nothing.
         If SyncFolderList.SelectedItem IsNot Nothing Then
@@ -857,7 +857,7 @@ Public Class frmSettings
     ''' <summary>
     ''' Must match the signature of ControlText, which invokes itself through it.
     ''' </summary>
-    Delegate Sub ControlPropertySetter(p0 As Control, p1 As String, p2 As Object)
+    Delegate Sub ControlPropertySetter(control As Control, propertyName As String, value As Object)
 #End Region
 
 

@@ -1,7 +1,7 @@
 Imports System.Data.SQLite
 
 ''' <summary>
-''' The settings dialog. Its Load stops at LoadSyncRights, whose SQL is a hidden text
+''' The settings dialog. Its Load stops at LoadUsers, whose SQL is a hidden text
 ''' (ResourceStrings 320265505); what Load does before that is checked here.
 ''' </summary>
 <Collection("Dialogs")>
