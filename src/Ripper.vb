@@ -33,7 +33,7 @@ Public Class Ripper
     Private cddb_result_entries As List(Of Cddb_Entry) = New List(Of Cddb_Entry)
     Private WithEvents rippingStatusTimer As New Un4seen.Bass.BASSTimer
     Private rippingStatusTimerProc As Un4seen.Bass.SYNCPROC
-    Private rc As New ProgressCellRenderer
+    Private progressRenderer As New ProgressCellRenderer
 
 
     ' Does the actual listing of the current tracks on the CD
@@ -69,7 +69,7 @@ Public Class Ripper
     'TTITLE1=Se tu mi guardi
     'TTITLE2=Felicita - Al cuore non si comanda
 
-    Private Sub AddTracksOnCD(ByVal input As String)
+    Private Sub AddCddbEntry(ByVal input As String)
 
         input = input.Trim
         Dim CDDBEntry As Cddb_Entry
@@ -174,7 +174,7 @@ Public Class Ripper
 
         While (id_tracktitle <> Nothing)
 
-            AddTracksOnCD(id_tracktitle)
+            AddCddbEntry(id_tracktitle)
 
             index += 1
             id_tracktitle = BassCd.BASS_CD_GetID(rippingCDDrive, CType(BASSCDId.BASS_CDID_CDDB_READ + index, BASSCDId))
@@ -365,10 +365,10 @@ Public Class Ripper
         ctProgress = Nothing
 
         ' Hooked after the progress column exists, because the column is looked up by its key.
-        rc.HookCustomDraw(TrackGrid, TrackGrid.Cols(ResourceStrings.GetString(320239447)))
+        progressRenderer.HookCustomDraw(TrackGrid, TrackGrid.Cols(ResourceStrings.GetString(320239447)))
 
         TrackGrid.Header.AllowPress = False
-        TrackGrid.GridLines.Mode = CType(1, iGGridLinesMode)
+        TrackGrid.GridLines.Mode = iGGridLinesMode.Horizontal
 
         TrackGrid.DefaultRow.Height = TrackGrid.GetPreferredRowHeight(True, False)
     End Sub
@@ -403,7 +403,7 @@ Public Class Ripper
         StartButton.Text = "Stop rip"
         StopRipping = False
         ' Row index i is also passed as the CD track number.
-        For i As Integer = CInt(0) To TrackGrid.Rows.Count - 1
+        For i As Integer = 0 To TrackGrid.Rows.Count - 1
 
             If CBool(TrackGrid.Cells(i, ResourceStrings.GetString(320239185)).Value) Then
                 Dim RippedTrackname As String
@@ -449,18 +449,18 @@ Public Class Ripper
 
                 actualRipTarget = Path.Combine(AppSettings.wi.UpdateBaseDirectory, RippedTrackname)
 
-                Dim ignoreExistingFiles As String = CStr(False)
+                Dim skipTrack As Boolean = False
                 If File.Exists(actualRipTarget) Then
                     ' Yes deletes the old file and rips again. No skips this track but still
                     ' counts it in rippingTrackIndex.
                     If MsgBox(ResourceStrings.GetString(320239535) & (rippingTrackIndex + 1) & ResourceStrings.GetString(320239520) & TrackGrid.Cells(i, ResourceStrings.GetString(320239181)).Value & ResourceStrings.GetString(320257417) & TrackGrid.Cells(i, ResourceStrings.GetString(320239313)).Value & ResourceStrings.GetString(320239542) & Chr(13) & Chr(13) & ResourceStrings.GetString(320239500), MsgBoxStyle.Question + MsgBoxStyle.YesNo, ResourceStrings.GetString(320238711)) = MsgBoxResult.Yes Then
                         File.Delete(actualRipTarget)
                     Else
-                        ignoreExistingFiles = CStr(True)
+                        skipTrack = True
                     End If
                 End If
 
-                If Not CBool(ignoreExistingFiles) Then
+                If Not skipTrack Then
                     Ripping = True
                     TrackGrid.Rows(i).CellStyle.BackColor = Color.Red
 
@@ -531,12 +531,12 @@ Public Class Ripper
         tfile.Save()
 
 
-        Dim silencefrom As Double
-        Dim silenceto As Double
+        Dim cueOut As Double
+        Dim cueIn As Double
 
-        ' Cue-in comes back in silenceto and cue-out in silencefrom, both in seconds, measured in
+        ' Cue-in and cue-out come back in seconds, measured in
         ' 0.5 s blocks.
-        Un4seen.Bass.Utils.DetectCuePoints(Filename, 0.5, silenceto, silencefrom, AppSettings.wi.startMarkerThreshold, AppSettings.wi.mixMarkerThreshold, 0)
+        Un4seen.Bass.Utils.DetectCuePoints(Filename, 0.5, cueIn, cueOut, AppSettings.wi.startMarkerThreshold, AppSettings.wi.mixMarkerThreshold, 0)
         Dim gain As Single
         Dim peak As Single
         ' Start 0 and end -1 cover the whole file. The peak also comes back but is not stored.
@@ -551,9 +551,9 @@ Public Class Ripper
 
         ' Playable length is cue-out minus cue-in. For example, 215.7 - 1.2 = 214.5 s, which shows
         ' as "03:34".
-        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320272280), Un4seen.Bass.Utils.FixTimespan(silencefrom - silenceto, "mm:ss")))
-        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247271), silenceto))
-        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247245), silencefrom))
+        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320272280), Un4seen.Bass.Utils.FixTimespan(cueOut - cueIn, "mm:ss")))
+        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247271), cueIn))
+        add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320247245), cueOut))
         add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320271472), Year))
         add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320271424), Genre))
         add_track_command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320271405), Now))
