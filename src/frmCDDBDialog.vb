@@ -9,7 +9,7 @@ Public Class frmCDDBDialog
     Private Const gc_cddb_Table_Genre As String = "Genre"
 
     ''' <summary>
-    ''' p_Save fills this same instance in place, so a caller that cancels gets a blank entry, never
+    ''' OkButton_Click fills this same instance in place, so a caller that cancels gets a blank entry, never
     ''' Nothing.
     ''' </summary>
     Private v_ChosenCDDBEntry As New Cddb_Entry()
@@ -33,7 +33,7 @@ Public Class frmCDDBDialog
         End Get
     End Property
 
-    Private Sub p_Save(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
         ' Reads the one selected row; with no row selected Save does nothing and the dialog stays open.
         If CddbGrid.SelectedRows.Count = 0 Then Exit Sub
@@ -49,7 +49,7 @@ Public Class frmCDDBDialog
 
     End Sub
 
-    Private Sub p_Cancel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
 
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
@@ -59,7 +59,7 @@ Public Class frmCDDBDialog
     Public Function ShowDialog() As DialogResult
 
         'Fill the grid
-        p_SetupTheGrids()
+        SetUpGrid()
         Dim v_Grid As iGrid = CddbGrid
         For Each v_Entry As Cddb_Entry In v_AllCDDBResults
 
@@ -80,14 +80,14 @@ Public Class frmCDDBDialog
 
     End Function
 
-    Private Sub p_SetupTheGrids()
+    Private Sub SetUpGrid()
 
         Dim v_Grid As iGrid = CddbGrid
 
         'Give the disc id column a style so it isnt in the way
         With v_Grid.Cols.Add(gc_cddb_Table_DiscId, gc_cddb_Table_DiscId, 0)
 
-            ' The column stays hidden but must exist, because p_Save reads the disc ID from it.
+            ' The column stays hidden but must exist, because OkButton_Click reads the disc ID from it.
             .Visible = False
 
         End With
@@ -104,7 +104,7 @@ Public Class frmCDDBDialog
 
     End Sub
 
-    Private Sub p_CddbDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmCDDBDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 End Class

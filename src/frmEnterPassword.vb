@@ -17,7 +17,7 @@ Public Class frmEnterPassword
         PromptLabel.Text = PromptText
         Me.Text = TitleText
         PasswordBox.Text = DefaultText
-        v_Password_TextChanged(PasswordBox, EventArgs.Empty)
+        PasswordBox_TextChanged(PasswordBox, EventArgs.Empty)
         If IsPasswordBox = True Then PasswordBox.PasswordChar = "*"c Else PasswordBox.PasswordChar = CChar(vbNullString)
 
         'Select the default text
@@ -31,7 +31,7 @@ Public Class frmEnterPassword
 
     End Function
 
-    Private Sub p_Save(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         m_ReturnText = PasswordBox.Text
@@ -39,7 +39,7 @@ Public Class frmEnterPassword
 
     End Sub
 
-    Private Sub p_Cancel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         m_ReturnText = String.Empty
@@ -47,7 +47,7 @@ Public Class frmEnterPassword
 
     End Sub
 
-    Private Sub v_Password_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasswordBox.TextChanged
+    Private Sub PasswordBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasswordBox.TextChanged
 
         If PasswordBox.Text = String.Empty Then OkButton.Enabled = m_BlankValid Else OkButton.Enabled = True
 
@@ -63,7 +63,7 @@ Public Class frmEnterPassword
 
     End Sub
 
-    Private Sub p_ShowDialog(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub frmEnterPassword_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
 
         ' Focus set before the form is visible has no effect, so it is set again once the form is
         ' shown.
