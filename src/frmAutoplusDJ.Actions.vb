@@ -350,7 +350,7 @@ Partial Public Class frmAutoplusDJ
             ' The song id is kept in _contextSongId so menu actions such as OnEditMetadataClick
             ' act on the row that was right-clicked, even if the selection changes later.
             _contextSongId = CInt(MainGrid.SelectedRows(0).Cells(ResourceStrings.GetString(320265954)).Value)
-            TabContextMenu.Show(CType(sender, Control), e.Location)
+            LibraryContextMenu.Show(CType(sender, Control), e.Location)
         End If
     End Sub
 
@@ -376,7 +376,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnSetupPictureMouseUp(sender As Object, e As MouseEventArgs) Handles SetupPictureBox.MouseUp
-        WaveContextMenu.Show(CType(sender, Control), e.Location)
+        SetupContextMenu.Show(CType(sender, Control), e.Location)
     End Sub
 
     Private Sub OnOpenPlaylistFileClick(sender As Object, e As EventArgs) Handles OpenPlaylistFileMenuItem.Click
@@ -675,25 +675,25 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnMenuOpening(sender As Object, e As CancelEventArgs) Handles GridContextMenu.Opening
+    Private Sub OnPadMenuOpening(sender As Object, e As CancelEventArgs) Handles PadContextMenu.Opening
     End Sub
 
     Private Sub OnHeaderPaint(sender As Object, e As PaintEventArgs) Handles TopHeader.Paint
     End Sub
 
-    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs) Handles GetRefreshButton.Click
+    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs) Handles CollapsePadsButton.Click
         ' Tag switches between two resource strings. A Tag matching neither leaves the panel as it
         ' is.
-        Select Case GetRefreshButton.Tag
+        Select Case CollapsePadsButton.Tag
             Case ResourceStrings.GetString(320260345)
-                GetRefreshButton.Type = PaletteButtonSpecStyle.ArrowLeft
-                GetRefreshButton.Tag = ResourceStrings.GetString(320256125)
+                CollapsePadsButton.Type = PaletteButtonSpecStyle.ArrowLeft
+                CollapsePadsButton.Tag = ResourceStrings.GetString(320256125)
                 ' Collapsing leaves a 10 px strip. Restoring uses the saved form_QBwidth, not the
                 ' width before collapsing.
                 SecondarySplitContainer.SplitterDistance = SecondarySplitContainer.Width - 10
             Case ResourceStrings.GetString(320256125)
-                GetRefreshButton.Type = PaletteButtonSpecStyle.ArrowRight
-                GetRefreshButton.Tag = ResourceStrings.GetString(320260345)
+                CollapsePadsButton.Type = PaletteButtonSpecStyle.ArrowRight
+                CollapsePadsButton.Tag = ResourceStrings.GetString(320260345)
                 SecondarySplitContainer.SplitterDistance = My.Settings.form_QBwidth
         End Select
     End Sub

@@ -13,7 +13,7 @@ Partial Class frmAutoplusDJ
     Friend WithEvents AlternateHeaderStyle As TenTec.Windows.iGridLib.iGColHdrStyle
     Friend WithEvents FooterCellStyle As TenTec.Windows.iGridLib.iGCellStyle
     Friend WithEvents SecondarySplitContainer As System.Windows.Forms.SplitContainer
-    Friend WithEvents GridContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents PadContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ClearPadMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
     Friend WithEvents TrackContextMenu As System.Windows.Forms.ContextMenuStrip
@@ -42,13 +42,13 @@ Partial Class frmAutoplusDJ
     Friend WithEvents ListMenuItems As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems
     Friend WithEvents OpenPlaylistFileMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
     Friend WithEvents SavePlaylistFileMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
-    Friend WithEvents TabContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents LibraryContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents EditTagsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RescanPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents SearchPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents SetupPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents ShufflePictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents WaveContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SetupContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents LoginMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DeletePlaylistPictureBox As System.Windows.Forms.PictureBox

@@ -40,14 +40,14 @@ Partial Class frmAutoplusDJ
     Me.DeletePlaylistPictureBox = New System.Windows.Forms.PictureBox()
     Me.MainPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
     Me.SideHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
-    Me.GetRefreshButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
+    Me.CollapsePadsButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
     Me.SelectedCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.AlternateHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
     Me.FooterCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.CellStyleDefault = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.ColumnHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
     Me.AlternateCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
-    Me.GridContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.PadContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
     Me.ClearPadMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
     Me.TrackContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
@@ -58,12 +58,12 @@ Partial Class frmAutoplusDJ
     Me.ClearQueueMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.ActionButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
     Me.HintToolTip = New System.Windows.Forms.ToolTip(Me._components)
-    Me.TabContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.LibraryContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
     Me.EditTagsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorThree = New System.Windows.Forms.ToolStripSeparator()
     Me.RipCdMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.ScanDeviceMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-    Me.WaveContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.SetupContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
     Me.LoginMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.SettingsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
@@ -106,10 +106,10 @@ Partial Class frmAutoplusDJ
     CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).BeginInit()
-    Me.GridContextMenu.SuspendLayout()
+    Me.PadContextMenu.SuspendLayout()
     Me.TrackContextMenu.SuspendLayout()
-    Me.TabContextMenu.SuspendLayout()
-    Me.WaveContextMenu.SuspendLayout()
+    Me.LibraryContextMenu.SuspendLayout()
+    Me.SetupContextMenu.SuspendLayout()
     Me.GetLayoutBottom.SuspendLayout()
     Me.SuspendLayout()
     '
@@ -451,7 +451,7 @@ Partial Class frmAutoplusDJ
     'SideHeader
     '
     resources.ApplyResources(Me.SideHeader, "pnlPlaylistHeader")
-    Me.SideHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.GetRefreshButton})
+    Me.SideHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.CollapsePadsButton})
     Me.SideHeader.Name = "pnlPlaylistHeader"
     Me.SideHeader.Palette = Me.ThemePalette
     Me.SideHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
@@ -459,17 +459,17 @@ Partial Class frmAutoplusDJ
     Me.SideHeader.Values.Heading = resources.GetString("pnlPlaylistHeader.Values.Heading")
     Me.SideHeader.Values.Image = CType(resources.GetObject("pnlPlaylistHeader.Values.Image"), System.Drawing.Image)
     '
-    'GetRefreshButton
+    'CollapsePadsButton
     '
-    resources.ApplyResources(Me.GetRefreshButton, "ButtonSpecAnyPlus")
-    Me.GetRefreshButton.Tag = ResourceStrings.GetString(320260345)
-    Me.GetRefreshButton.UniqueName = "NewFolder"
+    resources.ApplyResources(Me.CollapsePadsButton, "ButtonSpecAnyPlus")
+    Me.CollapsePadsButton.Tag = ResourceStrings.GetString(320260345)
+    Me.CollapsePadsButton.UniqueName = "NewFolder"
     '
-    'GridContextMenu
+    'PadContextMenu
     '
-    resources.ApplyResources(Me.GridContextMenu, "cxm_Key")
-    Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClearPadMenuItem})
-    Me.GridContextMenu.Name = "cxm_Key"
+    resources.ApplyResources(Me.PadContextMenu, "cxm_Key")
+    Me.PadContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClearPadMenuItem})
+    Me.PadContextMenu.Name = "cxm_Key"
     '
     'ClearPadMenuItem
     '
@@ -536,11 +536,11 @@ Partial Class frmAutoplusDJ
     Me.HintToolTip.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
     Me.HintToolTip.ToolTipTitle = ResourceStrings.GetString(320260542)
     '
-    'TabContextMenu
+    'LibraryContextMenu
     '
-    resources.ApplyResources(Me.TabContextMenu, "cxm_Previous")
-    Me.TabContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditTagsMenuItem, Me.GetSeparatorThree, Me.RipCdMenuItem, Me.ScanDeviceMenuItem})
-    Me.TabContextMenu.Name = "cxm_Previous"
+    resources.ApplyResources(Me.LibraryContextMenu, "cxm_Previous")
+    Me.LibraryContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditTagsMenuItem, Me.GetSeparatorThree, Me.RipCdMenuItem, Me.ScanDeviceMenuItem})
+    Me.LibraryContextMenu.Name = "cxm_Previous"
     '
     'EditTagsMenuItem
     '
@@ -565,11 +565,11 @@ Partial Class frmAutoplusDJ
     Me.ScanDeviceMenuItem.Name = "cxmiPrevious2"
     resources.ApplyResources(Me.ScanDeviceMenuItem, "cxmiPrevious2")
     '
-    'WaveContextMenu
+    'SetupContextMenu
     '
-    resources.ApplyResources(Me.WaveContextMenu, "cxm_PlayMode")
-    Me.WaveContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoginMenuItem, Me.SettingsMenuItem, Me.GetSeparatorOne, Me.ExitMenuItem})
-    Me.WaveContextMenu.Name = "cxm_PlayMode"
+    resources.ApplyResources(Me.SetupContextMenu, "cxm_PlayMode")
+    Me.SetupContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoginMenuItem, Me.SettingsMenuItem, Me.GetSeparatorOne, Me.ExitMenuItem})
+    Me.SetupContextMenu.Name = "cxm_PlayMode"
     '
     'LoginMenuItem
     '
@@ -687,10 +687,10 @@ Partial Class frmAutoplusDJ
     CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).EndInit()
-    Me.GridContextMenu.ResumeLayout(False)
+    Me.PadContextMenu.ResumeLayout(False)
     Me.TrackContextMenu.ResumeLayout(False)
-    Me.TabContextMenu.ResumeLayout(False)
-    Me.WaveContextMenu.ResumeLayout(False)
+    Me.LibraryContextMenu.ResumeLayout(False)
+    Me.SetupContextMenu.ResumeLayout(False)
     Me.GetLayoutBottom.ResumeLayout(False)
     Me.ResumeLayout(False)
 

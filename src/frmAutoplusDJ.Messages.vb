@@ -16,7 +16,7 @@ Partial Public Class frmAutoplusDJ
     Friend WithEvents GetSeparatorThree As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents RipCdMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SettingsMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetRefreshButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents CollapsePadsButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
     Friend WithEvents GetSeparatorFour As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ClearQueueMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddFilesMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -174,7 +174,7 @@ Partial Public Class frmAutoplusDJ
 
         ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
             _contextTarget = ctl
-            Me.GridContextMenu.Show(ctl, e.Location)
+            Me.PadContextMenu.Show(ctl, e.Location)
         End If
     End Sub
 

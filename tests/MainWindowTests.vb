@@ -36,8 +36,8 @@ Public Class MainWindowTests
         Assert.Equal(20, window.MainPanel.Controls.OfType(Of WaveformPlayerControl)().Count())
         Assert.Same(window.SecondarySplitContainer.Panel1, window.MainGrid.Parent)
         Assert.Same(window.MainSplitContainer.Panel1, window.DragTargetGrid.Parent)
-        Assert.Contains(window.RipCdMenuItem, window.TabContextMenu.Items.Cast(Of ToolStripItem)())
-        Assert.Contains(window.SettingsMenuItem, window.WaveContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Contains(window.RipCdMenuItem, window.LibraryContextMenu.Items.Cast(Of ToolStripItem)())
+        Assert.Contains(window.SettingsMenuItem, window.SetupContextMenu.Items.Cast(Of ToolStripItem)())
         Assert.Null(Record.Exception(Sub() window.Close()))
         Assert.True(window.IsDisposed)
     End Sub
@@ -61,9 +61,9 @@ Public Class MainWindowTests
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
             Dim split As SplitContainer = window.SecondarySplitContainer
-            window.GetRefreshButton.PerformClick()
+            window.CollapsePadsButton.PerformClick()
             Assert.Equal(split.Width - 10, split.SplitterDistance)
-            window.GetRefreshButton.PerformClick()
+            window.CollapsePadsButton.PerformClick()
             Assert.Equal(PelsaNix.My.Settings.form_QBwidth, split.SplitterDistance)
             window.Close()
         End Using
@@ -74,8 +74,8 @@ Public Class MainWindowTests
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
             Raise(window.SetupPictureBox, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
-            Assert.True(window.WaveContextMenu.Visible)
-            window.WaveContextMenu.Close()
+            Assert.True(window.SetupContextMenu.Visible)
+            window.SetupContextMenu.Close()
             window.Close()
         End Using
     End Sub
