@@ -278,10 +278,10 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles DeviceComboBox.SelectedIndexChanged
+    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles PlaylistComboBox.SelectedIndexChanged
         If _isLoading Then Return
         ' _playlistNumbers turns the selected combo item into a playlist id.
-        Dim playlistId As Integer = CInt(_playlistNumbers(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
+        Dim playlistId As Integer = CInt(_playlistNumbers(PlaylistComboBox.Items(PlaylistComboBox.SelectedIndex)))
         RefreshPlayerSlots(playlistId)
     End Sub
 
@@ -433,9 +433,9 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnSavePlaylistNameClick(sender As Object, e As EventArgs) Handles SavePlaylistNamePictureBox.Click
         ' Nothing is written when the combo text is empty. The text is stored against
         ' _currentPlaylistId.
-        If DeviceComboBox.Text.Length > 0 Then
+        If PlaylistComboBox.Text.Length > 0 Then
             Dim command As New SQLiteCommand(ResourceStrings.GetString(320256600), DataRoutines.Connection)
-            command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320254820), DeviceComboBox.Text))
+            command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320254820), PlaylistComboBox.Text))
             command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320262798), _currentPlaylistId))
             command.ExecuteNonQuery()
             command.Dispose()

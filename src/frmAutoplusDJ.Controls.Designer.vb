@@ -53,6 +53,6 @@ Partial Class frmAutoplusDJ
     Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DeletePlaylistPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents SavePlaylistNamePictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents DeviceComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents PlaylistComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
     Friend WithEvents ImportFilesPictureBox As System.Windows.Forms.PictureBox
 End Class

@@ -35,7 +35,7 @@ Partial Class frmAutoplusDJ
     Me.MainGrid = New TenTec.Windows.iGridLib.iGrid()
     Me.IconList = New System.Windows.Forms.ImageList(Me._components)
     Me.NewPlaylistPictureBox = New System.Windows.Forms.PictureBox()
-    Me.DeviceComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
+    Me.PlaylistComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
     Me.SavePlaylistNamePictureBox = New System.Windows.Forms.PictureBox()
     Me.DeletePlaylistPictureBox = New System.Windows.Forms.PictureBox()
     Me.MainPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
@@ -102,7 +102,7 @@ Partial Class frmAutoplusDJ
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PlaylistComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -219,7 +219,7 @@ Partial Class frmAutoplusDJ
     '
     Me.SecondarySplitContainer.Panel2.BackColor = System.Drawing.Color.Black
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.NewPlaylistPictureBox)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeviceComboBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.PlaylistComboBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SavePlaylistNamePictureBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeletePlaylistPictureBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.MainPanel)
@@ -386,41 +386,41 @@ Partial Class frmAutoplusDJ
     resources.ApplyResources(UltraToolTipInfo9, ResourceStrings.GetString(320260864))
     Me.ToolTipManager.SetUltraToolTip(Me.NewPlaylistPictureBox, UltraToolTipInfo9)
     '
-    'DeviceComboBox
+    'PlaylistComboBox
     '
-    resources.ApplyResources(Me.DeviceComboBox, "kryp_PlayMode")
-    Me.DeviceComboBox.DropDownWidth = 156
-    Me.DeviceComboBox.Name = "kryp_PlayMode"
-    Me.DeviceComboBox.Palette = Me.ThemePalette
-    Me.DeviceComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
-    Me.DeviceComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+    resources.ApplyResources(Me.PlaylistComboBox, "kryp_PlayMode")
+    Me.PlaylistComboBox.DropDownWidth = 156
+    Me.PlaylistComboBox.Name = "kryp_PlayMode"
+    Me.PlaylistComboBox.Palette = Me.ThemePalette
+    Me.PlaylistComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.PlaylistComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Rounding = 2
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Width = 1
-    Me.DeviceComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-    Me.DeviceComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-    Me.DeviceComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Rounding = 2
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Width = 1
+    Me.PlaylistComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.PlaylistComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.PlaylistComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
-    Me.DeviceComboBox.StateCommon.Item.Border.Rounding = 1
-    Me.DeviceComboBox.StateCommon.Item.Border.Width = 1
-    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.Item.Border.Rounding = 1
+    Me.PlaylistComboBox.StateCommon.Item.Border.Width = 1
+    Me.PlaylistComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     '
     'SavePlaylistNamePictureBox
     '
@@ -683,7 +683,7 @@ Partial Class frmAutoplusDJ
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PlaylistComboBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).EndInit()

@@ -398,9 +398,9 @@ Partial Public Class frmAutoplusDJ
             ' The list is reloaded before the search so the new ID is present in the combo box;
             ' FindStringExact returns -1 when it is not.
             ReloadList()
-            Dim ind As Integer = DeviceComboBox.FindStringExact(NewPlaylistID)
+            Dim ind As Integer = PlaylistComboBox.FindStringExact(NewPlaylistID)
             If ind >= 0 Then
-                DeviceComboBox.SelectedIndex = ind
+                PlaylistComboBox.SelectedIndex = ind
             End If
         Else
             MsgBox("Sorry, that playlist already exists.", MsgBoxStyle.Information, "Cannot Create Playlist")
@@ -430,7 +430,7 @@ Partial Public Class frmAutoplusDJ
         _isLoading = True
 
         ' The combo box and the playlist number map are cleared and refilled together so they stay in step.
-        Me.DeviceComboBox.Items.Clear()
+        Me.PlaylistComboBox.Items.Clear()
         _playlistNumbers.Clear()
 
         SQL = "SELECT * FROM tblPlaylists"
@@ -443,7 +443,7 @@ Partial Public Class frmAutoplusDJ
                 ' Hashtable.Add throws on a repeated PlaylistID, so IDs must stay unique in
                 ' tblPlaylists; AddEntry checks this with EntryExists before inserting.
                 _playlistNumbers.Add(drRow("PlaylistID"), drRow("PlaylistNumber"))
-                Me.DeviceComboBox.Items.Add(drRow("PlaylistID"))
+                Me.PlaylistComboBox.Items.Add(drRow("PlaylistID"))
             Next
         End If
         da.Dispose()
