@@ -517,9 +517,9 @@ Partial Public Class frmAutoplusDJ
     ''' Only the first library row with this id is marked. It gets image 0 in the title column and
     ''' the current time.
     ''' </summary>
-    Private Sub MarkRowPlayed(resultline As Integer)
+    Private Sub MarkRowPlayed(songId As Integer)
         For Each iGRow As iGRow In Me.MainGrid().Rows
-            If iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline Then
+            If iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId Then
                 iGRow.Cells(ResourceStrings.GetString(320263068)).ImageIndex = CInt(0)
                 iGRow.Cells(ResourceStrings.GetString(320254409)).Value = Now
                 Exit For
@@ -531,12 +531,12 @@ Partial Public Class frmAutoplusDJ
     ''' OnEjectPutToTop 0 appends the ejected song, 1 puts it at the top of the queue, and 2 does
     ''' not re-queue it. In every mode the song is marked as played in the library grid.
     ''' </summary>
-    Private Sub InsertSongByMode(ByVal tt As Object, ByVal resultline As Integer)
+    Private Sub InsertSongByMode(ByVal deck As Object, ByVal songId As Integer)
         Select Case AppSettings.wi().OnEjectPutToTop
             Case 0
                 Dim iGRow As iGRow = Me.DragTargetGrid().Rows.Add()
-                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(resultline)
-                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline
+                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(songId)
+                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId
                 iGRow.Cells(ResourceStrings.GetString(320263068)).Value = song.Title
                 iGRow.Cells(ResourceStrings.GetString(320263054)).Value = song.Artist
                 iGRow.Cells(ResourceStrings.GetString(320262655)).Value = song.DisplayDuration
@@ -545,8 +545,8 @@ Partial Public Class frmAutoplusDJ
                 Me.ShowPlaylistTotal()
             Case 1
                 Dim iGRow As iGRow = Me.DragTargetGrid().Rows.Insert(CInt(0))
-                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(resultline)
-                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline
+                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(songId)
+                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId
                 iGRow.Cells(ResourceStrings.GetString(320263068)).Value = song.Title
                 iGRow.Cells(ResourceStrings.GetString(320263054)).Value = song.Artist
                 iGRow.Cells(ResourceStrings.GetString(320262655)).Value = song.DisplayDuration
@@ -555,7 +555,7 @@ Partial Public Class frmAutoplusDJ
                 Me.ShowPlaylistTotal()
             Case 2
         End Select
-        Me.MarkRowPlayed(resultline)
+        Me.MarkRowPlayed(songId)
     End Sub
 
     ''' <summary>

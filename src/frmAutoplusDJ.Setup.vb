@@ -15,12 +15,12 @@ Partial Public Class frmAutoplusDJ
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Loads saved set pn into the 20 quick-play pads. _currentPlaylistId changes even when no row
-    ''' exists for pn.
+    ''' Loads saved set playlistNumber into the 20 quick-play pads. _currentPlaylistId changes even
+    ''' when no row exists for playlistNumber.
     ''' </summary>
-    Private Sub RefreshPlayerSlots(ByVal pn As Integer)
+    Private Sub RefreshPlayerSlots(ByVal playlistNumber As Integer)
         ' Load saved qb grid
-        _currentPlaylistId = pn
+        _currentPlaylistId = playlistNumber
         Dim d As New DataSet, qrystr As String, cmd As SQLiteCommand, da As SQLiteDataAdapter
         Dim z As WaveformPlayerControl
         qrystr = StringsPelsaNix.PelsaNix_002
@@ -30,7 +30,7 @@ Partial Public Class frmAutoplusDJ
         ResetPads()
 
         cmd = New SQLiteCommand(qrystr, DataRoutines.Connection)
-        cmd.Parameters.Add(New SQLiteParameter(StringsPelsaNix.PelsaNix_003, pn))
+        cmd.Parameters.Add(New SQLiteParameter(StringsPelsaNix.PelsaNix_003, playlistNumber))
         da = New SQLiteDataAdapter(cmd)
         da.Fill(d)
 
@@ -45,10 +45,10 @@ Partial Public Class frmAutoplusDJ
                 ' The first 20 controls in MainPanel must be WaveformPlayerControl instances in
                 ' slot order. Slot n is read from the column named by the prefix followed by n,
                 ' from 1 to 20.
-                For l1 As Integer = 0 To 19
-                    z = Me.MainPanel.Controls(l1)
+                For padIndex As Integer = 0 To 19
+                    z = Me.MainPanel.Controls(padIndex)
                     ' A NULL slot column makes Convert.ToInt32 throw. An empty pad is stored as 0.
-                    z.SetSongIndex(Convert.ToInt32(d.Tables(0).Rows(0).Item(StringsPelsaNix.PelsaNix_004 & CStr(l1 + 1))))
+                    z.SetSongIndex(Convert.ToInt32(d.Tables(0).Rows(0).Item(StringsPelsaNix.PelsaNix_004 & CStr(padIndex + 1))))
 
                     ' populate the item based on songid
                     If z.GetSongIndex <> 0 Then
@@ -67,7 +67,7 @@ Partial Public Class frmAutoplusDJ
                         z.SetFilePath(irow.Filename)
                         ' Tag holds the 1-based slot number that a later drop passes to
                         ' UpdateRecordValue. It is set only for pads that hold a song.
-                        z.Tag = l1 + 1
+                        z.Tag = padIndex + 1
                     End If
 
                     z.Enabled = True
@@ -182,8 +182,8 @@ Partial Public Class frmAutoplusDJ
         If _activeSide = DeckSide.RemainingTime Then
             Dim totalTime As Double = DateTime.Now.TimeOfDay.TotalSeconds
 
-            For l1 As Integer = 1 To 2
-                With FindDeckPanel(l1)
+            For deckNumber As Integer = 1 To 2
+                With FindDeckPanel(deckNumber)
                     ' Only decks with a loaded track add their CurrentPosition; an empty deck adds
                     ' nothing.
                     If .IsLoaded Then
@@ -506,8 +506,8 @@ Partial Public Class frmAutoplusDJ
         Me.DragTargetGrid.DefaultRow.Height = Me.DragTargetGrid.GetPreferredRowHeight(True)
 
         ' Decks 1 and 2 must already exist; BuildPlayerPanels creates them.
-        For l1 As Integer = 1 To 2
-            Dim p As PlayerPanel = FindDeckPanel(l1)
+        For deckNumber As Integer = 1 To 2
+            Dim p As PlayerPanel = FindDeckPanel(deckNumber)
             p.LabelFont = AppSettings.GetSettings().playerFont
         Next
 
@@ -561,16 +561,16 @@ Partial Public Class frmAutoplusDJ
 
         ' Each deck gets its own flags and output device, while the preview settings set below are
         ' the same for both.
-        For l1 As Integer = 1 To 2
+        For deckNumber As Integer = 1 To 2
             Dim ctrl As New PlayerPanel With {
-                .Tag = l1,
+                .Tag = deckNumber,
                 .LabelFont = AppSettings.GetSettings().playerFont
             }
-            ctrl.SetCueIndex(l1)
+            ctrl.SetCueIndex(deckNumber)
             ctrl.Dock = DockStyle.Fill
             ctrl.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
 
-            Select Case l1
+            Select Case deckNumber
 
                 Case 1
                     ctrl.StreamFlags = AppSettings.GetSettings().Player_1_Flags
@@ -596,8 +596,8 @@ Partial Public Class frmAutoplusDJ
             AddHandler ctrl.PlaybackStarted, AddressOf OnDeckPlaybackStarted
             AddHandler ctrl.TrackLoaded, AddressOf TransferTopTrack
 
-            ' Column l1 - 1 puts deck 1 in column 0 and deck 2 in column 1.
-            Me.GetLayoutTop.Controls.Add(ctrl, l1 - 1, 0)
+            ' Column deckNumber - 1 puts deck 1 in column 0 and deck 2 in column 1.
+            Me.GetLayoutTop.Controls.Add(ctrl, deckNumber - 1, 0)
         Next
 
     End Sub
