@@ -17,57 +17,57 @@ Partial Class frmAutoplusDJ
     Dim UltraToolTipInfo10 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320262012), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
     Dim UltraToolTipInfo11 As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo = New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo(ResourceStrings.GetString(320261983), Infragistics.Win.ToolTipImage.[Default], Nothing, Infragistics.Win.DefaultableBoolean.[Default])
     Me.MainSplitContainer = New System.Windows.Forms.SplitContainer()
-    Me.ArtPictureBox = New System.Windows.Forms.PictureBox()
-    Me.WavePictureBox = New System.Windows.Forms.PictureBox()
+    Me.ShufflePictureBox = New System.Windows.Forms.PictureBox()
+    Me.SetupPictureBox = New System.Windows.Forms.PictureBox()
     Me.TopHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
     Me.ButtonSpec = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
     Me.ThemePalette = New ComponentFactory.Krypton.Toolkit.KryptonPalette(Me._components)
     Me.DragTargetGrid = New TenTec.Windows.iGridLib.iGrid()
     Me.SecondarySplitContainer = New System.Windows.Forms.SplitContainer()
-    Me.GetPlayBoxThree = New System.Windows.Forms.PictureBox()
-    Me.GetPlayBoxTwo = New System.Windows.Forms.PictureBox()
-    Me.NextPictureBox = New System.Windows.Forms.PictureBox()
-    Me.CoverPictureBox = New System.Windows.Forms.PictureBox()
-    Me.LogoPictureBox = New System.Windows.Forms.PictureBox()
+    Me.ImportFolderPictureBox = New System.Windows.Forms.PictureBox()
+    Me.OpenPlaylistPictureBox = New System.Windows.Forms.PictureBox()
+    Me.ImportFilesPictureBox = New System.Windows.Forms.PictureBox()
+    Me.SearchPictureBox = New System.Windows.Forms.PictureBox()
+    Me.RescanPictureBox = New System.Windows.Forms.PictureBox()
     Me.BottomHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
     Me.SelectorComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
     Me.SearchTextBox = New ComponentFactory.Krypton.Toolkit.KryptonTextBox()
     Me.MainGrid = New TenTec.Windows.iGridLib.iGrid()
     Me.IconList = New System.Windows.Forms.ImageList(Me._components)
-    Me.GetPlayBoxOne = New System.Windows.Forms.PictureBox()
-    Me.DeviceComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
-    Me.StopPictureBox = New System.Windows.Forms.PictureBox()
-    Me.PlayPictureBox = New System.Windows.Forms.PictureBox()
+    Me.NewPlaylistPictureBox = New System.Windows.Forms.PictureBox()
+    Me.PlaylistComboBox = New ComponentFactory.Krypton.Toolkit.KryptonComboBox()
+    Me.SavePlaylistNamePictureBox = New System.Windows.Forms.PictureBox()
+    Me.DeletePlaylistPictureBox = New System.Windows.Forms.PictureBox()
     Me.MainPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
     Me.SideHeader = New ComponentFactory.Krypton.Toolkit.KryptonHeader()
-    Me.GetRefreshButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
+    Me.CollapsePadsButton = New ComponentFactory.Krypton.Toolkit.ButtonSpecAny()
     Me.SelectedCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.AlternateHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
     Me.FooterCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.CellStyleDefault = New TenTec.Windows.iGridLib.iGCellStyle(True)
     Me.ColumnHeaderStyle = New TenTec.Windows.iGridLib.iGColHdrStyle(True)
     Me.AlternateCellStyle = New TenTec.Windows.iGridLib.iGCellStyle(True)
-    Me.GridContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.PadContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.ClearPadMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
     Me.TrackContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.GetMenuImport = New System.Windows.Forms.ToolStripMenuItem()
+    Me.AddFilesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorTwo = New System.Windows.Forms.ToolStripSeparator()
-    Me.TrackMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.RemoveSelectedMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorFour = New System.Windows.Forms.ToolStripSeparator()
-    Me.GetMenuAbout = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ClearQueueMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.ActionButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
     Me.HintToolTip = New System.Windows.Forms.ToolTip(Me._components)
-    Me.TabContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.TabMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.LibraryContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.EditTagsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorThree = New System.Windows.Forms.ToolStripSeparator()
-    Me.GetMenuRip = New System.Windows.Forms.ToolStripMenuItem()
-    Me.GetMenuScan = New System.Windows.Forms.ToolStripMenuItem()
-    Me.WaveContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-    Me.WaveMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-    Me.GetMenuSettings = New System.Windows.Forms.ToolStripMenuItem()
+    Me.RipCdMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ScanDeviceMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.SetupContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
+    Me.LoginMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.SettingsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetSeparatorOne = New System.Windows.Forms.ToolStripSeparator()
-    Me.ShuffleMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+    Me.ExitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
     Me.GetLayoutTop = New System.Windows.Forms.TableLayoutPanel()
     Me.GetLayoutBottom = New System.Windows.Forms.TableLayoutPanel()
     Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me._components)
@@ -81,35 +81,35 @@ Partial Class frmAutoplusDJ
     Me.ListContextMenu = New ComponentFactory.Krypton.Toolkit.KryptonContextMenu()
     Me.ListMenuHeading = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuHeading()
     Me.ListMenuItems = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems()
-    Me.ExportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
-    Me.ImportMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    Me.OpenPlaylistFileMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
+    Me.SavePlaylistFileMenuItem = New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem()
     CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.MainSplitContainer.Panel1.SuspendLayout()
     Me.MainSplitContainer.Panel2.SuspendLayout()
     Me.MainSplitContainer.SuspendLayout()
-    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ShufflePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SetupPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).BeginInit()
     Me.SecondarySplitContainer.Panel1.SuspendLayout()
     Me.SecondarySplitContainer.Panel2.SuspendLayout()
     Me.SecondarySplitContainer.SuspendLayout()
-    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ImportFolderPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.OpenPlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.ImportFilesPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SearchPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.RescanPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
-    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PlaylistComboBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).BeginInit()
-    Me.GridContextMenu.SuspendLayout()
+    Me.PadContextMenu.SuspendLayout()
     Me.TrackContextMenu.SuspendLayout()
-    Me.TabContextMenu.SuspendLayout()
-    Me.WaveContextMenu.SuspendLayout()
+    Me.LibraryContextMenu.SuspendLayout()
+    Me.SetupContextMenu.SuspendLayout()
     Me.GetLayoutBottom.SuspendLayout()
     Me.SuspendLayout()
     '
@@ -121,8 +121,8 @@ Partial Class frmAutoplusDJ
     'MainSplitContainer.Panel1
     '
     Me.MainSplitContainer.Panel1.BackColor = System.Drawing.Color.Black
-    Me.MainSplitContainer.Panel1.Controls.Add(Me.ArtPictureBox)
-    Me.MainSplitContainer.Panel1.Controls.Add(Me.WavePictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.ShufflePictureBox)
+    Me.MainSplitContainer.Panel1.Controls.Add(Me.SetupPictureBox)
     Me.MainSplitContainer.Panel1.Controls.Add(Me.TopHeader)
     Me.MainSplitContainer.Panel1.Controls.Add(Me.DragTargetGrid)
     '
@@ -131,25 +131,25 @@ Partial Class frmAutoplusDJ
     Me.MainSplitContainer.Panel2.BackColor = System.Drawing.Color.Orange
     Me.MainSplitContainer.Panel2.Controls.Add(Me.SecondarySplitContainer)
     '
-    'ArtPictureBox
+    'ShufflePictureBox
     '
-    resources.ApplyResources(Me.ArtPictureBox, "pbx383_Logo")
-    Me.ArtPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.ArtPictureBox.Image = CType(ImageResources.ArtImage(), System.Drawing.Image)
-    Me.ArtPictureBox.Name = "pbx383_Logo"
-    Me.ArtPictureBox.TabStop = False
+    resources.ApplyResources(Me.ShufflePictureBox, "pbx383_Logo")
+    Me.ShufflePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ShufflePictureBox.Image = CType(ImageResources.ArtImage(), System.Drawing.Image)
+    Me.ShufflePictureBox.Name = "pbx383_Logo"
+    Me.ShufflePictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo1, ResourceStrings.GetString(320261915))
-    Me.ToolTipManager.SetUltraToolTip(Me.ArtPictureBox, UltraToolTipInfo1)
+    Me.ToolTipManager.SetUltraToolTip(Me.ShufflePictureBox, UltraToolTipInfo1)
     '
-    'WavePictureBox
+    'SetupPictureBox
     '
-    resources.ApplyResources(Me.WavePictureBox, "pbx383_DJSETUP")
-    Me.WavePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.WavePictureBox.Image = CType(ImageResources.WaveImage(), System.Drawing.Image)
-    Me.WavePictureBox.Name = "pbx383_DJSETUP"
-    Me.WavePictureBox.TabStop = False
+    resources.ApplyResources(Me.SetupPictureBox, "pbx383_DJSETUP")
+    Me.SetupPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SetupPictureBox.Image = CType(ImageResources.WaveImage(), System.Drawing.Image)
+    Me.SetupPictureBox.Name = "pbx383_DJSETUP"
+    Me.SetupPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo2, ResourceStrings.GetString(320262131))
-    Me.ToolTipManager.SetUltraToolTip(Me.WavePictureBox, UltraToolTipInfo2)
+    Me.ToolTipManager.SetUltraToolTip(Me.SetupPictureBox, UltraToolTipInfo2)
     '
     'TopHeader
     '
@@ -205,11 +205,11 @@ Partial Class frmAutoplusDJ
     'SecondarySplitContainer.Panel1
     '
     Me.SecondarySplitContainer.Panel1.BackColor = System.Drawing.Color.Black
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxThree)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.GetPlayBoxTwo)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.NextPictureBox)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.CoverPictureBox)
-    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.LogoPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.ImportFolderPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.OpenPlaylistPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.ImportFilesPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SearchPictureBox)
+    Me.SecondarySplitContainer.Panel1.Controls.Add(Me.RescanPictureBox)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.BottomHeader)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SelectorComboBox)
     Me.SecondarySplitContainer.Panel1.Controls.Add(Me.SearchTextBox)
@@ -218,62 +218,62 @@ Partial Class frmAutoplusDJ
     'SecondarySplitContainer.Panel2
     '
     Me.SecondarySplitContainer.Panel2.BackColor = System.Drawing.Color.Black
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.GetPlayBoxOne)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeviceComboBox)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.StopPictureBox)
-    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.PlayPictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.NewPlaylistPictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.PlaylistComboBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SavePlaylistNamePictureBox)
+    Me.SecondarySplitContainer.Panel2.Controls.Add(Me.DeletePlaylistPictureBox)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.MainPanel)
     Me.SecondarySplitContainer.Panel2.Controls.Add(Me.SideHeader)
     '
-    'GetPlayBoxThree
+    'ImportFolderPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxThree, "pbx383_AddAsFolder")
-    Me.GetPlayBoxThree.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxThree.Image = CType(ImageResources.FolderImage(), System.Drawing.Image)
-    Me.GetPlayBoxThree.Name = "pbx383_AddAsFolder"
-    Me.GetPlayBoxThree.TabStop = False
+    resources.ApplyResources(Me.ImportFolderPictureBox, "pbx383_AddAsFolder")
+    Me.ImportFolderPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ImportFolderPictureBox.Image = CType(ImageResources.FolderImage(), System.Drawing.Image)
+    Me.ImportFolderPictureBox.Name = "pbx383_AddAsFolder"
+    Me.ImportFolderPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo4, ResourceStrings.GetString(320261483))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxThree, UltraToolTipInfo4)
+    Me.ToolTipManager.SetUltraToolTip(Me.ImportFolderPictureBox, UltraToolTipInfo4)
     '
-    'GetPlayBoxTwo
+    'OpenPlaylistPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxTwo, "pbx383_Playlists")
-    Me.GetPlayBoxTwo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxTwo.Image = CType(ImageResources.PlaylistsImage(), System.Drawing.Image)
-    Me.GetPlayBoxTwo.Name = "pbx383_Playlists"
-    Me.GetPlayBoxTwo.TabStop = False
+    resources.ApplyResources(Me.OpenPlaylistPictureBox, "pbx383_Playlists")
+    Me.OpenPlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.OpenPlaylistPictureBox.Image = CType(ImageResources.PlaylistsImage(), System.Drawing.Image)
+    Me.OpenPlaylistPictureBox.Name = "pbx383_Playlists"
+    Me.OpenPlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo5, ResourceStrings.GetString(320261442))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxTwo, UltraToolTipInfo5)
+    Me.ToolTipManager.SetUltraToolTip(Me.OpenPlaylistPictureBox, UltraToolTipInfo5)
     '
-    'NextPictureBox
+    'ImportFilesPictureBox
     '
-    resources.ApplyResources(Me.NextPictureBox, "pbx383_History")
-    Me.NextPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.NextPictureBox.Image = CType(ImageResources.HistoryImage(), System.Drawing.Image)
-    Me.NextPictureBox.Name = "pbx383_History"
-    Me.NextPictureBox.TabStop = False
+    resources.ApplyResources(Me.ImportFilesPictureBox, "pbx383_History")
+    Me.ImportFilesPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.ImportFilesPictureBox.Image = CType(ImageResources.HistoryImage(), System.Drawing.Image)
+    Me.ImportFilesPictureBox.Name = "pbx383_History"
+    Me.ImportFilesPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo6, ResourceStrings.GetString(320261426))
-    Me.ToolTipManager.SetUltraToolTip(Me.NextPictureBox, UltraToolTipInfo6)
+    Me.ToolTipManager.SetUltraToolTip(Me.ImportFilesPictureBox, UltraToolTipInfo6)
     '
-    'CoverPictureBox
+    'SearchPictureBox
     '
-    resources.ApplyResources(Me.CoverPictureBox, "pbx383_Suche")
-    Me.CoverPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.CoverPictureBox.Image = CType(ImageResources.SearchImage(), System.Drawing.Image)
-    Me.CoverPictureBox.Name = "pbx383_Suche"
-    Me.CoverPictureBox.TabStop = False
+    resources.ApplyResources(Me.SearchPictureBox, "pbx383_Suche")
+    Me.SearchPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SearchPictureBox.Image = CType(ImageResources.SearchImage(), System.Drawing.Image)
+    Me.SearchPictureBox.Name = "pbx383_Suche"
+    Me.SearchPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo7, ResourceStrings.GetString(320261628))
-    Me.ToolTipManager.SetUltraToolTip(Me.CoverPictureBox, UltraToolTipInfo7)
+    Me.ToolTipManager.SetUltraToolTip(Me.SearchPictureBox, UltraToolTipInfo7)
     '
-    'LogoPictureBox
+    'RescanPictureBox
     '
-    resources.ApplyResources(Me.LogoPictureBox, "krypton_BrowserHeader")
-    Me.LogoPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.LogoPictureBox.Image = CType(ImageResources.ReloadImage(), System.Drawing.Image)
-    Me.LogoPictureBox.Name = "krypton_BrowserHeader"
-    Me.LogoPictureBox.TabStop = False
+    resources.ApplyResources(Me.RescanPictureBox, "krypton_BrowserHeader")
+    Me.RescanPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.RescanPictureBox.Image = CType(ImageResources.ReloadImage(), System.Drawing.Image)
+    Me.RescanPictureBox.Name = "krypton_BrowserHeader"
+    Me.RescanPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo8, ResourceStrings.GetString(320261588))
-    Me.ToolTipManager.SetUltraToolTip(Me.LogoPictureBox, UltraToolTipInfo8)
+    Me.ToolTipManager.SetUltraToolTip(Me.RescanPictureBox, UltraToolTipInfo8)
     '
     'BottomHeader
     '
@@ -376,71 +376,71 @@ Partial Class frmAutoplusDJ
     Me.IconList.Images.SetKeyName(0, "Info-Icon-filled.jpg")
     Me.IconList.Images.SetKeyName(1, "Info-Icon-filled.png")
     '
-    'GetPlayBoxOne
+    'NewPlaylistPictureBox
     '
-    resources.ApplyResources(Me.GetPlayBoxOne, "pbx383_Previous")
-    Me.GetPlayBoxOne.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.GetPlayBoxOne.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
-    Me.GetPlayBoxOne.Name = "pbx383_Previous"
-    Me.GetPlayBoxOne.TabStop = False
+    resources.ApplyResources(Me.NewPlaylistPictureBox, "pbx383_Previous")
+    Me.NewPlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.NewPlaylistPictureBox.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.NewPlaylistPictureBox.Name = "pbx383_Previous"
+    Me.NewPlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo9, ResourceStrings.GetString(320260864))
-    Me.ToolTipManager.SetUltraToolTip(Me.GetPlayBoxOne, UltraToolTipInfo9)
+    Me.ToolTipManager.SetUltraToolTip(Me.NewPlaylistPictureBox, UltraToolTipInfo9)
     '
-    'DeviceComboBox
+    'PlaylistComboBox
     '
-    resources.ApplyResources(Me.DeviceComboBox, "kryp_PlayMode")
-    Me.DeviceComboBox.DropDownWidth = 156
-    Me.DeviceComboBox.Name = "kryp_PlayMode"
-    Me.DeviceComboBox.Palette = Me.ThemePalette
-    Me.DeviceComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
-    Me.DeviceComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+    resources.ApplyResources(Me.PlaylistComboBox, "kryp_PlayMode")
+    Me.PlaylistComboBox.DropDownWidth = 156
+    Me.PlaylistComboBox.Name = "kryp_PlayMode"
+    Me.PlaylistComboBox.Palette = Me.ThemePalette
+    Me.PlaylistComboBox.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
+    Me.PlaylistComboBox.StateActive.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.ComboBox.Back.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Color1 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Color2 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Rounding = 2
-    Me.DeviceComboBox.StateCommon.ComboBox.Border.Width = 1
-    Me.DeviceComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-    Me.DeviceComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-    Me.DeviceComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
-    Me.DeviceComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Rounding = 2
+    Me.PlaylistComboBox.StateCommon.ComboBox.Border.Width = 1
+    Me.PlaylistComboBox.StateCommon.ComboBox.Content.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateCommon.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.DropBack.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.DropBack.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.PlaylistComboBox.StateCommon.Item.Back.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateCommon.Item.Back.Color2 = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+    Me.PlaylistComboBox.StateCommon.Item.Border.Color1 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.Item.Border.Color2 = System.Drawing.Color.Gray
+    Me.PlaylistComboBox.StateCommon.Item.Border.DrawBorders = CType((((ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Top Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Bottom) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Left) _
             Or ComponentFactory.Krypton.Toolkit.PaletteDrawBorders.Right), ComponentFactory.Krypton.Toolkit.PaletteDrawBorders)
-    Me.DeviceComboBox.StateCommon.Item.Border.Rounding = 1
-    Me.DeviceComboBox.StateCommon.Item.Border.Width = 1
-    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
-    Me.DeviceComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
-    Me.DeviceComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateCommon.Item.Border.Rounding = 1
+    Me.PlaylistComboBox.StateCommon.Item.Border.Width = 1
+    Me.PlaylistComboBox.StateCommon.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateCommon.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateNormal.ComboBox.Content.Color1 = System.Drawing.Color.Black
+    Me.PlaylistComboBox.StateNormal.ComboBox.Content.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+    Me.PlaylistComboBox.StateNormal.Item.Content.ShortText.Color1 = System.Drawing.Color.White
+    Me.PlaylistComboBox.StateNormal.Item.Content.ShortText.Font = New System.Drawing.Font("Calibri", 15.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
     '
-    'StopPictureBox
+    'SavePlaylistNamePictureBox
     '
-    resources.ApplyResources(Me.StopPictureBox, "pbx383_Repeat")
-    Me.StopPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.StopPictureBox.Image = CType(ImageResources.RepeatImage(), System.Drawing.Image)
-    Me.StopPictureBox.Name = "pbx383_Repeat"
-    Me.StopPictureBox.TabStop = False
+    resources.ApplyResources(Me.SavePlaylistNamePictureBox, "pbx383_Repeat")
+    Me.SavePlaylistNamePictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.SavePlaylistNamePictureBox.Image = CType(ImageResources.RepeatImage(), System.Drawing.Image)
+    Me.SavePlaylistNamePictureBox.Name = "pbx383_Repeat"
+    Me.SavePlaylistNamePictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo10, ResourceStrings.GetString(320261085))
-    Me.ToolTipManager.SetUltraToolTip(Me.StopPictureBox, UltraToolTipInfo10)
+    Me.ToolTipManager.SetUltraToolTip(Me.SavePlaylistNamePictureBox, UltraToolTipInfo10)
     '
-    'PlayPictureBox
+    'DeletePlaylistPictureBox
     '
-    resources.ApplyResources(Me.PlayPictureBox, "pbx383_Shuffle")
-    Me.PlayPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-    Me.PlayPictureBox.Image = CType(ImageResources.ShuffleImage(), System.Drawing.Image)
-    Me.PlayPictureBox.Name = "pbx383_Shuffle"
-    Me.PlayPictureBox.TabStop = False
+    resources.ApplyResources(Me.DeletePlaylistPictureBox, "pbx383_Shuffle")
+    Me.DeletePlaylistPictureBox.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+    Me.DeletePlaylistPictureBox.Image = CType(ImageResources.ShuffleImage(), System.Drawing.Image)
+    Me.DeletePlaylistPictureBox.Name = "pbx383_Shuffle"
+    Me.DeletePlaylistPictureBox.TabStop = False
     resources.ApplyResources(UltraToolTipInfo11, ResourceStrings.GetString(320261041))
-    Me.ToolTipManager.SetUltraToolTip(Me.PlayPictureBox, UltraToolTipInfo11)
+    Me.ToolTipManager.SetUltraToolTip(Me.DeletePlaylistPictureBox, UltraToolTipInfo11)
     '
     'MainPanel
     '
@@ -451,7 +451,7 @@ Partial Class frmAutoplusDJ
     'SideHeader
     '
     resources.ApplyResources(Me.SideHeader, "pnlPlaylistHeader")
-    Me.SideHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.GetRefreshButton})
+    Me.SideHeader.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.CollapsePadsButton})
     Me.SideHeader.Name = "pnlPlaylistHeader"
     Me.SideHeader.Palette = Me.ThemePalette
     Me.SideHeader.PaletteMode = ComponentFactory.Krypton.Toolkit.PaletteMode.Custom
@@ -459,22 +459,22 @@ Partial Class frmAutoplusDJ
     Me.SideHeader.Values.Heading = resources.GetString("pnlPlaylistHeader.Values.Heading")
     Me.SideHeader.Values.Image = CType(resources.GetObject("pnlPlaylistHeader.Values.Image"), System.Drawing.Image)
     '
-    'GetRefreshButton
+    'CollapsePadsButton
     '
-    resources.ApplyResources(Me.GetRefreshButton, "ButtonSpecAnyPlus")
-    Me.GetRefreshButton.Tag = ResourceStrings.GetString(320260345)
-    Me.GetRefreshButton.UniqueName = "NewFolder"
+    resources.ApplyResources(Me.CollapsePadsButton, "ButtonSpecAnyPlus")
+    Me.CollapsePadsButton.Tag = ResourceStrings.GetString(320260345)
+    Me.CollapsePadsButton.UniqueName = "NewFolder"
     '
-    'GridContextMenu
+    'PadContextMenu
     '
-    resources.ApplyResources(Me.GridContextMenu, "cxm_Key")
-    Me.GridContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem})
-    Me.GridContextMenu.Name = "cxm_Key"
+    resources.ApplyResources(Me.PadContextMenu, "cxm_Key")
+    Me.PadContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClearPadMenuItem})
+    Me.PadContextMenu.Name = "cxm_Key"
     '
-    'FileMenuItem
+    'ClearPadMenuItem
     '
-    Me.FileMenuItem.Name = "cxmi383_Key1"
-    resources.ApplyResources(Me.FileMenuItem, "cxmi383_Key1")
+    Me.ClearPadMenuItem.Name = "cxmi383_Key1"
+    resources.ApplyResources(Me.ClearPadMenuItem, "cxmi383_Key1")
     '
     'RefreshTimer
     '
@@ -483,35 +483,35 @@ Partial Class frmAutoplusDJ
     'TrackContextMenu
     '
     resources.ApplyResources(Me.TrackContextMenu, "cxm_Source")
-    Me.TrackContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GetMenuImport, Me.GetSeparatorTwo, Me.TrackMenuItem, Me.GetSeparatorFour, Me.GetMenuAbout})
+    Me.TrackContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddFilesMenuItem, Me.GetSeparatorTwo, Me.RemoveSelectedMenuItem, Me.GetSeparatorFour, Me.ClearQueueMenuItem})
     Me.TrackContextMenu.Name = "cxm_Source"
     '
-    'GetMenuImport
+    'AddFilesMenuItem
     '
-    Me.GetMenuImport.Image = CType(ImageResources.ImportImage(), System.Drawing.Image)
-    Me.GetMenuImport.Name = "cxmi_BPM"
-    resources.ApplyResources(Me.GetMenuImport, "cxmi_BPM")
+    Me.AddFilesMenuItem.Image = CType(ImageResources.ImportImage(), System.Drawing.Image)
+    Me.AddFilesMenuItem.Name = "cxmi_BPM"
+    resources.ApplyResources(Me.AddFilesMenuItem, "cxmi_BPM")
     '
     'GetSeparatorTwo
     '
     Me.GetSeparatorTwo.Name = "ToolStripSeparator6"
     resources.ApplyResources(Me.GetSeparatorTwo, "ToolStripSeparator6")
     '
-    'TrackMenuItem
+    'RemoveSelectedMenuItem
     '
-    Me.TrackMenuItem.Image = CType(ImageResources.TrackImage(), System.Drawing.Image)
-    Me.TrackMenuItem.Name = "cxmiSearchSource3"
-    resources.ApplyResources(Me.TrackMenuItem, "cxmiSearchSource3")
+    Me.RemoveSelectedMenuItem.Image = CType(ImageResources.TrackImage(), System.Drawing.Image)
+    Me.RemoveSelectedMenuItem.Name = "cxmiSearchSource3"
+    resources.ApplyResources(Me.RemoveSelectedMenuItem, "cxmiSearchSource3")
     '
     'GetSeparatorFour
     '
     Me.GetSeparatorFour.Name = "ToolStripSeparator1"
     resources.ApplyResources(Me.GetSeparatorFour, "ToolStripSeparator1")
     '
-    'GetMenuAbout
+    'ClearQueueMenuItem
     '
-    Me.GetMenuAbout.Name = "cxmi383_Filesystem"
-    resources.ApplyResources(Me.GetMenuAbout, "cxmi383_Filesystem")
+    Me.ClearQueueMenuItem.Name = "cxmi383_Filesystem"
+    resources.ApplyResources(Me.ClearQueueMenuItem, "cxmi383_Filesystem")
     '
     'ActionButton
     '
@@ -536,62 +536,62 @@ Partial Class frmAutoplusDJ
     Me.HintToolTip.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
     Me.HintToolTip.ToolTipTitle = ResourceStrings.GetString(320260542)
     '
-    'TabContextMenu
+    'LibraryContextMenu
     '
-    resources.ApplyResources(Me.TabContextMenu, "cxm_Previous")
-    Me.TabContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TabMenuItem, Me.GetSeparatorThree, Me.GetMenuRip, Me.GetMenuScan})
-    Me.TabContextMenu.Name = "cxm_Previous"
+    resources.ApplyResources(Me.LibraryContextMenu, "cxm_Previous")
+    Me.LibraryContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditTagsMenuItem, Me.GetSeparatorThree, Me.RipCdMenuItem, Me.ScanDeviceMenuItem})
+    Me.LibraryContextMenu.Name = "cxm_Previous"
     '
-    'TabMenuItem
+    'EditTagsMenuItem
     '
-    Me.TabMenuItem.Image = CType(ImageResources.TabImage(), System.Drawing.Image)
-    Me.TabMenuItem.Name = "cxmiPrevious1"
-    resources.ApplyResources(Me.TabMenuItem, "cxmiPrevious1")
+    Me.EditTagsMenuItem.Image = CType(ImageResources.TabImage(), System.Drawing.Image)
+    Me.EditTagsMenuItem.Name = "cxmiPrevious1"
+    resources.ApplyResources(Me.EditTagsMenuItem, "cxmiPrevious1")
     '
     'GetSeparatorThree
     '
     Me.GetSeparatorThree.Name = "ToolStripSeparator9"
     resources.ApplyResources(Me.GetSeparatorThree, "ToolStripSeparator9")
     '
-    'GetMenuRip
+    'RipCdMenuItem
     '
-    Me.GetMenuRip.Image = CType(ImageResources.RipImage(), System.Drawing.Image)
-    Me.GetMenuRip.Name = "cxmiPrevious3"
-    resources.ApplyResources(Me.GetMenuRip, "cxmiPrevious3")
+    Me.RipCdMenuItem.Image = CType(ImageResources.RipImage(), System.Drawing.Image)
+    Me.RipCdMenuItem.Name = "cxmiPrevious3"
+    resources.ApplyResources(Me.RipCdMenuItem, "cxmiPrevious3")
     '
-    'GetMenuScan
+    'ScanDeviceMenuItem
     '
-    Me.GetMenuScan.Image = CType(ImageResources.ScanImage(), System.Drawing.Image)
-    Me.GetMenuScan.Name = "cxmiPrevious2"
-    resources.ApplyResources(Me.GetMenuScan, "cxmiPrevious2")
+    Me.ScanDeviceMenuItem.Image = CType(ImageResources.ScanImage(), System.Drawing.Image)
+    Me.ScanDeviceMenuItem.Name = "cxmiPrevious2"
+    resources.ApplyResources(Me.ScanDeviceMenuItem, "cxmiPrevious2")
     '
-    'WaveContextMenu
+    'SetupContextMenu
     '
-    resources.ApplyResources(Me.WaveContextMenu, "cxm_PlayMode")
-    Me.WaveContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.WaveMenuItem, Me.GetMenuSettings, Me.GetSeparatorOne, Me.ShuffleMenuItem})
-    Me.WaveContextMenu.Name = "cxm_PlayMode"
+    resources.ApplyResources(Me.SetupContextMenu, "cxm_PlayMode")
+    Me.SetupContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoginMenuItem, Me.SettingsMenuItem, Me.GetSeparatorOne, Me.ExitMenuItem})
+    Me.SetupContextMenu.Name = "cxm_PlayMode"
     '
-    'WaveMenuItem
+    'LoginMenuItem
     '
-    Me.WaveMenuItem.Image = CType(ImageResources.WaveMenuImage(), System.Drawing.Image)
-    Me.WaveMenuItem.Name = "cxmiPlayMode3"
-    resources.ApplyResources(Me.WaveMenuItem, "cxmiPlayMode3")
+    Me.LoginMenuItem.Image = CType(ImageResources.WaveMenuImage(), System.Drawing.Image)
+    Me.LoginMenuItem.Name = "cxmiPlayMode3"
+    resources.ApplyResources(Me.LoginMenuItem, "cxmiPlayMode3")
     '
-    'GetMenuSettings
+    'SettingsMenuItem
     '
-    Me.GetMenuSettings.Name = "cxmiPlayMode4"
-    resources.ApplyResources(Me.GetMenuSettings, "cxmiPlayMode4")
+    Me.SettingsMenuItem.Name = "cxmiPlayMode4"
+    resources.ApplyResources(Me.SettingsMenuItem, "cxmiPlayMode4")
     '
     'GetSeparatorOne
     '
     Me.GetSeparatorOne.Name = "ToolStripSeparator10"
     resources.ApplyResources(Me.GetSeparatorOne, "ToolStripSeparator10")
     '
-    'ShuffleMenuItem
+    'ExitMenuItem
     '
-    Me.ShuffleMenuItem.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
-    Me.ShuffleMenuItem.Name = "ToolStripMenuItem3"
-    resources.ApplyResources(Me.ShuffleMenuItem, "ToolStripMenuItem3")
+    Me.ExitMenuItem.Image = CType(ImageResources.PreviousImage(), System.Drawing.Image)
+    Me.ExitMenuItem.Name = "ToolStripMenuItem3"
+    resources.ApplyResources(Me.ExitMenuItem, "ToolStripMenuItem3")
     '
     'GetLayoutTop
     '
@@ -643,17 +643,17 @@ Partial Class frmAutoplusDJ
     '
     'ListMenuItems
     '
-    Me.ListMenuItems.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.ExportMenuItem, Me.ImportMenuItem})
+    Me.ListMenuItems.Items.AddRange(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItemBase() {Me.OpenPlaylistFileMenuItem, Me.SavePlaylistFileMenuItem})
     '
-    'ExportMenuItem
+    'OpenPlaylistFileMenuItem
     '
-    resources.ApplyResources(Me.ExportMenuItem, "kryptonContextMenuItem1")
-    Me.ExportMenuItem.Tag = "LoadBEList"
+    resources.ApplyResources(Me.OpenPlaylistFileMenuItem, "kryptonContextMenuItem1")
+    Me.OpenPlaylistFileMenuItem.Tag = "LoadBEList"
     '
-    'ImportMenuItem
+    'SavePlaylistFileMenuItem
     '
-    Me.ImportMenuItem.Tag = ResourceStrings.GetString(320255972)
-    resources.ApplyResources(Me.ImportMenuItem, "kcmi_HookSave")
+    Me.SavePlaylistFileMenuItem.Tag = ResourceStrings.GetString(320255972)
+    resources.ApplyResources(Me.SavePlaylistFileMenuItem, "kcmi_HookSave")
     '
     'frmAutoplusDJ
     '
@@ -667,30 +667,30 @@ Partial Class frmAutoplusDJ
     Me.MainSplitContainer.Panel2.ResumeLayout(False)
     CType(Me.MainSplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
     Me.MainSplitContainer.ResumeLayout(False)
-    CType(Me.ArtPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.WavePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ShufflePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SetupPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.DragTargetGrid, System.ComponentModel.ISupportInitialize).EndInit()
     Me.SecondarySplitContainer.Panel1.ResumeLayout(False)
     Me.SecondarySplitContainer.Panel1.PerformLayout()
     Me.SecondarySplitContainer.Panel2.ResumeLayout(False)
     CType(Me.SecondarySplitContainer, System.ComponentModel.ISupportInitialize).EndInit()
     Me.SecondarySplitContainer.ResumeLayout(False)
-    CType(Me.GetPlayBoxThree, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.GetPlayBoxTwo, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.NextPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.CoverPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.LogoPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ImportFolderPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.OpenPlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.ImportFilesPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SearchPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.RescanPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.SelectorComboBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainGrid, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.GetPlayBoxOne, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.DeviceComboBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.StopPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
-    CType(Me.PlayPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.NewPlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PlaylistComboBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.SavePlaylistNamePictureBox, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.DeletePlaylistPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
     CType(Me.MainPanel, System.ComponentModel.ISupportInitialize).EndInit()
-    Me.GridContextMenu.ResumeLayout(False)
+    Me.PadContextMenu.ResumeLayout(False)
     Me.TrackContextMenu.ResumeLayout(False)
-    Me.TabContextMenu.ResumeLayout(False)
-    Me.WaveContextMenu.ResumeLayout(False)
+    Me.LibraryContextMenu.ResumeLayout(False)
+    Me.SetupContextMenu.ResumeLayout(False)
     Me.GetLayoutBottom.ResumeLayout(False)
     Me.ResumeLayout(False)
 

@@ -123,7 +123,7 @@ Partial Public Class frmAutoplusDJ
         ShowPlaylistTotal()
     End Sub
 
-    Private Sub OnKeyPressed(sender As Object, e As KeyPressEventArgs) Handles SearchTextBox.KeyPress
+    Private Sub OnSearchKeyPress(sender As Object, e As KeyPressEventArgs) Handles SearchTextBox.KeyPress
         If CStr(e.KeyChar) = ResourceStrings.GetString(320257334) Then
             FilterLibrary()
         End If
@@ -204,7 +204,7 @@ Partial Public Class frmAutoplusDJ
     ''' <summary>
     ''' Clears a QuickPlay button, per popup menu.
     ''' </summary>
-    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
+    Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearPadMenuItem.Click
 
         _contextTarget.SetSongIndex(0)
         _contextTarget.SetTitleText(String.Empty)
@@ -222,7 +222,7 @@ Partial Public Class frmAutoplusDJ
         UpdateWindowTitle()
     End Sub
 
-    Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles GetMenuSettings.Click
+    Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles SettingsMenuItem.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._autoStartEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -278,10 +278,10 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles DeviceComboBox.SelectedIndexChanged
+    Private Sub OnPlaylistComboChanged(sender As Object, e As EventArgs) Handles PlaylistComboBox.SelectedIndexChanged
         If _isLoading Then Return
-        ' _hotKeyMap turns the selected combo item into a playlist id.
-        Dim playlistId As Integer = CInt(_hotKeyMap(DeviceComboBox.Items(DeviceComboBox.SelectedIndex)))
+        ' _playlistNumbers turns the selected combo item into a playlist id.
+        Dim playlistId As Integer = CInt(_playlistNumbers(PlaylistComboBox.Items(PlaylistComboBox.SelectedIndex)))
         RefreshPlayerSlots(playlistId)
     End Sub
 
@@ -332,15 +332,15 @@ Partial Public Class frmAutoplusDJ
         Next
     End Sub
 
-    Private Sub OnReloadClick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
+    Private Sub OnRefreshTimerTick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
         UpdateTotalDuration()
     End Sub
 
-    Private Sub OnSongIdChanged(sender As Object, songId As Integer)
+    Private Sub OnDeckPlaybackStopped(sender As Object, songId As Integer)
         MarkRowPlayed(songId)
     End Sub
 
-    Private Sub OnClearSearch(sender As Object, e As EventArgs) Handles LogoPictureBox.Click
+    Private Sub OnRescanClick(sender As Object, e As EventArgs) Handles RescanPictureBox.Click
         LibraryScanner.PendingFolder = String.Empty
         LibraryScanner.StartScan()
     End Sub
@@ -350,11 +350,11 @@ Partial Public Class frmAutoplusDJ
             ' The song id is kept in _contextSongId so menu actions such as OnEditMetadataClick
             ' act on the row that was right-clicked, even if the selection changes later.
             _contextSongId = CInt(MainGrid.SelectedRows(0).Cells(ResourceStrings.GetString(320265954)).Value)
-            TabContextMenu.Show(CType(sender, Control), e.Location)
+            LibraryContextMenu.Show(CType(sender, Control), e.Location)
         End If
     End Sub
 
-    Private Sub HandleNoOp(sender As Object, e As EventArgs) Handles SelectorComboBox.SelectedIndexChanged
+    Private Sub OnFilterComboChanged(sender As Object, e As EventArgs) Handles SelectorComboBox.SelectedIndexChanged
     End Sub
 
     Private Sub UpdateWindowTitle()
@@ -375,11 +375,11 @@ Partial Public Class frmAutoplusDJ
         Me.Text = caption
     End Sub
 
-    Private Sub OnPlaylistRightClick(sender As Object, e As MouseEventArgs) Handles WavePictureBox.MouseUp
-        WaveContextMenu.Show(CType(sender, Control), e.Location)
+    Private Sub OnSetupPictureMouseUp(sender As Object, e As MouseEventArgs) Handles SetupPictureBox.MouseUp
+        SetupContextMenu.Show(CType(sender, Control), e.Location)
     End Sub
 
-    Private Sub OnFirstFeatureClick(sender As Object, e As EventArgs) Handles ExportMenuItem.Click
+    Private Sub OnOpenPlaylistFileClick(sender As Object, e As EventArgs) Handles OpenPlaylistFileMenuItem.Click
         ' Each feature handler shows the same message and stops when IsFeatureLicensed returns
         ' True while that feature's flag is off.
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._telemetryEnabled Then
@@ -390,7 +390,7 @@ Partial Public Class frmAutoplusDJ
         OpenPlaylistFile()
     End Sub
 
-    Private Sub OnSecondFeatureClick(sender As Object, e As EventArgs) Handles ImportMenuItem.Click
+    Private Sub OnSavePlaylistFileClick(sender As Object, e As EventArgs) Handles SavePlaylistFileMenuItem.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._cacheEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -399,7 +399,7 @@ Partial Public Class frmAutoplusDJ
         SaveSelectedPlaylist()
     End Sub
 
-    Private Sub OnPasswordProtectedClick(sender As Object, e As EventArgs) Handles GetPlayBoxOne.Click
+    Private Sub OnNewPlaylistClick(sender As Object, e As EventArgs) Handles NewPlaylistPictureBox.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._loggingEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -414,7 +414,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnRemoveCurrentClick(sender As Object, e As EventArgs) Handles PlayPictureBox.Click
+    Private Sub OnDeletePlaylistClick(sender As Object, e As EventArgs) Handles DeletePlaylistPictureBox.Click
         If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._notificationsEnabled Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
@@ -426,23 +426,23 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnHotkeyTriggered(sender As Object, e As EventArgs) Handles CoverPictureBox.Click
+    Private Sub OnSearchClick(sender As Object, e As EventArgs) Handles SearchPictureBox.Click
         FilterLibrary()
     End Sub
 
-    Private Sub OnSaveNoteClick(sender As Object, e As EventArgs) Handles StopPictureBox.Click
+    Private Sub OnSavePlaylistNameClick(sender As Object, e As EventArgs) Handles SavePlaylistNamePictureBox.Click
         ' Nothing is written when the combo text is empty. The text is stored against
         ' _currentPlaylistId.
-        If DeviceComboBox.Text.Length > 0 Then
+        If PlaylistComboBox.Text.Length > 0 Then
             Dim command As New SQLiteCommand(ResourceStrings.GetString(320256600), DataRoutines.Connection)
-            command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320254820), DeviceComboBox.Text))
+            command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320254820), PlaylistComboBox.Text))
             command.Parameters.Add(New SQLiteParameter(ResourceStrings.GetString(320262798), _currentPlaylistId))
             command.ExecuteNonQuery()
             command.Dispose()
         End If
     End Sub
 
-    Private Sub OnExitClick(sender As Object, e As EventArgs) Handles ShuffleMenuItem.Click
+    Private Sub OnExitClick(sender As Object, e As EventArgs) Handles ExitMenuItem.Click
         If MsgBox(ResourceStrings.GetString(320256749), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ResourceStrings.GetString(320256754)) = MsgBoxResult.Yes Then
             Application.Exit()
         End If
@@ -458,7 +458,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnLoginClick(sender As Object, e As EventArgs) Handles WaveMenuItem.Click
+    Private Sub OnLoginClick(sender As Object, e As EventArgs) Handles LoginMenuItem.Click
         Dim loginForm As New Login()
         loginForm.ShowDialog()
     End Sub
@@ -466,7 +466,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnQuickPanelPaint(sender As Object, e As PaintEventArgs) Handles MainPanel.Paint
     End Sub
 
-    Private Sub OnTimePanelPaint(sender As Object, e As PaintEventArgs) Handles SideHeader.Paint
+    Private Sub OnSideHeaderPaint(sender As Object, e As PaintEventArgs) Handles SideHeader.Paint
     End Sub
 
     Private Sub OnGridPaint(sender As Object, e As PaintEventArgs) Handles MainGrid.Paint
@@ -475,7 +475,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnEmptyClick(sender As Object, e As EventArgs) Handles BottomHeader.Click
     End Sub
 
-    Private Sub OnSplitterMoved2(sender As Object, e As SplitterEventArgs) Handles MainSplitContainer.SplitterMoved
+    Private Sub OnMainSplitterMoved(sender As Object, e As SplitterEventArgs) Handles MainSplitContainer.SplitterMoved
     End Sub
 
     Private Sub OnSplitPanelPaint(sender As Object, e As PaintEventArgs) Handles SecondarySplitContainer.Paint
@@ -528,7 +528,7 @@ Partial Public Class frmAutoplusDJ
         reader.Close()
     End Sub
 
-    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs) Handles GetPlayBoxTwo.Click
+    Private Sub OnOpenDbPlaylistClick(sender As Object, e As EventArgs) Handles OpenPlaylistPictureBox.Click
         Dim openDialog As New DialogOpen_DB_Playlist()
         ' A negative SelectedPlaylist means nothing was picked, even after OK.
         If openDialog.ShowDialog() = DialogResult.OK AndAlso openDialog.SelectedPlaylist >= 0 Then
@@ -560,7 +560,7 @@ Partial Public Class frmAutoplusDJ
         ShowNotification(message, 2000)
     End Sub
 
-    Private Sub OnAddFilesClick(sender As Object, e As EventArgs) Handles GetMenuImport.Click
+    Private Sub OnAddFilesClick(sender As Object, e As EventArgs) Handles AddFilesMenuItem.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -586,7 +586,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFilesClick(sender As Object, e As EventArgs) Handles NextPictureBox.Click
+    Private Sub OnImportFilesClick(sender As Object, e As EventArgs) Handles ImportFilesPictureBox.Click
         Dim row As iGRow
         Dim fileDialog As New OpenFileDialog()
         fileDialog.Filter = ResourceStrings.GetString(320256851)
@@ -612,7 +612,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnImportFolderClick(sender As Object, e As EventArgs) Handles GetPlayBoxThree.Click
+    Private Sub OnImportFolderClick(sender As Object, e As EventArgs) Handles ImportFolderPictureBox.Click
         Dim row As iGRow
         Dim fileName As String
         Dim folderDialog As New FolderBrowserDialog()
@@ -646,7 +646,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles TabMenuItem.Click
+    Private Sub OnEditMetadataClick(sender As Object, e As EventArgs) Handles EditTagsMenuItem.Click
         Dim editor As New MetaEditor()
         editor.Filename = DataRoutines.GetFilenameById(_contextSongId)
         editor.ShowDialog()
@@ -658,12 +658,12 @@ Partial Public Class frmAutoplusDJ
     ''' The library menu's Rip and Scan open what WndProc opens when a CD or a removable drive
     ''' arrives; Scan first asks for the device's folder.
     ''' </summary>
-    Private Sub OnRipClick(sender As Object, e As EventArgs) Handles GetMenuRip.Click
+    Private Sub OnRipClick(sender As Object, e As EventArgs) Handles RipCdMenuItem.Click
         Dim driverip As New Ripper()
         driverip.ShowDialog()
     End Sub
 
-    Private Sub OnScanClick(sender As Object, e As EventArgs) Handles GetMenuScan.Click
+    Private Sub OnScanClick(sender As Object, e As EventArgs) Handles ScanDeviceMenuItem.Click
         Dim folderDialog As New FolderBrowserDialog()
         If folderDialog.ShowDialog() = DialogResult.OK Then
             Dim Dlg As New DialogScanDevice
@@ -675,25 +675,25 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnMenuOpening(sender As Object, e As CancelEventArgs) Handles GridContextMenu.Opening
+    Private Sub OnPadMenuOpening(sender As Object, e As CancelEventArgs) Handles PadContextMenu.Opening
     End Sub
 
     Private Sub OnHeaderPaint(sender As Object, e As PaintEventArgs) Handles TopHeader.Paint
     End Sub
 
-    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs) Handles GetRefreshButton.Click
+    Private Sub OnTogglePanelClick(sender As Object, e As EventArgs) Handles CollapsePadsButton.Click
         ' Tag switches between two resource strings. A Tag matching neither leaves the panel as it
         ' is.
-        Select Case GetRefreshButton.Tag
+        Select Case CollapsePadsButton.Tag
             Case ResourceStrings.GetString(320260345)
-                GetRefreshButton.Type = PaletteButtonSpecStyle.ArrowLeft
-                GetRefreshButton.Tag = ResourceStrings.GetString(320256125)
+                CollapsePadsButton.Type = PaletteButtonSpecStyle.ArrowLeft
+                CollapsePadsButton.Tag = ResourceStrings.GetString(320256125)
                 ' Collapsing leaves a 10 px strip. Restoring uses the saved form_QBwidth, not the
                 ' width before collapsing.
                 SecondarySplitContainer.SplitterDistance = SecondarySplitContainer.Width - 10
             Case ResourceStrings.GetString(320256125)
-                GetRefreshButton.Type = PaletteButtonSpecStyle.ArrowRight
-                GetRefreshButton.Tag = ResourceStrings.GetString(320260345)
+                CollapsePadsButton.Type = PaletteButtonSpecStyle.ArrowRight
+                CollapsePadsButton.Tag = ResourceStrings.GetString(320260345)
                 SecondarySplitContainer.SplitterDistance = My.Settings.form_QBwidth
         End Select
     End Sub

@@ -6,21 +6,21 @@ Imports Quartz
 Partial Public Class frmAutoplusDJ
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents GetPlayBoxOne As System.Windows.Forms.PictureBox
-    Friend WithEvents GetPlayBoxTwo As System.Windows.Forms.PictureBox
-    Friend WithEvents GetPlayBoxThree As System.Windows.Forms.PictureBox
+    Friend WithEvents NewPlaylistPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents OpenPlaylistPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ImportFolderPictureBox As System.Windows.Forms.PictureBox
     Friend WithEvents GetLayoutTop As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents GetLayoutBottom As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents GetSeparatorOne As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents GetSeparatorTwo As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents GetSeparatorThree As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents GetMenuRip As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuSettings As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetRefreshButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents RipCdMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CollapsePadsButton As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
     Friend WithEvents GetSeparatorFour As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents GetMenuAbout As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuImport As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GetMenuScan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearQueueMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddFilesMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ScanDeviceMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 #Region "Private Routines"
     ''' <summary>
@@ -398,9 +398,9 @@ Partial Public Class frmAutoplusDJ
             ' The list is reloaded before the search so the new ID is present in the combo box;
             ' FindStringExact returns -1 when it is not.
             ReloadList()
-            Dim ind As Integer = DeviceComboBox.FindStringExact(NewPlaylistID)
+            Dim ind As Integer = PlaylistComboBox.FindStringExact(NewPlaylistID)
             If ind >= 0 Then
-                DeviceComboBox.SelectedIndex = ind
+                PlaylistComboBox.SelectedIndex = ind
             End If
         Else
             MsgBox("Sorry, that playlist already exists.", MsgBoxStyle.Information, "Cannot Create Playlist")
@@ -429,9 +429,9 @@ Partial Public Class frmAutoplusDJ
         ' changes from user selections.
         _isLoading = True
 
-        ' The combo box and the hotkey map are cleared and refilled together so they stay in step.
-        Me.DeviceComboBox.Items.Clear()
-        _hotKeyMap.Clear()
+        ' The combo box and the playlist number map are cleared and refilled together so they stay in step.
+        Me.PlaylistComboBox.Items.Clear()
+        _playlistNumbers.Clear()
 
         SQL = "SELECT * FROM tblPlaylists"
 
@@ -442,8 +442,8 @@ Partial Public Class frmAutoplusDJ
             For Each drRow In ds.Tables(0).Rows
                 ' Hashtable.Add throws on a repeated PlaylistID, so IDs must stay unique in
                 ' tblPlaylists; AddEntry checks this with EntryExists before inserting.
-                _hotKeyMap.Add(drRow("PlaylistID"), drRow("PlaylistNumber"))
-                Me.DeviceComboBox.Items.Add(drRow("PlaylistID"))
+                _playlistNumbers.Add(drRow("PlaylistID"), drRow("PlaylistNumber"))
+                Me.PlaylistComboBox.Items.Add(drRow("PlaylistID"))
             Next
         End If
         da.Dispose()

@@ -70,7 +70,7 @@ Partial Public Class frmAutoplusDJ
         Me.DragTargetGrid().Cols(ResourceStrings.GetString(320254195)).Visible = False
     End Sub
 
-    Private Sub OnResizeGrid(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OnFormResize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.GetLayoutTop().Width = Me.Width
     End Sub
 
@@ -298,7 +298,7 @@ Partial Public Class frmAutoplusDJ
         End Try
     End Sub
 
-    Private Sub OnIdleEvent(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTimer.Tick
+    Private Sub OnScanTimerTick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTimer.Tick
 
     End Sub
 
@@ -312,7 +312,7 @@ Partial Public Class frmAutoplusDJ
         Me.DragTargetGrid().DoDragDrop(CInt(id), DragDropEffects.Copy)
     End Sub
 
-    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackMenuItem.Click
+    Private Sub RemoveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveSelectedMenuItem.Click
         If Me.DragTargetGrid().Rows.Count <= 0 Then
             Return
         End If
@@ -334,7 +334,7 @@ Partial Public Class frmAutoplusDJ
         End If
     End Sub
 
-    Private Sub OnDeckIdChanged(ByVal deck As PlayerPanel)
+    Private Sub OnDeckPlaybackStarted(ByVal deck As PlayerPanel)
         Me._activeDeck = deck.GetCueIndex()
     End Sub
 
@@ -472,7 +472,7 @@ Partial Public Class frmAutoplusDJ
             End If
         Next
     End Sub
-    Private Sub OnLayoutRefresh(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub OnFormShown(sender As Object, e As EventArgs) Handles Me.Shown
         Me.LayoutPads()
     End Sub
 
@@ -492,22 +492,22 @@ Partial Public Class frmAutoplusDJ
             autoplusview.SetBadgeText(String.Empty)
         Next
     End Sub
-    Private Sub OnLoadNoOp(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub OnFormActivated(sender As Object, e As EventArgs) Handles Me.Activated
 
     End Sub
 
-    Private Sub EnableDeckOnMouseEnter(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseEnter
+    Private Sub StartRefreshOnMouseEnter(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseEnter
         Me.RefreshTimer().Enabled = True
     End Sub
 
-    Private Sub DisableDeckOnMouseLeave(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseLeave
+    Private Sub StopRefreshOnMouseLeave(sender As Object, e As EventArgs) Handles DragTargetGrid.MouseLeave
         Me.RefreshTimer().Enabled = False
     End Sub
 
     ''' <summary>
     ''' The timer is stopped before the rows are cleared.
     ''' </summary>
-    Private Sub ClearPlaylist(sender As Object, e As EventArgs) Handles GetMenuAbout.Click
+    Private Sub ClearPlaylist(sender As Object, e As EventArgs) Handles ClearQueueMenuItem.Click
         Me.RefreshTimer().Enabled = False
         Me.DragTargetGrid().Rows.Clear()
         Me.ShowPlaylistTotal()
@@ -517,9 +517,9 @@ Partial Public Class frmAutoplusDJ
     ''' Only the first library row with this id is marked. It gets image 0 in the title column and
     ''' the current time.
     ''' </summary>
-    Private Sub MarkRowPlayed(resultline As Integer)
+    Private Sub MarkRowPlayed(songId As Integer)
         For Each iGRow As iGRow In Me.MainGrid().Rows
-            If iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline Then
+            If iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId Then
                 iGRow.Cells(ResourceStrings.GetString(320263068)).ImageIndex = CInt(0)
                 iGRow.Cells(ResourceStrings.GetString(320254409)).Value = Now
                 Exit For
@@ -531,12 +531,12 @@ Partial Public Class frmAutoplusDJ
     ''' OnEjectPutToTop 0 appends the ejected song, 1 puts it at the top of the queue, and 2 does
     ''' not re-queue it. In every mode the song is marked as played in the library grid.
     ''' </summary>
-    Private Sub InsertSongByMode(ByVal tt As Object, ByVal resultline As Integer)
+    Private Sub InsertSongByMode(ByVal deck As Object, ByVal songId As Integer)
         Select Case AppSettings.wi().OnEjectPutToTop
             Case 0
                 Dim iGRow As iGRow = Me.DragTargetGrid().Rows.Add()
-                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(resultline)
-                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline
+                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(songId)
+                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId
                 iGRow.Cells(ResourceStrings.GetString(320263068)).Value = song.Title
                 iGRow.Cells(ResourceStrings.GetString(320263054)).Value = song.Artist
                 iGRow.Cells(ResourceStrings.GetString(320262655)).Value = song.DisplayDuration
@@ -545,8 +545,8 @@ Partial Public Class frmAutoplusDJ
                 Me.ShowPlaylistTotal()
             Case 1
                 Dim iGRow As iGRow = Me.DragTargetGrid().Rows.Insert(CInt(0))
-                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(resultline)
-                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = resultline
+                Dim song As DataRoutines.Song = DataRoutines.LoadSongById(songId)
+                iGRow.Cells(ResourceStrings.GetString(320265954)).Value = songId
                 iGRow.Cells(ResourceStrings.GetString(320263068)).Value = song.Title
                 iGRow.Cells(ResourceStrings.GetString(320263054)).Value = song.Artist
                 iGRow.Cells(ResourceStrings.GetString(320262655)).Value = song.DisplayDuration
@@ -555,7 +555,7 @@ Partial Public Class frmAutoplusDJ
                 Me.ShowPlaylistTotal()
             Case 2
         End Select
-        Me.MarkRowPlayed(resultline)
+        Me.MarkRowPlayed(songId)
     End Sub
 
     ''' <summary>
@@ -602,7 +602,7 @@ Partial Public Class frmAutoplusDJ
         End While
     End Sub
 
-    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ArtPictureBox.Click
+    Private Sub OnShuffleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShufflePictureBox.Click
         Me.ShuffleRows()
     End Sub
 End Class
