@@ -35,9 +35,9 @@ Public NotInheritable Class TextFitter
         ' Scale by the tighter of the height and width ratios so the text fits both ways. For
         ' example, a 300x40 container with text measuring 100x20 at 20.25 pt gives ratios 2 and 3,
         ' so the font becomes 40.5 pt.
-        Dim ratioX As Single = CSng(container.Height) / retSize.Height
-        Dim ratioY As Single = CSng(container.Width) / retSize.Width
-        Dim ratio As Single = If((ratioX < ratioY), ratioX, ratioY)
+        Dim heightRatio As Single = CSng(container.Height) / retSize.Height
+        Dim widthRatio As Single = CSng(container.Width) / retSize.Width
+        Dim ratio As Single = If((heightRatio < widthRatio), heightRatio, widthRatio)
         Dim newSize As Single = (defaultFont.Size * ratio)
         If (newSize < minFontSize) Then
             newSize = minFontSize
