@@ -104,14 +104,14 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub ShowNotification(ByVal Status As String, ByVal Timeout As Integer)
-        Dim oDialog As ProgressDialog2
+        Dim oDialog As NotificationPopup
         ' Calls from other threads re-enter this method through Invoke, so the dialog is always
         ' created on the form's thread.
         If Me.InvokeRequired Then
             Dim d As New NotifyHandler(AddressOf ShowNotification)
             Me.Invoke(d, New Object() {Status, Timeout})
         Else
-            oDialog = New ProgressDialog2(Timeout, Status)
+            oDialog = New NotificationPopup(Timeout, Status)
             oDialog.Display()
         End If
     End Sub

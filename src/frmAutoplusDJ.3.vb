@@ -684,7 +684,7 @@ Partial Public Class frmAutoplusDJ
             AppSettings.GetSettings().SyncFolderList = My.Computer.FileSystem.SpecialDirectories.MyMusic
             AppSettings.GetSettings.Save()
 
-            Dim d As New ProgressDialog2(5000, String.Format(StringsPelsaNix.PelsaNix_063, My.Computer.FileSystem.SpecialDirectories.MyMusic))
+            Dim d As New NotificationPopup(5000, String.Format(StringsPelsaNix.PelsaNix_063, My.Computer.FileSystem.SpecialDirectories.MyMusic))
             d.Show()
 
             Me.GetSyncClient.SetSyncSetting(AppSettings.GetSettings().UpdateBaseDirectory)

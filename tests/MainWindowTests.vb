@@ -231,7 +231,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub NotificationShowsItsTextAndClosesItselfAfterItsTime()
-        Dim popup As New ProgressDialog2(300, "Opening Now Playing")
+        Dim popup As New NotificationPopup(300, "Opening Now Playing")
         popup.Display()
         Assert.True(popup.Visible)
         Assert.Equal("Opening Now Playing", popup.Controls(0).Text)

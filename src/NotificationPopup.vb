@@ -2,7 +2,7 @@
 ''' A small borderless popup that shows a text and closes itself after the given number of
 ''' milliseconds.
 ''' </summary>
-Public Class ProgressDialog2
+Public Class NotificationPopup
     Inherits Form
 
     Private WithEvents _closeTimer As New Timer()
