@@ -204,8 +204,8 @@ Public NotInheritable Class DirectoryWatcher
             End If
 
             'now set up the various event handlers based on the requested WatcherChangeTypes
-            If IsChangeTypeEnabled(System.IO.WatcherChangeTypes.Created) Then AddHandler watcher.Created, AddressOf Watcher_CreatedChangedDeleted
-            If IsChangeTypeEnabled(System.IO.WatcherChangeTypes.Deleted) Then AddHandler watcher.Deleted, AddressOf Watcher_CreatedChangedDeleted
+            If IsChangeTypeEnabled(System.IO.WatcherChangeTypes.Created) Then AddHandler watcher.Created, AddressOf Watcher_CreatedOrDeleted
+            If IsChangeTypeEnabled(System.IO.WatcherChangeTypes.Deleted) Then AddHandler watcher.Deleted, AddressOf Watcher_CreatedOrDeleted
             If IsChangeTypeEnabled(System.IO.WatcherChangeTypes.Renamed) Then AddHandler watcher.Renamed, AddressOf Watcher_Renamed
 
         End If
@@ -311,7 +311,7 @@ Public NotInheritable Class DirectoryWatcher
     ''' Shared by the Created and Deleted subscriptions, so the branch follows e.ChangeType. Other
     ''' change types raise nothing here.
     ''' </summary>
-    Private Sub Watcher_CreatedChangedDeleted(sender As Object, e As FileSystemEventArgs)
+    Private Sub Watcher_CreatedOrDeleted(sender As Object, e As FileSystemEventArgs)
         'we want to fire the event based on the event arguments, not the sender because
         'there is only one watcher per watcher change type.
         Select Case e.ChangeType

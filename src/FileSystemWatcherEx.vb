@@ -186,12 +186,12 @@ Public NotInheritable Class DirectoryMonitor
 
 			' Add the handle to watch the event.
 			If HasChangeType(WatcherChangeTypes.Created) Then _
-			 AddHandler Watcher.Created, AddressOf OnCreated
+			 AddHandler Watcher.Created, AddressOf OnCreatedOrDeleted
 
-			' Deleted shares the OnCreated handler, which tells the two events apart by
+			' Deleted shares the OnCreatedOrDeleted handler, which tells the two events apart by
 			' e.ChangeType.
 			If HasChangeType(WatcherChangeTypes.Deleted) Then _
-			 AddHandler Watcher.Deleted, AddressOf OnCreated
+			 AddHandler Watcher.Deleted, AddressOf OnCreatedOrDeleted
 
 			If HasChangeType(WatcherChangeTypes.Renamed) Then _
 			 AddHandler Watcher.Renamed, AddressOf OnRenamed
@@ -375,7 +375,7 @@ Public NotInheritable Class DirectoryMonitor
 	''' <summary>
 	''' Raise Created/Deleted event.
 	''' </summary>
-	Private Sub OnCreated(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs)
+	Private Sub OnCreatedOrDeleted(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs)
 
 		' Only Created and Deleted are forwarded. Any other change type is ignored.
 		Select Case e.ChangeType

@@ -107,12 +107,12 @@ Public NotInheritable Class DirectoryPoller
             If _Exists Then
                 If Directory.Exists(Me.Path) = False Then
                     _Exists = False
-                    _onExists()
+                    OnExistsChanged()
                 End If
             Else
                 If Directory.Exists(Me.Path) Then
                     _Exists = True
-                    _onExists()
+                    OnExistsChanged()
                 End If
             End If
 
@@ -121,7 +121,7 @@ Public NotInheritable Class DirectoryPoller
         End While
     End Sub
 
-    Private Sub _onExists()
+    Private Sub OnExistsChanged()
         ' The local copy keeps a concurrent removal to Nothing from landing between the check and
         ' the call.
         Dim handler As ItemEventHandler = stateListeners
