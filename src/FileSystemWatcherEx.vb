@@ -6,20 +6,20 @@ Imports System.IO
 Public NotInheritable Class DirectoryMonitor
 	Implements IDisposable
 
-	Public Event AttributesChanged As ProgressEventHandler
-	Public Event CreationTimeChanged As ProgressEventHandler
-	Public Event DirectoryNameChanged As ProgressEventHandler
-	Public Event FileNameChanged As ProgressEventHandler
-	Public Event LastAccessChanged As ProgressEventHandler
-	Public Event LastWriteChanged As ProgressEventHandler
-	Public Event SecurityChanged As ProgressEventHandler
-	Public Event SizeChanged As ProgressEventHandler
-	Public Event Created As ProgressEventHandler
-	Public Event Deleted As ProgressEventHandler
-	Public Event Renamed As ProgressEventHandler
-	Public Event [Error] As ProgressEventHandler
-	Public Event Disposed As ProgressEventHandler
-	Public Event Refreshed As ProgressEventHandler
+	Public Event AttributesChanged As MonitorEventHandler
+	Public Event CreationTimeChanged As MonitorEventHandler
+	Public Event DirectoryNameChanged As MonitorEventHandler
+	Public Event FileNameChanged As MonitorEventHandler
+	Public Event LastAccessChanged As MonitorEventHandler
+	Public Event LastWriteChanged As MonitorEventHandler
+	Public Event SecurityChanged As MonitorEventHandler
+	Public Event SizeChanged As MonitorEventHandler
+	Public Event Created As MonitorEventHandler
+	Public Event Deleted As MonitorEventHandler
+	Public Event Renamed As MonitorEventHandler
+	Public Event [Error] As MonitorEventHandler
+	Public Event Disposed As MonitorEventHandler
+	Public Event Refreshed As MonitorEventHandler
 
 	Private _isDisposed As Boolean = False
 
@@ -198,7 +198,7 @@ Public NotInheritable Class DirectoryMonitor
 
 			' The state listener is attached only when RetryCount is positive. It drives
 			' OnRefreshed, which rebuilds every poller.
-			If _settings.RetryCount > 0 Then Watcher.AddStateListener(New ItemEventHandler(AddressOf OnRefreshed))
+			If _settings.RetryCount > 0 Then Watcher.AddStateListener(New DirectoryStateEventHandler(AddressOf OnRefreshed))
 		End If
 
 		If Watcher IsNot Nothing Then

@@ -6,7 +6,7 @@ Public NotInheritable Class DirectoryPoller
     Inherits FileSystemWatcher
 
     Public ReadOnly MaxInterval As Integer = 60000
-    Private stateListeners As ItemEventHandler
+    Private stateListeners As DirectoryStateEventHandler
     Private _Exists As Boolean = True
     Private SyncTime As Integer = 100
     Private thExistsChecker As Thread = Nothing
@@ -64,13 +64,13 @@ Public NotInheritable Class DirectoryPoller
     ''' update.
     ''' </summary>
     <MethodImpl(MethodImplOptions.Synchronized)>
-    Public Sub AddStateListener(ByVal listener As ItemEventHandler)
-        stateListeners = CType([Delegate].Combine(stateListeners, listener), ItemEventHandler)
+    Public Sub AddStateListener(ByVal listener As DirectoryStateEventHandler)
+        stateListeners = CType([Delegate].Combine(stateListeners, listener), DirectoryStateEventHandler)
     End Sub
 
     <MethodImpl(MethodImplOptions.Synchronized)>
-    Public Sub RemoveStateListener(ByVal listener As ItemEventHandler)
-        stateListeners = CType([Delegate].Remove(stateListeners, listener), ItemEventHandler)
+    Public Sub RemoveStateListener(ByVal listener As DirectoryStateEventHandler)
+        stateListeners = CType([Delegate].Remove(stateListeners, listener), DirectoryStateEventHandler)
     End Sub
 
     Private Sub Constructor()
@@ -124,7 +124,7 @@ Public NotInheritable Class DirectoryPoller
     Private Sub OnExistsChanged()
         ' The local copy keeps a concurrent removal to Nothing from landing between the check and
         ' the call.
-        Dim handler As ItemEventHandler = stateListeners
+        Dim handler As DirectoryStateEventHandler = stateListeners
         If handler IsNot Nothing Then
             ' Listeners run on the polling thread, so a slow one delays the next check.
             handler.Invoke(Me, New DirectoryStateEventArgs(_Exists))

@@ -32,7 +32,7 @@ Public Class FileSystemWatcherPausableTests
     Public Sub ARemovedListenerHearsNothing()
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Dim heard As Integer
-        Dim listener As New ItemEventHandler(Sub(s, e) heard += 1)
+        Dim listener As New DirectoryStateEventHandler(Sub(s, e) heard += 1)
         Using p As New DirectoryPoller(folder, 20)
             p.AddStateListener(listener)
             p.RemoveStateListener(listener)
