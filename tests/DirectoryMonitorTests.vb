@@ -1,7 +1,7 @@
 Imports System.Collections.Concurrent
 Imports System.Threading
 
-Public Class FileSystemWatcherExTests
+Public Class DirectoryMonitorTests
 
     Private Shared Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName

@@ -1,6 +1,6 @@
 Imports System.Collections.Concurrent
 
-Public Class FileSystemWatcherPausableTests
+Public Class DirectoryPollerTests
 
     <Fact>
     Public Sub PollerTellsItsListenersWhenTheFolderGoesAndComesBack()
