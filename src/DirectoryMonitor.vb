@@ -401,7 +401,7 @@ Public NotInheritable Class DirectoryMonitor
 		' stopped, disposed and recreated from the same settings, and the new pollers are started
 		' and enabled, as this is raised only while the monitor runs.
 		RaiseEvent Refreshed(Me, _
-		 New MonitorEventArgs(TryCast(sender, DirectoryPoller), e, WatcherEventKind.Dispose))
+		 New MonitorEventArgs(TryCast(sender, DirectoryPoller), e, WatcherEventKind.Refreshed))
 
 		If e.GetExists() Then
 

@@ -8,5 +8,5 @@ Public Enum WatcherEventKind
     [Error]
     ErrorException
     Disposed
-    Dispose
+    Refreshed
 End Enum

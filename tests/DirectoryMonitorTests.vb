@@ -49,7 +49,7 @@ Public Class DirectoryMonitorTests
             Directory.Delete(folder)
             Dim args As MonitorEventArgs = Nothing
             Assert.True(refreshed.TryTake(args, 3000))
-            Assert.Equal(WatcherEventKind.Dispose, args.Kind)
+            Assert.Equal(WatcherEventKind.Refreshed, args.Kind)
             Assert.False(CType(args.Argument, DirectoryStateEventArgs).GetExists())
             ' When the folder is back, the rebuilt watchers go on watching it.
             Directory.CreateDirectory(folder)
