@@ -23,8 +23,8 @@ Public NotInheritable Class GraphicsObjectCache
     Private LinearGradientCache As Dictionary(Of Object, Drawing2D.LinearGradientBrush)
     Private HatchCache As Dictionary(Of Long, Drawing2D.HatchBrush)
     Private PathGradientCache As Dictionary(Of Long, Drawing2D.PathGradientBrush)
-    Private PathGradientCache1 As Dictionary(Of Object, Drawing2D.PathGradientBrush)
-    Private PathGradientCache2 As Dictionary(Of Object, Drawing2D.PathGradientBrush)
+    Private PointPathGradientCache As Dictionary(Of Object, Drawing2D.PathGradientBrush)
+    Private PointFPathGradientCache As Dictionary(Of Object, Drawing2D.PathGradientBrush)
 
 #End Region
 
@@ -47,8 +47,8 @@ Public NotInheritable Class GraphicsObjectCache
         LinearGradientCache = New Dictionary(Of Object, Drawing2D.LinearGradientBrush)()
         HatchCache = New Dictionary(Of Long, Drawing2D.HatchBrush)()
         PathGradientCache = New Dictionary(Of Long, Drawing2D.PathGradientBrush)()
-        PathGradientCache1 = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
-        PathGradientCache2 = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
+        PointPathGradientCache = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
+        PointFPathGradientCache = New Dictionary(Of Object, Drawing2D.PathGradientBrush)()
     End Sub
 
 #End Region
@@ -72,7 +72,7 @@ Public NotInheritable Class GraphicsObjectCache
 
     '// Utilizar para sincronização da thread ao utilizar algum dos objetos retornados pelas propriedades desta classe
     Public Shared Function GetSyncRoot() As Object
-        ' This is the lock CleanGapCacheObjects takes. Drawing with a cached object while holding
+        ' This is the lock DisposeCachedObjects takes. Drawing with a cached object while holding
         ' it keeps an idle pass from disposing that object midway. Because it calls GetInstance,
         ' the first call also creates the cache.
         Return GetInstance().cache.SyncRoot
@@ -130,11 +130,11 @@ Public NotInheritable Class GraphicsObjectCache
     End Function
 
     Public Shared Function GetPointPathGradientBrushCount() As Integer
-        Return GetInstance().PathGradientCache1.Count
+        Return GetInstance().PointPathGradientCache.Count
     End Function
 
     Public Shared Function GetPointFPathGradientBrushCount() As Integer
-        Return GetInstance().PathGradientCache2.Count
+        Return GetInstance().PointFPathGradientCache.Count
     End Function
 
     Public Shared Function GetSolidBrushCount() As Integer
@@ -150,10 +150,10 @@ Public NotInheritable Class GraphicsObjectCache
 #Region "Func. Estaticas"
 
     '// Dispensa todos os objetos GDI+
-    Public Shared Sub Flush(ByVal _backupDepositary As Boolean)
+    Public Shared Sub Flush(ByVal force As Boolean)
         ' True disposes everything at once. False follows the idle rule and disposes only when the
         ' total is above the threshold.
-        GetInstance().CleanGapCacheObjects(_backupDepositary)
+        GetInstance().DisposeCachedObjects(force)
     End Sub
 
 #End Region
@@ -161,7 +161,7 @@ Public NotInheritable Class GraphicsObjectCache
 #Region "Associated Event Handlers"
 
     '// Dispensa os objetos GDI+ quando antes de finalizar o programa
-    Private Sub CleanGapCacheObjects(ByVal _forced As Boolean)
+    Private Sub DisposeCachedObjects(ByVal _forced As Boolean)
         Dim disp As IDisposable
         ' The threshold is compared with the total of the shared disposal list. That total covers
         ' every pen, brush and font of every kind together, not each dictionary on its own. With
@@ -192,8 +192,8 @@ Public NotInheritable Class GraphicsObjectCache
                 LinearGradientCache.Clear()
                 HatchCache.Clear()
                 PathGradientCache.Clear()
-                PathGradientCache1.Clear()
-                PathGradientCache2.Clear()
+                PointPathGradientCache.Clear()
+                PointFPathGradientCache.Clear()
                 '// Não releia, realmente todos os objetos são verificados, e se não chegar a completar o limite alocado não se faz necessário uma chamada imediata ŕ esta verificação
             End SyncLock
         End If
@@ -206,7 +206,7 @@ Public NotInheritable Class GraphicsObjectCache
     Private Sub Application_OnIdle(ByVal sender As Object, ByVal e As EventArgs)
         '// apenas para ter certeza que os objetos teriam sido dispensados, a documentação não informa em qual das etapas é disparada, porém sugere o Idle para caso de Memory-Leak
         '// Como não pode ser removido do cache antes de ser dispensado, realmente necessita ser sincronizado o Dispose
-        CleanGapCacheObjects(False)
+        DisposeCachedObjects(False)
     End Sub
 
     ''' <summary>
@@ -214,7 +214,7 @@ Public NotInheritable Class GraphicsObjectCache
     ''' removed afterwards so no idle pass runs during shutdown.
     ''' </summary>
     Private Sub Application_OnApplicationExit(ByVal sender As Object, ByVal e As EventArgs)
-        CleanGapCacheObjects(True)
+        DisposeCachedObjects(True)
 
         '// Remove atachment
         RemoveHandler Application.ApplicationExit, AddressOf Application_OnApplicationExit
@@ -573,27 +573,27 @@ Public NotInheritable Class GraphicsObjectCache
 
     ''' <summary>
     ''' Each point's coordinates are written into the key in turn, so the key depends on point
-    ''' order and on every point. An empty array leaves a_points empty, which makes the key the
+    ''' order and on every point. An empty array leaves pointsText empty, which makes the key the
     ''' wrapMode alone. A null array fails at points.Length with a NullReferenceException.
     ''' </summary>
     Public Function GetPathGradientBrush(ByVal points As Point(), ByVal wrapMode As System.Drawing.Drawing2D.WrapMode) As Drawing2D.PathGradientBrush
-        Dim a_points As String = String.Empty
+        Dim pointsText As String = String.Empty
         For i As Integer = 0 To points.Length - 1
-            a_points = a_points & points(i).X & " " & points(i).Y & ";"
+            pointsText = pointsText & points(i).X & " " & points(i).Y & ";"
         Next
 
         '// DO the primes aggregation combination
-        Dim hashKey As Object = Tuple.Create(a_points, wrapMode)
+        Dim hashKey As Object = Tuple.Create(pointsText, wrapMode)
 
         '// Fetch or add the brush
         Dim brush As Drawing2D.PathGradientBrush = Nothing
 
         ' Point arrays have their own dictionary, separate from PointF arrays in
-        ' PathGradientCache2. Equal coordinates given once as Point and once as PointF therefore
+        ' PointFPathGradientCache. Equal coordinates given once as Point and once as PointF therefore
         ' build two brushes.
-        If Not PathGradientCache1.TryGetValue(hashKey, brush) Then
+        If Not PointPathGradientCache.TryGetValue(hashKey, brush) Then
             brush = New Drawing2D.PathGradientBrush(points, wrapMode)
-            PathGradientCache1.Add(hashKey, brush)
+            PointPathGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
             cache.Add(brush)
@@ -610,20 +610,20 @@ Public NotInheritable Class GraphicsObjectCache
     End Function
 
     Public Function GetPathGradientBrush(ByVal points As PointF(), ByVal wrapMode As System.Drawing.Drawing2D.WrapMode) As Drawing2D.PathGradientBrush
-        Dim a_points As String = String.Empty
+        Dim pointsText As String = String.Empty
         For i As Integer = 0 To points.Length - 1
-            a_points = a_points & points(i).X.ToString("R") & " " & points(i).Y.ToString("R") & ";"
+            pointsText = pointsText & points(i).X.ToString("R") & " " & points(i).Y.ToString("R") & ";"
         Next
 
         '// DO the primes aggregation combination
-        Dim hashKey As Object = Tuple.Create(a_points, wrapMode)
+        Dim hashKey As Object = Tuple.Create(pointsText, wrapMode)
 
         '// Fetch or add the brush
         Dim brush As Drawing2D.PathGradientBrush = Nothing
 
-        If Not PathGradientCache2.TryGetValue(hashKey, brush) Then
+        If Not PointFPathGradientCache.TryGetValue(hashKey, brush) Then
             brush = New Drawing2D.PathGradientBrush(points, wrapMode)
-            PathGradientCache2.Add(hashKey, brush)
+            PointFPathGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
             cache.Add(brush)
