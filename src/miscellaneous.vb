@@ -22,25 +22,23 @@ Public NotInheritable Class RandomStringGenerator
 
     Public Shared Function GenerateRandomString() As String
 
-        Dim result As String = GenerateRandomStringInRange(defaultLengthMin, defaultLengthMax)
-        Return result
+        Return GenerateRandomStringInRange(defaultLengthMin, defaultLengthMax)
     End Function
 
-    Public Shared Function GenerateRandomStringOfLength(ByVal charGroupPasswordLength As Integer) As String
+    Public Shared Function GenerateRandomStringOfLength(ByVal length As Integer) As String
 
-        Dim result As String = GenerateRandomStringInRange(charGroupPasswordLength, charGroupPasswordLength)
-        Return result
+        Return GenerateRandomStringInRange(length, length)
     End Function
 
-    Public Shared Function GenerateRandomStringInRange(ByVal charGroupPasswordLengthMin As Integer, ByVal charGroupPasswordLengthMax As Integer) As String
+    Public Shared Function GenerateRandomStringInRange(ByVal minLength As Integer, ByVal maxLength As Integer) As String
 
         Dim characterGroupsUsed As Integer()
 
         ' Minimum and maximum length of each character 
         ' group in the generated password
-        If charGroupPasswordLengthMin <= 0 Or
-            charGroupPasswordLengthMax <= 0 Or
-            charGroupPasswordLengthMin > charGroupPasswordLengthMax Then
+        If minLength <= 0 Or
+            maxLength <= 0 Or
+            minLength > maxLength Then
             ' Returns Nothing rather than an empty string for a non-positive or inverted length
             ' range, so callers must check the result.
             Return Nothing
@@ -73,7 +71,7 @@ Public NotInheritable Class RandomStringGenerator
         Next i
 
         ' Four bytes for each draw: at most one for the length and two for each character.
-        Dim randomBytes As Byte() = New Byte(8 * charGroupPasswordLengthMax + 3) {}
+        Dim randomBytes As Byte() = New Byte(8 * maxLength + 3) {}
 
 
         Dim rng As New RNGCryptoServiceProvider()
@@ -88,13 +86,13 @@ Public NotInheritable Class RandomStringGenerator
                                                            End Function
 
         Dim password As Char() = Nothing
-        If charGroupPasswordLengthMin < charGroupPasswordLengthMax Then
+        If minLength < maxLength Then
             ' The array bound is drawn from min-1 to max-1, so the length falls between min and
             ' max. For example, min 8 and max 10 give random(7, 10), which is 7 to 9, so the length
             ' is 8 to 10.
-            password = New Char(random(charGroupPasswordLengthMin - 1, charGroupPasswordLengthMax)) {}
+            password = New Char(random(minLength - 1, maxLength)) {}
         Else
-            password = New Char(charGroupPasswordLengthMin - 1) {}
+            password = New Char(minLength - 1) {}
         End If
         Dim nextOrder As Integer = characterGroupsUsed.Length - 1
         Dim nextGroup As Integer
@@ -109,9 +107,9 @@ Public NotInheritable Class RandomStringGenerator
 
             ' A chosen group is swapped to the tail of the unused region below, so it is not
             ' picked again until every group has had a turn.
-            Dim nextOrderTemp As Integer = characterGroupsUsed(nextGroup)
+            Dim groupIndex As Integer = characterGroupsUsed(nextGroup)
 
-            Dim nextSpace As Integer = charsLeftInGroup(nextOrderTemp) - 1
+            Dim nextSpace As Integer = charsLeftInGroup(groupIndex) - 1
 
             Dim nextChar As Integer
             If nextSpace = 0 Then
@@ -121,23 +119,23 @@ Public NotInheritable Class RandomStringGenerator
             End If
 
             ' Selected the next character
-            password(i) = charGroups(nextOrderTemp)(nextChar)
+            password(i) = charGroups(groupIndex)(nextChar)
 
             ' This group had one character left; after taking it, the counter resets so the whole
             ' group is available again.
             If nextSpace = 0 Then
-                charsLeftInGroup(nextOrderTemp) = charGroups(nextOrderTemp).Length
+                charsLeftInGroup(groupIndex) = charGroups(groupIndex).Length
             Else
                 ' if there are some more characters left
                 ' in a group so remove 
                 If nextSpace <> nextChar Then
                     ' Moves the used character past the end of the unused region so it cannot be
                     ' drawn again before the group is refilled.
-                    Dim temp As Char = charGroups(nextOrderTemp)(nextSpace)
-                    charGroups(nextOrderTemp)(nextSpace) = charGroups(nextOrderTemp)(nextChar)
-                    charGroups(nextOrderTemp)(nextChar) = temp
+                    Dim temp As Char = charGroups(groupIndex)(nextSpace)
+                    charGroups(groupIndex)(nextSpace) = charGroups(groupIndex)(nextChar)
+                    charGroups(groupIndex)(nextChar) = temp
                 End If
-                charsLeftInGroup(nextOrderTemp) = charsLeftInGroup(nextOrderTemp) - 1
+                charsLeftInGroup(groupIndex) = charsLeftInGroup(groupIndex) - 1
             End If
 
             If nextOrder = 0 Then
@@ -158,8 +156,7 @@ Public NotInheritable Class RandomStringGenerator
         rng.Dispose()
 
         ' Convert password characters into a string and return the result.
-        Dim result As New String(password)
-        Return result
+        Return New String(password)
     End Function
 
 End Class
