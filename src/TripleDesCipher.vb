@@ -16,13 +16,13 @@ Public NotInheritable Class TripleDesCipher
         If toDecrypt.Length = 0 Then Return String.Empty
 
         ' text encoding used for the key and the plain text
-        Dim utfKey As New System.Text.UTF8Encoding()
+        Dim utf8 As New System.Text.UTF8Encoding()
 
         ' Create a new instance of the MD5CryptoServiceProvider object.
         Dim hashmd5 As New MD5CryptoServiceProvider()
 
         ' Compute the hash value from the source.
-        Dim KeyValue As Byte() = hashmd5.ComputeHash(utfKey.GetBytes("<ENCRYPTION_KEY>"))
+        Dim KeyValue As Byte() = hashmd5.ComputeHash(utf8.GetBytes("<ENCRYPTION_KEY>"))
 
         ' set up the triple DES algorithm with the 16-byte key
         ' and no initialization vector.
@@ -51,7 +51,7 @@ Public NotInheritable Class TripleDesCipher
         End Try
 
         ' convert the array of bytes to our string
-        Return utfKey.GetString(decrypted).Trim()
+        Return utf8.GetString(decrypted).Trim()
     End Function
 
     ''' <summary>
@@ -60,13 +60,13 @@ Public NotInheritable Class TripleDesCipher
     ''' </summary>
     Public Shared Function Encrypt(ByVal toEncrypt As String) As String
         ' text encoding used for the key and the plain text
-        Dim utfKey As New System.Text.UTF8Encoding()
+        Dim utf8 As New System.Text.UTF8Encoding()
 
         ' Create a new instance of the MD5CryptoServiceProvider object.
         Dim hashmd5 As New MD5CryptoServiceProvider()
 
         ' Compute the hash value from the source.
-        Dim keyArray As Byte() = hashmd5.ComputeHash(utfKey.GetBytes("<ENCRYPTION_KEY>"))
+        Dim keyArray As Byte() = hashmd5.ComputeHash(utf8.GetBytes("<ENCRYPTION_KEY>"))
 
         ' set up the triple DES algorithm with the 16-byte key
         ' and no initialization vector.
@@ -76,7 +76,7 @@ Public NotInheritable Class TripleDesCipher
         tripleDESalgorithm.Padding = PaddingMode.PKCS7
 
         ' convert our string to an array of bytes
-        Dim source As Byte() = utfKey.GetBytes(toEncrypt)
+        Dim source As Byte() = utf8.GetBytes(toEncrypt)
 
         ' encrypt the string
         Dim encrypted As Byte()
@@ -103,13 +103,13 @@ Public NotInheritable Class TripleDesCipher
         If toDecrypt.Length = 0 Then Return String.Empty
 
         ' text encoding used for the key and the plain text
-        Dim utfKey As New System.Text.UTF8Encoding()
+        Dim utf8 As New System.Text.UTF8Encoding()
 
         ' Create a new instance of the MD5CryptoServiceProvider object.
         Dim hashmd5 As New MD5CryptoServiceProvider()
 
         ' Compute the hash value from the source.
-        Dim KeyValue As Byte() = hashmd5.ComputeHash(utfKey.GetBytes("<ALTERNATE_ENCRYPTION_KEY>"))
+        Dim KeyValue As Byte() = hashmd5.ComputeHash(utf8.GetBytes("<ALTERNATE_ENCRYPTION_KEY>"))
 
         ' set up the triple DES algorithm with the 16-byte key
         ' and no initialization vector.
@@ -135,7 +135,7 @@ Public NotInheritable Class TripleDesCipher
         End Try
 
         ' convert the array of bytes to our string
-        Return utfKey.GetString(decrypted).Trim()
+        Return utf8.GetString(decrypted).Trim()
     End Function
 
     Public Shared Function EncryptAlternate(ByVal toEncrypt As String) As String
@@ -145,13 +145,13 @@ Public NotInheritable Class TripleDesCipher
         If toEncrypt.Length = 0 Then Return String.Empty
 
         ' text encoding used for the key and the plain text
-        Dim utfKey As New System.Text.UTF8Encoding()
+        Dim utf8 As New System.Text.UTF8Encoding()
 
         ' Create a new instance of the MD5CryptoServiceProvider object.
         Dim hashmd5 As New MD5CryptoServiceProvider()
 
         ' Compute the hash value from the source.
-        Dim keyArray As Byte() = hashmd5.ComputeHash(utfKey.GetBytes("<ALTERNATE_ENCRYPTION_KEY>"))
+        Dim keyArray As Byte() = hashmd5.ComputeHash(utf8.GetBytes("<ALTERNATE_ENCRYPTION_KEY>"))
 
         ' set up the triple DES algorithm with the 16-byte key
         ' and no initialization vector.
@@ -161,7 +161,7 @@ Public NotInheritable Class TripleDesCipher
         tripleDESalgorithm.Padding = PaddingMode.PKCS7
 
         ' convert our string to an array of bytes
-        Dim source As Byte() = utfKey.GetBytes(toEncrypt)
+        Dim source As Byte() = utf8.GetBytes(toEncrypt)
 
         ' encrypt the string
         Dim encrypted As Byte()
@@ -191,36 +191,36 @@ Public NotInheritable Class TripleDesCipher
         ' loop throws, the data stays in the temp file.
         My.Computer.FileSystem.MoveFile(filename, tempfile, True)
 
-        Dim FromS As FileStream = New FileStream(tempfile, FileMode.Open, FileAccess.Read)
-        Dim ToS As FileStream = New FileStream(filename, FileMode.OpenOrCreate, FileAccess.Write)
-        ' Four bytes have no fixed meaning here: buf has 4097 bytes, but only the first reaCount
+        Dim input As FileStream = New FileStream(tempfile, FileMode.Open, FileAccess.Read)
+        Dim output As FileStream = New FileStream(filename, FileMode.OpenOrCreate, FileAccess.Write)
+        ' Four bytes have no fixed meaning here: buf has 4097 bytes, but only the first readCount
         ' bytes of each read are written.
         Dim buf(4096) As Byte
         Dim totReadCount As Long = 0
 
-        Dim reaCount As Integer
-        Dim BA1 As BitArray
-        Dim BA2 As BitArray
-        Dim totMbr As Long = FromS.Length
-        ToS.SetLength(0)
+        Dim readCount As Integer
+        Dim bits As BitArray
+        Dim inverted As BitArray
+        Dim totalLength As Long = input.Length
+        output.SetLength(0)
 
-        While totReadCount < totMbr
-            reaCount = FromS.Read(buf, 0, 4096)
-            BA1 = New BitArray(buf)
-            BA2 = BA1.Not
-            BA2.CopyTo(buf, 0)
+        While totReadCount < totalLength
+            readCount = input.Read(buf, 0, 4096)
+            bits = New BitArray(buf)
+            inverted = bits.Not
+            inverted.CopyTo(buf, 0)
             ' The last chunk is usually short. Only the bytes just read are written, so leftover
             ' bytes from the previous chunk never reach the output.
-            ToS.Write(buf, 0, reaCount)
-            totReadCount += reaCount
-            BA1 = Nothing
-            BA2 = Nothing
+            output.Write(buf, 0, readCount)
+            totReadCount += readCount
+            bits = Nothing
+            inverted = Nothing
         End While
 
-        ToS.Close()
-        FromS.Close()
-        FromS = Nothing
-        ToS = Nothing
+        output.Close()
+        input.Close()
+        input = Nothing
+        output = Nothing
         File.Delete(tempfile)
     End Sub
 End Class
