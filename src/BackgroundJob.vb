@@ -15,45 +15,45 @@ Public NotInheritable Class BackgroundJob
         Me.progressReporter = New SendOrPostCallback(AddressOf Me.ProgressReporterHandler)
     End Sub
 
-    Public Sub AddDoWorkHandler(ByVal b As DoWorkEventHandler)
-        Events.AddHandler(doWorkKey, b)
+    Public Sub AddDoWorkHandler(ByVal handler As DoWorkEventHandler)
+        Events.AddHandler(doWorkKey, handler)
     End Sub
 
-    Public Sub RemoveDoWorkHandler(ByVal b As DoWorkEventHandler)
-        Events.RemoveHandler(doWorkKey, b)
+    Public Sub RemoveDoWorkHandler(ByVal handler As DoWorkEventHandler)
+        Events.RemoveHandler(doWorkKey, handler)
     End Sub
 
-    Private Sub RaiseDoWork(ByVal b As Object, ByVal e As DoWorkEventArgs)
+    Private Sub RaiseDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
     End Sub
 
-    Public Sub AddProgressChangedHandler(ByVal b As ProgressChangedEventHandler)
-        Events.AddHandler(progressChangedKey, b)
+    Public Sub AddProgressChangedHandler(ByVal handler As ProgressChangedEventHandler)
+        Events.AddHandler(progressChangedKey, handler)
     End Sub
 
-    Public Sub RemoveProgressChangedHandler(ByVal b As ProgressChangedEventHandler)
-        Events.RemoveHandler(progressChangedKey, b)
+    Public Sub RemoveProgressChangedHandler(ByVal handler As ProgressChangedEventHandler)
+        Events.RemoveHandler(progressChangedKey, handler)
     End Sub
 
-    Private Sub RaiseProgressChanged(ByVal b As Object, ByVal e As ProgressChangedEventArgs)
+    Private Sub RaiseProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs)
     End Sub
 
-    Public Sub AddRunWorkerCompletedHandler(ByVal b As RunWorkerCompletedEventHandler)
-        Events.AddHandler(runWorkerCompletedKey, b)
+    Public Sub AddRunWorkerCompletedHandler(ByVal handler As RunWorkerCompletedEventHandler)
+        Events.AddHandler(runWorkerCompletedKey, handler)
     End Sub
 
-    Public Sub RemoveRunWorkerCompletedHandler(ByVal b As RunWorkerCompletedEventHandler)
-        Events.RemoveHandler(runWorkerCompletedKey, b)
+    Public Sub RemoveRunWorkerCompletedHandler(ByVal handler As RunWorkerCompletedEventHandler)
+        Events.RemoveHandler(runWorkerCompletedKey, handler)
     End Sub
 
-    Private Sub RaiseRunWorkerCompleted(ByVal b As Object, ByVal e As RunWorkerCompletedEventArgs)
+    Private Sub RaiseRunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
     End Sub
 
     Public Function GetProgressDelay() As Integer
         Return Me.progressDelay
     End Function
 
-    Public Sub SetProgressDelay(ByVal b As Integer)
-        Me.progressDelay = b
+    Public Sub SetProgressDelay(ByVal value As Integer)
+        Me.progressDelay = value
     End Sub
 
     Public Sub StopAsync()
@@ -63,12 +63,12 @@ Public NotInheritable Class BackgroundJob
         workerThread.Abort()
     End Sub
 
-    Private Sub AsyncOperationCompletedHandler(ByVal b As Object)
+    Private Sub AsyncOperationCompletedHandler(ByVal state As Object)
         ' This runs on the captured context, and the flags are cleared before the completed
         ' handlers run so that a handler can start a new run.
         isRunning = False
         cancellationPending = False
-        Me.OnRunWorkerCompleted(DirectCast(b, RunWorkerCompletedEventArgs))
+        Me.OnRunWorkerCompleted(DirectCast(state, RunWorkerCompletedEventArgs))
     End Sub
 
     Public Sub CancelAsync()
@@ -80,7 +80,7 @@ Public NotInheritable Class BackgroundJob
         cancellationPending = True
     End Sub
 
-    Protected Sub OnDoWork(ByVal b As DoWorkEventArgs)
+    Protected Sub OnDoWork(ByVal e As DoWorkEventArgs)
         Dim workHandler As DoWorkEventHandler = DirectCast(Events(doWorkKey), DoWorkEventHandler)
         If workHandler IsNot Nothing Then
             ' Recorded so that StopAsync can abort this thread, and cleared once the handler is done,
@@ -88,45 +88,45 @@ Public NotInheritable Class BackgroundJob
             ' this run has left it.
             workerThread = Thread.CurrentThread
             Try
-                workHandler.Invoke(Me, b)
+                workHandler.Invoke(Me, e)
             Catch ex As ThreadAbortException
                 ' ResetAbort cancels the abort that StopAsync requested, so this pool thread goes
                 ' on to post the completion: cancelled, with no result and no error.
                 Thread.ResetAbort()
-                b.Cancel = True
+                e.Cancel = True
             Finally
                 workerThread = Nothing
             End Try
         End If
     End Sub
 
-    Protected Sub OnProgressChanged(ByVal b As ProgressChangedEventArgs)
+    Protected Sub OnProgressChanged(ByVal e As ProgressChangedEventArgs)
         Dim progressChangedHandler As ProgressChangedEventHandler = DirectCast(Events(progressChangedKey), ProgressChangedEventHandler)
         If progressChangedHandler IsNot Nothing Then
-            progressChangedHandler.Invoke(Me, b)
+            progressChangedHandler.Invoke(Me, e)
         End If
     End Sub
 
-    Protected Sub OnRunWorkerCompleted(ByVal b As RunWorkerCompletedEventArgs)
+    Protected Sub OnRunWorkerCompleted(ByVal e As RunWorkerCompletedEventArgs)
         Dim runWorkerCompletedHandler As RunWorkerCompletedEventHandler = DirectCast(Events(runWorkerCompletedKey), RunWorkerCompletedEventHandler)
         If runWorkerCompletedHandler IsNot Nothing Then
-            runWorkerCompletedHandler.Invoke(Me, b)
+            runWorkerCompletedHandler.Invoke(Me, e)
         End If
     End Sub
 
-    Private Sub ProgressReporterHandler(ByVal b As Object)
-        Me.OnProgressChanged(DirectCast(b, ProgressChangedEventArgs))
+    Private Sub ProgressReporterHandler(ByVal state As Object)
+        Me.OnProgressChanged(DirectCast(state, ProgressChangedEventArgs))
     End Sub
 
-    Public Sub ReportProgress(ByVal b As Integer)
-        ReportProgressWithState(b, Nothing)
+    Public Sub ReportProgress(ByVal percentProgress As Integer)
+        ReportProgressWithState(percentProgress, Nothing)
     End Sub
 
-    Public Sub ReportProgressWithState(ByVal b As Integer, ByVal e As Object)
+    Public Sub ReportProgressWithState(ByVal percentProgress As Integer, ByVal userState As Object)
         If Not Me.CanReportProgress() Then
             Throw New InvalidOperationException(ResourceStrings.GetString(320274155))
         End If
-        Dim args As ProgressChangedEventArgs = New ProgressChangedEventArgs(b, e)
+        Dim args As ProgressChangedEventArgs = New ProgressChangedEventArgs(percentProgress, userState)
         If currentOperation IsNot Nothing Then
             currentOperation.Post(Me.progressReporter, args)
         Else
@@ -141,7 +141,7 @@ Public NotInheritable Class BackgroundJob
         StartWorkWithArgument(Nothing)
     End Sub
 
-    Public Sub StartWorkWithArgument(ByVal b As Object)
+    Public Sub StartWorkWithArgument(ByVal argument As Object)
         If isRunning Then
             Throw New InvalidOperationException(ResourceStrings.GetString(320274137))
         End If
@@ -152,17 +152,17 @@ Public NotInheritable Class BackgroundJob
         ' CreateOperation captures the current SynchronizationContext, so start the job from the
         ' UI thread if progress and completion handlers must run there.
         currentOperation = AsyncOperationManager.CreateOperation(Nothing)
-        Me.startDelegate.BeginInvoke(b, Nothing, Nothing)
+        Me.startDelegate.BeginInvoke(argument, Nothing, Nothing)
     End Sub
 
-    Private Sub WorkerThreadStartMethod(ByVal b As Object)
+    Private Sub WorkerThreadStartMethod(ByVal argument As Object)
         Dim cancelled As Boolean
         Dim workerError As Exception
         Dim result As Object = Nothing
         workerError = Nothing
         cancelled = False
         Try
-            Dim e As DoWorkEventArgs = New DoWorkEventArgs(b)
+            Dim e As DoWorkEventArgs = New DoWorkEventArgs(argument)
             Me.OnDoWork(e)
             ' A Cancel set by the DoWork handler wins, and e.Result is then dropped.
             If e.Cancel Then
@@ -196,16 +196,16 @@ Public NotInheritable Class BackgroundJob
         Return Me.reportsProgress
     End Function
 
-    Public Sub SetCanReportProgress(ByVal b As Boolean)
-        Me.reportsProgress = b
+    Public Sub SetCanReportProgress(ByVal value As Boolean)
+        Me.reportsProgress = value
     End Sub
 
     Public Function CanCancel() As Boolean
         Return Me.supportsCancellation
     End Function
 
-    Public Sub SetCanCancel(ByVal b As Boolean)
-        Me.supportsCancellation = b
+    Public Sub SetCanCancel(ByVal value As Boolean)
+        Me.supportsCancellation = value
     End Sub
 
     Private Delegate Sub WorkerDelegate(ByVal state As Object)
