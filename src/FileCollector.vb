@@ -9,24 +9,24 @@ Public NotInheritable Class FileCollector
     Public Shared Function ListFilesRecursively(ByVal path As String) As List(Of String)
 
         Dim files As New List(Of String)
-        Dim temp As String
+        Dim folder As String
         ' Create a stack list of the directory
-        Dim value As New Stack(Of String)
-        value.Push(path)
-        While value.Count > 0
-            temp = value.Pop()
+        Dim pending As New Stack(Of String)
+        pending.Push(path)
+        While pending.Count > 0
+            folder = pending.Pop()
 
             ' A folder that cannot be read, or a null path, is skipped along with its subfolders.
             ' Files already added from that folder stay in the list.
             Try
-                files.AddRange(Directory.GetFiles(temp, ResourceStrings.GetString(320258115)))
-                files.AddRange(Directory.GetFiles(temp, ResourceStrings.GetString(320258135)))
-                files.AddRange(Directory.GetFiles(temp, ResourceStrings.GetString(320258091)))
-                files.AddRange(Directory.GetFiles(temp, ResourceStrings.GetString(320258111)))
-                files.AddRange(Directory.GetFiles(temp, ResourceStrings.GetString(320258099)))
+                files.AddRange(Directory.GetFiles(folder, ResourceStrings.GetString(320258115)))
+                files.AddRange(Directory.GetFiles(folder, ResourceStrings.GetString(320258135)))
+                files.AddRange(Directory.GetFiles(folder, ResourceStrings.GetString(320258091)))
+                files.AddRange(Directory.GetFiles(folder, ResourceStrings.GetString(320258111)))
+                files.AddRange(Directory.GetFiles(folder, ResourceStrings.GetString(320258099)))
 
-                For Each subDirectory As String In Directory.GetDirectories(temp)
-                    value.Push(subDirectory)
+                For Each subDirectory As String In Directory.GetDirectories(folder)
+                    pending.Push(subDirectory)
                 Next
             Catch
             End Try
