@@ -6,17 +6,15 @@ Friend Module LogFile
 
 		Dim filename As String = DestFileName()
 
-		Dim sw As StreamWriter = File.AppendText(filename)
-		sw.WriteLine(Date.Now.ToString("ddd dd MMM H:mm:ss") & "  " & line)
-		sw.Close()
+		Dim writer As StreamWriter = File.AppendText(filename)
+		writer.WriteLine(Date.Now.ToString("ddd dd MMM H:mm:ss") & "  " & line)
+		writer.Close()
 	End Sub
 
 	Private Function DestFileName() As String
 
 		' A new file is used each day, named Logs_dd_MM_yyyy.txt in CommonAppDataPath.
-		Dim filename As String = Application.CommonAppDataPath & "\Logs" & Format(Date.Now, "_dd_MM_yyyy") & ".txt"
-
-		Return filename
+		Return Application.CommonAppDataPath & "\Logs" & Format(Date.Now, "_dd_MM_yyyy") & ".txt"
 
 	End Function
 
