@@ -13,7 +13,7 @@ Public NotInheritable Class DirectoryWatcher
 
     Private _disposed As Boolean = False
     Private _watcherSettings As WatcherSettings = Nothing
-    Private _watcherData As New FileWatcherList
+    Private _watchers As New FileWatcherList
 
 #End Region
 
@@ -78,13 +78,13 @@ Public NotInheritable Class DirectoryWatcher
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub StopWatchers()
-        For i As Integer = 0 To Me._watcherData.Count - 1
-            Me._watcherData.Item(i).Dispose()
+        For i As Integer = 0 To Me._watchers.Count - 1
+            Me._watchers.Item(i).Dispose()
         Next i
 
         ' After clearing, EnableWatchers and DisableWatchers loop over nothing; the watchers are
         ' not recreated.
-        Me._watcherData.Clear()
+        Me._watchers.Clear()
     End Sub
 
     ''' <summary>
@@ -218,7 +218,7 @@ Public NotInheritable Class DirectoryWatcher
             If _watcherSettings.ReportErrors = True Then AddHandler watcher.Error, AddressOf Watcher_Error
             If _watcherSettings.ReportDisposed = True Then AddHandler watcher.Disposed, AddressOf Watcher_Disposed
 
-            _watcherData.Add(watcher)
+            _watchers.Add(watcher)
         End If
 
     End Sub
@@ -228,9 +228,9 @@ Public NotInheritable Class DirectoryWatcher
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub EnableWatchers()
-        For i As Integer = 0 To Me._watcherData.Count - 1
+        For i As Integer = 0 To Me._watchers.Count - 1
             ' Watchers are created with raising off, so no event fires before this runs.
-            Me._watcherData.Item(i).EnableRaisingEvents = True
+            Me._watchers.Item(i).EnableRaisingEvents = True
         Next i
     End Sub
 
@@ -239,8 +239,8 @@ Public NotInheritable Class DirectoryWatcher
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub DisableWatchers()
-        For i As Integer = 0 To Me._watcherData.Count - 1
-            Me._watcherData.Item(i).EnableRaisingEvents = False
+        For i As Integer = 0 To Me._watchers.Count - 1
+            Me._watchers.Item(i).EnableRaisingEvents = False
         Next i
     End Sub
 
