@@ -16,13 +16,13 @@ Public NotInheritable Class DirectoryPoller
     Public Sub New()
         MyBase.New()
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal path As String)
         MyBase.New(path)
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal SyncTime As Integer)
@@ -30,7 +30,7 @@ Public NotInheritable Class DirectoryPoller
 
         Me.SyncTime = SyncTime
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer)
@@ -38,7 +38,7 @@ Public NotInheritable Class DirectoryPoller
 
         Me.SyncTime = SynchronizingTime
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal SyncTime As Integer, ByVal ThreadName As String)
@@ -47,7 +47,7 @@ Public NotInheritable Class DirectoryPoller
         Me.SyncTime = SyncTime
         Me.ThreadName = ThreadName
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer, ByVal ThreadName As String)
@@ -56,7 +56,7 @@ Public NotInheritable Class DirectoryPoller
         Me.SyncTime = SynchronizingTime
         Me.ThreadName = ThreadName
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     ''' <summary>
@@ -73,7 +73,7 @@ Public NotInheritable Class DirectoryPoller
         stateListeners = CType([Delegate].Remove(stateListeners, listener), DirectoryStateEventHandler)
     End Sub
 
-    Private Sub Constructor()
+    Private Sub CreatePollingThread()
         ' Clamps SyncTime to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
         If Me.SyncTime > Me.MaxInterval Then Me.SyncTime = Me.MaxInterval
         If Me.SyncTime < 0 Then Me.SyncTime = 0
@@ -90,7 +90,7 @@ Public NotInheritable Class DirectoryPoller
         proceed = True
         ' A thread starts only once: a running one goes on polling, and one whose loop ended after
         ' Stop is replaced by a new one.
-        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Stopped) Then Constructor()
+        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Stopped) Then CreatePollingThread()
         If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Unstarted) Then thExistsChecker.Start()
     End Sub
 
