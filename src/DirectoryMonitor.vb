@@ -179,7 +179,7 @@ Public NotInheritable Class DirectoryMonitor
 			End If
 
 			' Set the filewatcher.
-			Watcher = New DirectoryPoller(_settings.Path, _settings.RetryCount)
+			Watcher = New DirectoryPoller(_settings.Path, _settings.PollInterval)
 			Watcher.IncludeSubdirectories = _settings.IncludeSubdirectories
 			Watcher.Filter = _settings.Filter
 			Watcher.InternalBufferSize = BufferSize
@@ -196,9 +196,9 @@ Public NotInheritable Class DirectoryMonitor
 			If HasChangeType(WatcherChangeTypes.Renamed) Then _
 			 AddHandler Watcher.Renamed, AddressOf OnRenamed
 
-			' The state listener is attached only when RetryCount is positive. It drives
+			' The state listener is attached only when PollInterval is positive. It drives
 			' OnRefreshed, which rebuilds every poller.
-			If _settings.RetryCount > 0 Then Watcher.AddStateListener(New DirectoryStateEventHandler(AddressOf OnRefreshed))
+			If _settings.PollInterval > 0 Then Watcher.AddStateListener(New DirectoryStateEventHandler(AddressOf OnRefreshed))
 		End If
 
 		If Watcher IsNot Nothing Then
@@ -515,7 +515,7 @@ Public NotInheritable Class WatcherSettings
 		ChangeTypes = WatcherChangeTypes.All
 		Filter = String.Empty
 		BufferSizeKb = 8UI
-		RetryCount = 0
+		PollInterval = 0
 
 	End Sub
 
@@ -535,7 +535,7 @@ Public NotInheritable Class WatcherSettings
 
 	Public Property BufferSizeKb() As UInteger
 
-	Public Property RetryCount() As Integer
+	Public Property PollInterval() As Integer
 
 End Class
 

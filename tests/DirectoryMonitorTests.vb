@@ -42,7 +42,7 @@ Public Class DirectoryMonitorTests
         Dim folder As String = NewFolder()
         Dim refreshed As New BlockingCollection(Of MonitorEventArgs)
         Dim created As New BlockingCollection(Of MonitorEventArgs)
-        Using m As New DirectoryMonitor(New WatcherSettings With {.Path = folder, .RetryCount = 20})
+        Using m As New DirectoryMonitor(New WatcherSettings With {.Path = folder, .PollInterval = 20})
             AddHandler m.Refreshed, Sub(s, e) refreshed.Add(e)
             AddHandler m.Created, Sub(s, e) created.Add(e)
             m.StartWatchers()
