@@ -46,27 +46,27 @@ Public NotInheritable Class ProgressCellRenderer
 		brush.Dispose()
 
 		' Calculate number of bar pixels
-		Dim numpixels As Int32 = 0
-		Dim numpercent As Double = 0D
+		Dim barWidth As Int32 = 0
+		Dim percentValue As Double = 0D
 		' A non-numeric percentage draws an empty bar. For example, 40 in a 100 px rect gives 40
 		' px.
 		If IsNumeric(percentage) Then
-			numpercent = CDbl(percentage)
-			numpixels = CInt(rect.Width * (numpercent / 100))
+			percentValue = CDbl(percentage)
+			barWidth = CInt(rect.Width * (percentValue / 100))
 		End If
 
-		e.Graphics.FillRectangle(Brushes.Yellow, rect.X, rect.Y, numpixels, rect.Height)
+		e.Graphics.FillRectangle(Brushes.Yellow, rect.X, rect.Y, barWidth, rect.Height)
 		e.Graphics.DrawRectangle(Pens.LimeGreen, rect)
 
 
 		' Print out the cell value
-		Dim sf As New StringFormat()
-		sf.Alignment = StringAlignment.Center
-		sf.LineAlignment = StringAlignment.Center
+		Dim textFormat As New StringFormat()
+		textFormat.Alignment = StringAlignment.Center
+		textFormat.LineAlignment = StringAlignment.Center
 
 		Dim valuetext As String = CStr(cellvalue)
-		e.Graphics.DrawString(valuetext, grid.Font, SystemBrushes.ControlText, New Rectangle(rect.X, rect.Y, rect.Width, rect.Height), sf)
-		sf.Dispose()
+		e.Graphics.DrawString(valuetext, grid.Font, SystemBrushes.ControlText, New Rectangle(rect.X, rect.Y, rect.Width, rect.Height), textFormat)
+		textFormat.Dispose()
 	End Sub
 
 
