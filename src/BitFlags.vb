@@ -107,19 +107,19 @@ Partial Public Structure BitFlags
     ' unsigned 64bit custom type.
     ' Returns 0 if the position is out of range.
     '*****************************************************************************
-    Public Shared Function FromBitPosition(ByVal value As Decimal) As BitFlag
-        Dim val As Byte
+    Public Shared Function FromBitPosition(ByVal position As Decimal) As BitFlag
+        Dim wholePosition As Byte
         Dim returnVal As ULong = 0UL
 
         FromBitPosition = CType(0UL, BitFlag)
         Try
             ' Truncate drops the fraction, so 3.9 becomes 3. Values above 255 or below zero make
             ' ToByte throw OverflowException, and the result then stays zero.
-            val = Convert.ToByte(Math.Truncate(value))
+            wholePosition = Convert.ToByte(Math.Truncate(position))
             ' Zero or really high values are invalid as they exceed the scope of unsigned long
-            If val > 0 AndAlso val <= 64 Then
+            If wholePosition > 0 AndAlso wholePosition <= 64 Then
                 ' Position 1 gives 1, and position 64 gives 1UL << 63, the top bit.
-                returnVal = 1UL << (val - 1)
+                returnVal = 1UL << (wholePosition - 1)
             End If
 
             FromBitPosition = CType(returnVal, BitFlag)
