@@ -8,7 +8,7 @@ Public NotInheritable Class DirectoryPoller
     Public ReadOnly MaxInterval As Integer = 60000
     Private stateListeners As DirectoryStateEventHandler
     Private _Exists As Boolean = True
-    Private SyncTime As Integer = 100
+    Private pollInterval As Integer = 100
     Private thExistsChecker As Thread = Nothing
     Public ThreadName As String = ResourceStrings.GetString(320258052)
     Private proceed As Boolean = False
@@ -25,35 +25,35 @@ Public NotInheritable Class DirectoryPoller
         CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal SyncTime As Integer)
+    Public Sub New(ByVal pollInterval As Integer)
         MyBase.New()
 
-        Me.SyncTime = SyncTime
+        Me.pollInterval = pollInterval
 
         CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer)
+    Public Sub New(ByVal path As String, ByVal pollInterval As Integer)
         MyBase.New(path)
 
-        Me.SyncTime = SynchronizingTime
+        Me.pollInterval = pollInterval
 
         CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal SyncTime As Integer, ByVal ThreadName As String)
+    Public Sub New(ByVal pollInterval As Integer, ByVal ThreadName As String)
         MyBase.New()
 
-        Me.SyncTime = SyncTime
+        Me.pollInterval = pollInterval
         Me.ThreadName = ThreadName
 
         CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer, ByVal ThreadName As String)
+    Public Sub New(ByVal path As String, ByVal pollInterval As Integer, ByVal ThreadName As String)
         MyBase.New(path)
 
-        Me.SyncTime = SynchronizingTime
+        Me.pollInterval = pollInterval
         Me.ThreadName = ThreadName
 
         CreatePollingThread()
@@ -74,12 +74,12 @@ Public NotInheritable Class DirectoryPoller
     End Sub
 
     Private Sub CreatePollingThread()
-        ' Clamps SyncTime to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
-        If Me.SyncTime > Me.MaxInterval Then Me.SyncTime = Me.MaxInterval
-        If Me.SyncTime < 0 Then Me.SyncTime = 0
+        ' Clamps pollInterval to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
+        If Me.pollInterval > Me.MaxInterval Then Me.pollInterval = Me.MaxInterval
+        If Me.pollInterval < 0 Then Me.pollInterval = 0
 
-        ' With SyncTime 0 no thread is made, so Start only sets the flag and nothing is polled.
-        If Me.SyncTime > 0 Then
+        ' With pollInterval 0 no thread is made, so Start only sets the flag and nothing is polled.
+        If Me.pollInterval > 0 Then
             thExistsChecker = New Thread(AddressOf PollDirectory)
             thExistsChecker.Name = ThreadName
             thExistsChecker.IsBackground = True
@@ -116,8 +116,8 @@ Public NotInheritable Class DirectoryPoller
                 End If
             End If
 
-            ' A change is noticed up to SyncTime milliseconds late.
-            Thread.Sleep(SyncTime)
+            ' A change is noticed up to pollInterval milliseconds late.
+            Thread.Sleep(pollInterval)
         End While
     End Sub
 
