@@ -14,7 +14,7 @@ Public NotInheritable Class GraphicsObjectCache
     ''' Each object made by any Get method is added here exactly once, when first created. Disposal
     ''' walks this list, not the dictionaries.
     ''' </summary>
-    Private cache As ArrayList '// Objetos IDisposable após serem utilizados e removidos das caches serão inseridos nesta coleção
+    Private disposalList As ArrayList '// Objetos IDisposable após serem utilizados e removidos das caches serão inseridos nesta coleção
     Private PenCache As Dictionary(Of Long, Pen) '// Deposito de Objetos Pen, não dispensam a implementação da interface IDisposable mas devem ser armazenados durante toda a vida da aplicação. [ A chave são somas ponderadas dos componentes para todos os métodos de acesso aos objetos instanciados ]
     Private PenBrushCache As Dictionary(Of Long, Pen)
     Private SolidBrushCache As Dictionary(Of Long, SolidBrush)
@@ -38,7 +38,7 @@ Public NotInheritable Class GraphicsObjectCache
         AddHandler Application.Idle, AddressOf Application_OnIdle '// Apenas para certificar que os objetos serão dispensados.
 
         '// Initialize everything
-        cache = ArrayList.Synchronized(New ArrayList(cacheSize))
+        disposalList = ArrayList.Synchronized(New ArrayList(cacheSize))
         PenCache = New Dictionary(Of Long, Pen)()
         PenBrushCache = New Dictionary(Of Long, Pen)()
         SolidBrushCache = New Dictionary(Of Long, SolidBrush)()
@@ -75,7 +75,7 @@ Public NotInheritable Class GraphicsObjectCache
         ' This is the lock DisposeCachedObjects takes. Drawing with a cached object while holding
         ' it keeps an idle pass from disposing that object midway. Because it calls GetInstance,
         ' the first call also creates the cache.
-        Return GetInstance().cache.SyncRoot
+        Return GetInstance().disposalList.SyncRoot
     End Function
 
 #End Region
@@ -99,7 +99,7 @@ Public NotInheritable Class GraphicsObjectCache
     ''' This is the total across all kinds, the number the threshold is compared with.
     ''' </summary>
     Public Shared Function GetObjectCount() As Integer
-        Return GetInstance().cache.Count
+        Return GetInstance().disposalList.Count
     End Function
 
 
@@ -167,14 +167,14 @@ Public NotInheritable Class GraphicsObjectCache
         ' every pen, brush and font of every kind together, not each dictionary on its own. With
         ' the default of 150, an idle pass at 150 objects does nothing, while one at 151 disposes
         ' all of them. An empty list returns at once, even when the call is forced.
-        If cache.Count <> 0 Then
+        If disposalList.Count <> 0 Then
             '// Dispensa os objetos a menos que eles ainda estão no cache ( a menos que um dispose explicito foi solicitado )
-            If Not _forced AndAlso cache.Count <= cacheSize Then Return
+            If Not _forced AndAlso disposalList.Count <= cacheSize Then Return
 
             ' The loop runs inside the lock because enumerating the list while another thread adds
             ' to it would throw. GetSyncRoot hands out this same lock.
-            SyncLock cache.SyncRoot
-                For Each disp In cache
+            SyncLock disposalList.SyncRoot
+                For Each disp In disposalList
                     ' This disposes every object handed out so far, including ones a caller still
                     ' holds. After an idle pass or a Flush, callers must fetch again rather than
                     ' keep an old reference.
@@ -183,7 +183,7 @@ Public NotInheritable Class GraphicsObjectCache
 
                 ' The dictionaries are cleared together with the list so that no later lookup can
                 ' return a disposed object.
-                cache.Clear()
+                disposalList.Clear()
                 PenCache.Clear()
                 PenBrushCache.Clear()
                 SolidBrushCache.Clear()
@@ -242,7 +242,7 @@ Public NotInheritable Class GraphicsObjectCache
             PenCache.Add(hashKey, pen)
 
             '// Add pen to disposal cache
-            cache.Add(pen)
+            disposalList.Add(pen)
         End If
 
         Return pen
@@ -267,7 +267,7 @@ Public NotInheritable Class GraphicsObjectCache
             PenCache.Add(hashKey, pen)
 
             '// Add pen to disposal cache
-            cache.Add(pen)
+            disposalList.Add(pen)
         End If
 
         Return pen
@@ -287,7 +287,7 @@ Public NotInheritable Class GraphicsObjectCache
             PenCache.Add(hashKey, pen)
 
             '// Add pen to disposal cache
-            cache.Add(pen)
+            disposalList.Add(pen)
         End If
 
         Return pen
@@ -321,7 +321,7 @@ Public NotInheritable Class GraphicsObjectCache
             PenBrushCache.Add(hashKey, pen)
 
             '// Add pen to disposal cache
-            cache.Add(pen)
+            disposalList.Add(pen)
         End If
 
         Return pen
@@ -346,7 +346,7 @@ Public NotInheritable Class GraphicsObjectCache
             SolidBrushCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -368,7 +368,7 @@ Public NotInheritable Class GraphicsObjectCache
             TextureBrushCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -401,7 +401,7 @@ Public NotInheritable Class GraphicsObjectCache
             FontCache.Add(hashKey, font)
 
             '// Add font to disposal cache
-            cache.Add(font)
+            disposalList.Add(font)
         End If
 
         Return font
@@ -419,7 +419,7 @@ Public NotInheritable Class GraphicsObjectCache
             FontCache.Add(hashKey, font)
 
             '// Add font to disposal cache
-            cache.Add(font)
+            disposalList.Add(font)
         End If
 
         Return font
@@ -446,7 +446,7 @@ Public NotInheritable Class GraphicsObjectCache
             FontCache.Add(hashKey, font)
 
             '// Add font to disposal cache
-            cache.Add(font)
+            disposalList.Add(font)
         End If
 
         Return font
@@ -467,7 +467,7 @@ Public NotInheritable Class GraphicsObjectCache
             LinearGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -485,7 +485,7 @@ Public NotInheritable Class GraphicsObjectCache
             LinearGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -503,7 +503,7 @@ Public NotInheritable Class GraphicsObjectCache
             LinearGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -521,7 +521,7 @@ Public NotInheritable Class GraphicsObjectCache
             LinearGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -539,7 +539,7 @@ Public NotInheritable Class GraphicsObjectCache
             HatchCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -565,7 +565,7 @@ Public NotInheritable Class GraphicsObjectCache
             PathGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -596,7 +596,7 @@ Public NotInheritable Class GraphicsObjectCache
             PointPathGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
@@ -626,7 +626,7 @@ Public NotInheritable Class GraphicsObjectCache
             PointFPathGradientCache.Add(hashKey, brush)
 
             '// Add brush to disposal cache
-            cache.Add(brush)
+            disposalList.Add(brush)
         End If
 
         Return brush
