@@ -503,7 +503,7 @@ Public NotInheritable Class WatcherSettings
 
 	''' <summary>
 	''' Defaults watch attribute changes and every change type on Path only, with an 8 KB buffer and
-	''' no retry listener.
+	''' no polling of the folder.
 	''' </summary>
 	Public Sub New()
 

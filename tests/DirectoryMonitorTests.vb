@@ -38,7 +38,7 @@ Public Class DirectoryMonitorTests
     End Sub
 
     <Fact>
-    Public Sub WithRetriesAVanishedFolderIsReportedAndWatchedAgainWhenItReturns()
+    Public Sub WithPollingAVanishedFolderIsReportedAndWatchedAgainWhenItReturns()
         Dim folder As String = NewFolder()
         Dim refreshed As New BlockingCollection(Of MonitorEventArgs)
         Dim created As New BlockingCollection(Of MonitorEventArgs)
