@@ -1,7 +1,7 @@
 Imports System.Collections.Concurrent
 Imports System.Threading
 
-Public Class FileSystemWatcherExTests
+Public Class DirectoryMonitorTests
 
     Private Shared Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
@@ -38,18 +38,18 @@ Public Class FileSystemWatcherExTests
     End Sub
 
     <Fact>
-    Public Sub WithRetriesAVanishedFolderIsReportedAndWatchedAgainWhenItReturns()
+    Public Sub WithPollingAVanishedFolderIsReportedAndWatchedAgainWhenItReturns()
         Dim folder As String = NewFolder()
         Dim refreshed As New BlockingCollection(Of MonitorEventArgs)
         Dim created As New BlockingCollection(Of MonitorEventArgs)
-        Using m As New DirectoryMonitor(New WatcherSettings With {.Path = folder, .RetryCount = 20})
+        Using m As New DirectoryMonitor(New WatcherSettings With {.Path = folder, .PollInterval = 20})
             AddHandler m.Refreshed, Sub(s, e) refreshed.Add(e)
             AddHandler m.Created, Sub(s, e) created.Add(e)
             m.StartWatchers()
             Directory.Delete(folder)
             Dim args As MonitorEventArgs = Nothing
             Assert.True(refreshed.TryTake(args, 3000))
-            Assert.Equal(WatcherEventKind.Dispose, args.Kind)
+            Assert.Equal(WatcherEventKind.Refreshed, args.Kind)
             Assert.False(CType(args.Argument, DirectoryStateEventArgs).GetExists())
             ' When the folder is back, the rebuilt watchers go on watching it.
             Directory.CreateDirectory(folder)

@@ -6,20 +6,20 @@ Imports System.IO
 Public NotInheritable Class DirectoryMonitor
 	Implements IDisposable
 
-	Public Event AttributesChanged As ProgressEventHandler
-	Public Event CreationTimeChanged As ProgressEventHandler
-	Public Event DirectoryNameChanged As ProgressEventHandler
-	Public Event FileNameChanged As ProgressEventHandler
-	Public Event LastAccessChanged As ProgressEventHandler
-	Public Event LastWriteChanged As ProgressEventHandler
-	Public Event SecurityChanged As ProgressEventHandler
-	Public Event SizeChanged As ProgressEventHandler
-	Public Event Created As ProgressEventHandler
-	Public Event Deleted As ProgressEventHandler
-	Public Event Renamed As ProgressEventHandler
-	Public Event [Error] As ProgressEventHandler
-	Public Event Disposed As ProgressEventHandler
-	Public Event Refreshed As ProgressEventHandler
+	Public Event AttributesChanged As MonitorEventHandler
+	Public Event CreationTimeChanged As MonitorEventHandler
+	Public Event DirectoryNameChanged As MonitorEventHandler
+	Public Event FileNameChanged As MonitorEventHandler
+	Public Event LastAccessChanged As MonitorEventHandler
+	Public Event LastWriteChanged As MonitorEventHandler
+	Public Event SecurityChanged As MonitorEventHandler
+	Public Event SizeChanged As MonitorEventHandler
+	Public Event Created As MonitorEventHandler
+	Public Event Deleted As MonitorEventHandler
+	Public Event Renamed As MonitorEventHandler
+	Public Event [Error] As MonitorEventHandler
+	Public Event Disposed As MonitorEventHandler
+	Public Event Refreshed As MonitorEventHandler
 
 	Private _isDisposed As Boolean = False
 
@@ -179,26 +179,26 @@ Public NotInheritable Class DirectoryMonitor
 			End If
 
 			' Set the filewatcher.
-			Watcher = New DirectoryPoller(_settings.Path, _settings.RetryCount)
+			Watcher = New DirectoryPoller(_settings.Path, _settings.PollInterval)
 			Watcher.IncludeSubdirectories = _settings.IncludeSubdirectories
 			Watcher.Filter = _settings.Filter
 			Watcher.InternalBufferSize = BufferSize
 
 			' Add the handle to watch the event.
 			If HasChangeType(WatcherChangeTypes.Created) Then _
-			 AddHandler Watcher.Created, AddressOf OnCreated
+			 AddHandler Watcher.Created, AddressOf OnCreatedOrDeleted
 
-			' Deleted shares the OnCreated handler, which tells the two events apart by
+			' Deleted shares the OnCreatedOrDeleted handler, which tells the two events apart by
 			' e.ChangeType.
 			If HasChangeType(WatcherChangeTypes.Deleted) Then _
-			 AddHandler Watcher.Deleted, AddressOf OnCreated
+			 AddHandler Watcher.Deleted, AddressOf OnCreatedOrDeleted
 
 			If HasChangeType(WatcherChangeTypes.Renamed) Then _
 			 AddHandler Watcher.Renamed, AddressOf OnRenamed
 
-			' The state listener is attached only when RetryCount is positive. It drives
+			' The state listener is attached only when PollInterval is positive. It drives
 			' OnRefreshed, which rebuilds every poller.
-			If _settings.RetryCount > 0 Then Watcher.AddStateListener(New ItemEventHandler(AddressOf OnRefreshed))
+			If _settings.PollInterval > 0 Then Watcher.AddStateListener(New DirectoryStateEventHandler(AddressOf OnRefreshed))
 		End If
 
 		If Watcher IsNot Nothing Then
@@ -375,7 +375,7 @@ Public NotInheritable Class DirectoryMonitor
 	''' <summary>
 	''' Raise Created/Deleted event.
 	''' </summary>
-	Private Sub OnCreated(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs)
+	Private Sub OnCreatedOrDeleted(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs)
 
 		' Only Created and Deleted are forwarded. Any other change type is ignored.
 		Select Case e.ChangeType
@@ -401,7 +401,7 @@ Public NotInheritable Class DirectoryMonitor
 		' stopped, disposed and recreated from the same settings, and the new pollers are started
 		' and enabled, as this is raised only while the monitor runs.
 		RaiseEvent Refreshed(Me, _
-		 New MonitorEventArgs(TryCast(sender, DirectoryPoller), e, WatcherEventKind.Dispose))
+		 New MonitorEventArgs(TryCast(sender, DirectoryPoller), e, WatcherEventKind.Refreshed))
 
 		If e.GetExists() Then
 
@@ -503,7 +503,7 @@ Public NotInheritable Class WatcherSettings
 
 	''' <summary>
 	''' Defaults watch attribute changes and every change type on Path only, with an 8 KB buffer and
-	''' no retry listener.
+	''' no polling of the folder.
 	''' </summary>
 	Public Sub New()
 
@@ -515,7 +515,7 @@ Public NotInheritable Class WatcherSettings
 		ChangeTypes = WatcherChangeTypes.All
 		Filter = String.Empty
 		BufferSizeKb = 8UI
-		RetryCount = 0
+		PollInterval = 0
 
 	End Sub
 
@@ -535,7 +535,7 @@ Public NotInheritable Class WatcherSettings
 
 	Public Property BufferSizeKb() As UInteger
 
-	Public Property RetryCount() As Integer
+	Public Property PollInterval() As Integer
 
 End Class
 

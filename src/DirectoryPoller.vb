@@ -6,9 +6,9 @@ Public NotInheritable Class DirectoryPoller
     Inherits FileSystemWatcher
 
     Public ReadOnly MaxInterval As Integer = 60000
-    Private stateListeners As ItemEventHandler
+    Private stateListeners As DirectoryStateEventHandler
     Private _Exists As Boolean = True
-    Private SyncTime As Integer = 100
+    Private pollInterval As Integer = 100
     Private thExistsChecker As Thread = Nothing
     Public ThreadName As String = ResourceStrings.GetString(320258052)
     Private proceed As Boolean = False
@@ -16,47 +16,47 @@ Public NotInheritable Class DirectoryPoller
     Public Sub New()
         MyBase.New()
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     Public Sub New(ByVal path As String)
         MyBase.New(path)
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal SyncTime As Integer)
+    Public Sub New(ByVal pollInterval As Integer)
         MyBase.New()
 
-        Me.SyncTime = SyncTime
+        Me.pollInterval = pollInterval
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer)
+    Public Sub New(ByVal path As String, ByVal pollInterval As Integer)
         MyBase.New(path)
 
-        Me.SyncTime = SynchronizingTime
+        Me.pollInterval = pollInterval
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal SyncTime As Integer, ByVal ThreadName As String)
+    Public Sub New(ByVal pollInterval As Integer, ByVal ThreadName As String)
         MyBase.New()
 
-        Me.SyncTime = SyncTime
+        Me.pollInterval = pollInterval
         Me.ThreadName = ThreadName
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
-    Public Sub New(ByVal path As String, ByVal SynchronizingTime As Integer, ByVal ThreadName As String)
+    Public Sub New(ByVal path As String, ByVal pollInterval As Integer, ByVal ThreadName As String)
         MyBase.New(path)
 
-        Me.SyncTime = SynchronizingTime
+        Me.pollInterval = pollInterval
         Me.ThreadName = ThreadName
 
-        Constructor()
+        CreatePollingThread()
     End Sub
 
     ''' <summary>
@@ -64,22 +64,22 @@ Public NotInheritable Class DirectoryPoller
     ''' update.
     ''' </summary>
     <MethodImpl(MethodImplOptions.Synchronized)>
-    Public Sub AddStateListener(ByVal listener As ItemEventHandler)
-        stateListeners = CType([Delegate].Combine(stateListeners, listener), ItemEventHandler)
+    Public Sub AddStateListener(ByVal listener As DirectoryStateEventHandler)
+        stateListeners = CType([Delegate].Combine(stateListeners, listener), DirectoryStateEventHandler)
     End Sub
 
     <MethodImpl(MethodImplOptions.Synchronized)>
-    Public Sub RemoveStateListener(ByVal listener As ItemEventHandler)
-        stateListeners = CType([Delegate].Remove(stateListeners, listener), ItemEventHandler)
+    Public Sub RemoveStateListener(ByVal listener As DirectoryStateEventHandler)
+        stateListeners = CType([Delegate].Remove(stateListeners, listener), DirectoryStateEventHandler)
     End Sub
 
-    Private Sub Constructor()
-        ' Clamps SyncTime to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
-        If Me.SyncTime > Me.MaxInterval Then Me.SyncTime = Me.MaxInterval
-        If Me.SyncTime < 0 Then Me.SyncTime = 0
+    Private Sub CreatePollingThread()
+        ' Clamps pollInterval to 0..MaxInterval, e.g. 90000 becomes 60000 and -5 becomes 0.
+        If Me.pollInterval > Me.MaxInterval Then Me.pollInterval = Me.MaxInterval
+        If Me.pollInterval < 0 Then Me.pollInterval = 0
 
-        ' With SyncTime 0 no thread is made, so Start only sets the flag and nothing is polled.
-        If Me.SyncTime > 0 Then
+        ' With pollInterval 0 no thread is made, so Start only sets the flag and nothing is polled.
+        If Me.pollInterval > 0 Then
             thExistsChecker = New Thread(AddressOf PollDirectory)
             thExistsChecker.Name = ThreadName
             thExistsChecker.IsBackground = True
@@ -90,7 +90,7 @@ Public NotInheritable Class DirectoryPoller
         proceed = True
         ' A thread starts only once: a running one goes on polling, and one whose loop ended after
         ' Stop is replaced by a new one.
-        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Stopped) Then Constructor()
+        If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Stopped) Then CreatePollingThread()
         If thExistsChecker IsNot Nothing AndAlso thExistsChecker.ThreadState.HasFlag(Threading.ThreadState.Unstarted) Then thExistsChecker.Start()
     End Sub
 
@@ -107,24 +107,24 @@ Public NotInheritable Class DirectoryPoller
             If _Exists Then
                 If Directory.Exists(Me.Path) = False Then
                     _Exists = False
-                    _onExists()
+                    OnExistsChanged()
                 End If
             Else
                 If Directory.Exists(Me.Path) Then
                     _Exists = True
-                    _onExists()
+                    OnExistsChanged()
                 End If
             End If
 
-            ' A change is noticed up to SyncTime milliseconds late.
-            Thread.Sleep(SyncTime)
+            ' A change is noticed up to pollInterval milliseconds late.
+            Thread.Sleep(pollInterval)
         End While
     End Sub
 
-    Private Sub _onExists()
+    Private Sub OnExistsChanged()
         ' The local copy keeps a concurrent removal to Nothing from landing between the check and
         ' the call.
-        Dim handler As ItemEventHandler = stateListeners
+        Dim handler As DirectoryStateEventHandler = stateListeners
         If handler IsNot Nothing Then
             ' Listeners run on the polling thread, so a slow one delays the next check.
             handler.Invoke(Me, New DirectoryStateEventArgs(_Exists))
