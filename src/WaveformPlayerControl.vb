@@ -21,8 +21,8 @@ Public NotInheritable Class WaveformPlayerControl
     Private highlightColor As Color = Color.Yellow
     Private captionFont As Font = New Font(ResourceStrings.GetString(320244091), 12)
     Private showBadge As Boolean = True
-    Private artistName As String = String.Empty
-    Private titleText As String = String.Empty
+    Private title As String = String.Empty
+    Private artist As String = String.Empty
     Private badgeText As String = String.Empty
     Private invertData As Boolean = False
     Private filePath As String = String.Empty
@@ -169,20 +169,20 @@ Public NotInheritable Class WaveformPlayerControl
         End Set
     End Property
 
-    Public Function GetArtistName() As String
-        Return Me.artistName
+    Public Function GetTitle() As String
+        Return Me.title
     End Function
 
-    Public Sub SetArtistName(ByVal value As String)
-        Me.artistName = value
+    Public Sub SetTitle(ByVal value As String)
+        Me.title = value
     End Sub
 
-    Public Function GetTitleText() As String
-        Return Me.titleText
+    Public Function GetArtist() As String
+        Return Me.artist
     End Function
 
-    Public Sub SetTitleText(ByVal value As String)
-        Me.titleText = value
+    Public Sub SetArtist(ByVal value As String)
+        Me.artist = value
     End Sub
 
     Public Function GetBadgeText() As String
@@ -514,7 +514,7 @@ Public NotInheritable Class WaveformPlayerControl
 
     Private Sub DrawCaption(ByVal g As System.Drawing.Graphics)
         If Me.Enabled Then
-            Dim Seperator As String = String.Format(ResourceStrings.GetString(320244061), Me.artistName, Me.titleText)
+            Dim Seperator As String = String.Format(ResourceStrings.GetString(320244061), Me.title, Me.artist)
             Dim MessageSize As New SizeF
             MessageSize = g.MeasureString(Seperator, Me.captionFont)
 

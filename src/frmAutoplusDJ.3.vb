@@ -59,8 +59,8 @@ Partial Public Class frmAutoplusDJ
                         z.SetMixFlags(AppSettings.GetSettings.Palette_Flags)
                         z.SetPlayMode(AppSettings.GetSettings.Output_Type)
                         z.SetMixerSlot(AppSettings.GetSettings.QBDevice)
-                        z.SetArtistName(irow.Title)
-                        z.SetTitleText(irow.Artist)
+                        z.SetTitle(irow.Title)
+                        z.SetArtist(irow.Artist)
                         z.SetBadgeText(irow.DisplayDuration)
                         z.SetGainFactor(irow.LevelReference)
                         z.SetStartPosition(irow.Start)
@@ -116,8 +116,8 @@ Partial Public Class frmAutoplusDJ
             ' populate the item based on songid
             Dim irow As DataRoutines.Song = DataRoutines.LoadSongById(ctl.GetSongIndex)
 
-            ctl.SetArtistName(irow.Title)
-            ctl.SetTitleText(irow.Artist)
+            ctl.SetTitle(irow.Title)
+            ctl.SetArtist(irow.Artist)
             ctl.SetBadgeText(irow.DisplayDuration)
             ctl.SetGainFactor(irow.LevelReference)
             ctl.SetStartPosition(irow.Start)

@@ -487,8 +487,8 @@ Partial Public Class frmAutoplusDJ
             autoplusview.Enabled = False
             autoplusview.SetSongIndex(0)
             autoplusview.SetFilePath(String.Empty)
-            autoplusview.SetArtistName(String.Empty)
-            autoplusview.SetTitleText((String.Empty))
+            autoplusview.SetTitle(String.Empty)
+            autoplusview.SetArtist((String.Empty))
             autoplusview.SetBadgeText(String.Empty)
         Next
     End Sub

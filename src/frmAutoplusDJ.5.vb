@@ -207,8 +207,8 @@ Partial Public Class frmAutoplusDJ
     Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileMenuItem.Click
 
         _contextTarget.SetSongIndex(0)
-        _contextTarget.SetTitleText(String.Empty)
-        _contextTarget.SetArtistName(String.Empty)
+        _contextTarget.SetArtist(String.Empty)
+        _contextTarget.SetTitle(String.Empty)
         _contextTarget.SetBadgeText(String.Empty)
         _contextTarget.SetFilePath(String.Empty)
         ' Tag holds the button number (1 to 20) set in CreateQuickButtons. -1 is stored as that
