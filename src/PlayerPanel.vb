@@ -912,7 +912,7 @@ Public NotInheritable Class PlayerPanel
     ''' thread and the callback returns at once. The new thread sets _mixPointReached and raises the
     ''' command that RaiseCommand maps to TrackLoaded.
     ''' </summary>
-    Public Sub StopPlaybackThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnMixSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
 
         Dim runthread As New System.Threading.Thread(AddressOf OnMixPointReached)
         runthread.Priority = Threading.ThreadPriority.Highest
@@ -932,7 +932,7 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' Sync callback that jumps back to _loopPosition, but only while _isLooping is set.
     ''' </summary>
-    Public Sub SeekThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnLoopSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
 
         Dim runthread As New System.Threading.Thread(AddressOf ReturnToLoopStart)
         runthread.Priority = Threading.ThreadPriority.Highest
@@ -948,7 +948,7 @@ Public NotInheritable Class PlayerPanel
     ''' Sync callback for the warning point, turnPlayerRedSeconds before the mix. It raises the
     ''' command mapped to PlayRequested on a lowest-priority thread.
     ''' </summary>
-    Public Sub PauseThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnWarningSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf RequestPlay)
         runthread.Priority = Threading.ThreadPriority.Lowest
         runthread.Start()
@@ -970,7 +970,7 @@ Public NotInheritable Class PlayerPanel
     ''' mix point was never reached, so a track announces it once. It records the play unless in cue
     ''' view, then unloads.
     ''' </summary>
-    Public Sub ResumeThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnEndSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf OnStreamEnded)
         runthread.Priority = Threading.ThreadPriority.Normal
         runthread.Start()
@@ -986,7 +986,7 @@ Public NotInheritable Class PlayerPanel
     ''' Sync callback for the end of an attribute slide. FadeOut's volume slide to 0 ends here, and
     ''' the track is then stopped and unloaded.
     ''' </summary>
-    Public Sub StopBassThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnSlideSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf StopStream)
         runthread.Priority = Threading.ThreadPriority.Normal
         runthread.Start()
@@ -1283,30 +1283,30 @@ Public NotInheritable Class PlayerPanel
         _fileProcs = New BASS_FILEPROCS(New FILECLOSEPROC(AddressOf Me.CloseFileStream), New FILELENPROC(AddressOf Me.GetFileStreamLength), New FILEREADPROC(AddressOf Me.ReadFileStream), New FILESEEKPROC(AddressOf Me.SeekFileStream))
 
         Try
-            _mixSyncProc = New SYNCPROC(AddressOf Me.StopPlaybackThread)
+            _mixSyncProc = New SYNCPROC(AddressOf Me.OnMixSync)
         Catch ex As Exception
             LogFile.AppendToLog("pos sync not set " & ex.Message)
         End Try
         Try
-            _endSyncProc = New SYNCPROC(AddressOf Me.ResumeThread)
+            _endSyncProc = New SYNCPROC(AddressOf Me.OnEndSync)
         Catch ex As Exception
             LogFile.AppendToLog("stopped sync not set " & ex.Message)
 
         End Try
         Try
-            _slideSyncProc = New SYNCPROC(AddressOf Me.StopBassThread)
+            _slideSyncProc = New SYNCPROC(AddressOf Me.OnSlideSync)
         Catch ex As Exception
             LogFile.AppendToLog("end sync not set " & ex.Message)
 
         End Try
         Try
-            _warningSyncProc = New SYNCPROC(AddressOf Me.PauseThread)
+            _warningSyncProc = New SYNCPROC(AddressOf Me.OnWarningSync)
         Catch ex As Exception
             LogFile.AppendToLog("rev 10 sync not set " & ex.Message)
 
         End Try
         Try
-            _loopSyncProc = New SYNCPROC(AddressOf Me.SeekThread)
+            _loopSyncProc = New SYNCPROC(AddressOf Me.OnLoopSync)
         Catch ex As Exception
             LogFile.AppendToLog("rev Volume sync not set " & ex.Message)
 
