@@ -69,8 +69,8 @@ Public NotInheritable Class PlayerPanel
     Private _cueIndex As Integer
 
     Private _filePath As String = Nothing
-    Private _titleText As String = "SONG INFO"
-    Private _artistText As String = "SONG INFO"
+    Private _mixTimeText As String = "SONG INFO"
+    Private _positionText As String = "SONG INFO"
     Private _bpmText As String = "0"
     Private _levelText As String = "0"
     Private _waveForm As WaveForm = Nothing
@@ -445,18 +445,18 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' _artistText is the bottom-left label and carries the start or elapsed time.
+    ''' _positionText is the bottom-left label and carries the start or elapsed time.
     ''' </summary>
-    Public Sub SetArtistSafe(ByVal text As String)
+    Public Sub SetPositionTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetArtistSafe)
+                Dim d As New TextChangedHandler(AddressOf SetPositionTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
         Else
             Try
-                SetArtist(text)
+                SetPositionText(text)
             Catch
             End Try
 
@@ -464,18 +464,18 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' _titleText is the bottom-right label and carries the mix or remaining time.
+    ''' _mixTimeText is the bottom-right label and carries the mix or remaining time.
     ''' </summary>
-    Public Sub SetTitleSafe(ByVal text As String)
+    Public Sub SetMixTimeTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetTitleSafe)
+                Dim d As New TextChangedHandler(AddressOf SetMixTimeTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
         Else
             Try
-                SetTitle(text)
+                SetMixTimeText(text)
             Catch
             End Try
 
@@ -483,12 +483,12 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this sets the ♪ text shown in the info line, which holds the BPM.
+    ''' Sets the ♪ text shown in the info line, which holds the BPM.
     ''' </summary>
-    Public Sub SetTimeTextSafe(ByVal text As String)
+    Public Sub SetBpmTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetTimeTextSafe)
+                Dim d As New TextChangedHandler(AddressOf SetBpmTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
@@ -860,8 +860,8 @@ Public NotInheritable Class PlayerPanel
             End If
             PelsaNix.DataRoutines.UpdateSongRange(_songId, _startPosition, _mixPosition)
 
-            SetTitleSafe(Utils.FixTimespan(_mixPosition, "ms"))
-            SetArtistSafe(Utils.FixTimespan(_startPosition, "ms"))
+            SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition, "ms"))
+            SetPositionTextSafe(Utils.FixTimespan(_startPosition, "ms"))
 
         Else
             ' LoadTrack sets no warning sync, so both branches install it here once the waveform
@@ -1376,8 +1376,8 @@ Public NotInheritable Class PlayerPanel
             Dim streamratio As Single = BassFx.BASS_FX_TempoGetRateRatio(_tempoStream)
             If streamratio = 0 Then streamratio = 1
 
-            Me.SetArtistSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
-            Me.SetTitleSafe(Utils.FixTimespan(_mixPosition / streamratio, "ms"))
+            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
+            Me.SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition / streamratio, "ms"))
             _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerWaveformColour1)
             _waveForm.ColorLeft2 = AppSettings.Instance.playerWaveformColour1
 
@@ -1589,11 +1589,11 @@ Public NotInheritable Class PlayerPanel
             _peakMeter.DSPPriority = 5
             _peakMeter.Start()
 
-            Me.SetTitleSafe(Utils.FixTimespan(_mixPosition, "ms"))
+            Me.SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition, "ms"))
 
-            Me.SetArtistSafe(Utils.FixTimespan(_startPosition, "ms"))
+            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition, "ms"))
 
-            SetTimeTextSafe(String.Format("{0}bpm", _song.BPM))
+            SetBpmTextSafe(String.Format("{0}bpm", _song.BPM))
 
             _endSync = Bass.BASS_ChannelSetSync(_tempoStream, BASSSync.BASS_SYNC_END, 0, _endSyncProc, IntPtr.Zero)
 
@@ -1690,7 +1690,7 @@ Public NotInheritable Class PlayerPanel
         LeftLevelMeter.Value = 0
 
         SetMessage(String.Empty)
-        SetTimeTextSafe(String.Empty)
+        SetBpmTextSafe(String.Empty)
 
         ClearWaveformSafe()
 
@@ -1708,9 +1708,9 @@ Public NotInheritable Class PlayerPanel
         SetControlEnabled(SeekButton, False)
         SetControlEnabled(ViewToggleButton, False)
 
-        SetTitleSafe(Utils.FixTimespan(0.0, "ms"))
+        SetMixTimeTextSafe(Utils.FixTimespan(0.0, "ms"))
 
-        Me.SetArtistSafe(Utils.FixTimespan(0.0, "ms"))
+        Me.SetPositionTextSafe(Utils.FixTimespan(0.0, "ms"))
 
         ' _song is cleared, so paint code checks it for Nothing before reading title or artist.
         _song = Nothing
@@ -1819,14 +1819,14 @@ Public NotInheritable Class PlayerPanel
             Dim streamratio = BassFx.BASS_FX_TempoGetRateRatio(_tempoStream)
             If streamratio = 0 Then streamratio = 1
 
-            SetArtistSafe(Utils.FixTimespan(playPosition / streamratio, "ms"))
+            SetPositionTextSafe(Utils.FixTimespan(playPosition / streamratio, "ms"))
 
             ' Once the mix point has passed, the remaining time shows 0 rather than a negative
             ' value.
             If (playPosition < _mixPosition) Then
-                SetTitleSafe(Utils.FixTimespan(_mixPosition / streamratio - playPosition / streamratio, "ms"))
+                SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition / streamratio - playPosition / streamratio, "ms"))
             Else
-                SetTitleSafe(Utils.FixTimespan(0, "ms"))
+                SetMixTimeTextSafe(Utils.FixTimespan(0, "ms"))
             End If
 
         Catch ex As Exception
@@ -1868,7 +1868,7 @@ Public NotInheritable Class PlayerPanel
 
         _log.Debug("determined BPM of {0}", Bpm)
 
-        SetTimeTextSafe(String.Format("{0}bpm", Bpm))
+        SetBpmTextSafe(String.Format("{0}bpm", Bpm))
 
         PelsaNix.DataRoutines.UpdateSongDouble(_songId, CDbl(Bpm))
 
@@ -2210,8 +2210,8 @@ Public NotInheritable Class PlayerPanel
 
         DrawSongTitle(e.Graphics)
         DrawSongArtist(e.Graphics)
-        DrawArtistText(e.Graphics)
-        DrawTitleText(e.Graphics)
+        DrawPositionText(e.Graphics)
+        DrawMixTimeText(e.Graphics)
         DrawInfoText(e.Graphics)
 
         If _renderProgress > 0 Or _bpmProgress > 0.0 Then
@@ -2313,10 +2313,10 @@ Public NotInheritable Class PlayerPanel
         End Select
     End Sub
 
-    Private Sub DrawTitleText(ByVal canvas As Graphics)
+    Private Sub DrawMixTimeText(ByVal canvas As Graphics)
 
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(_titleText, _labelFont)
+        songTextSize = canvas.MeasureString(_mixTimeText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(WaveformBox.Width - songTextSize.Width - 1, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
 
@@ -2329,7 +2329,7 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(WaveformBox.Width - songTextSize.Width - 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(_titleText, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(_mixTimeText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
@@ -2359,9 +2359,9 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub DrawArtistText(ByVal canvas As Graphics)
+    Private Sub DrawPositionText(ByVal canvas As Graphics)
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(_artistText, _labelFont)
+        songTextSize = canvas.MeasureString(_positionText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(1, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
@@ -2373,7 +2373,7 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(_artistText, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(_positionText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
@@ -2466,11 +2466,11 @@ Public NotInheritable Class PlayerPanel
                             If streamratio = 0 Then streamratio = 1
                             Dim position = _mixPosition
 
-                            Me.SetArtistSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
-                            Me.SetTitleSafe(Utils.FixTimespan(position / streamratio, "ms"))
+                            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
+                            Me.SetMixTimeTextSafe(Utils.FixTimespan(position / streamratio, "ms"))
                         End If
 
-                        SetTimeTextSafe(String.Format("{0}bpm", tempbpm))
+                        SetBpmTextSafe(String.Format("{0}bpm", tempbpm))
 
                         Bpm = tempbpm
 
@@ -2484,14 +2484,14 @@ Public NotInheritable Class PlayerPanel
         WaveformBox.Invalidate()
     End Sub
 
-    Private Sub SetTitle(ByVal text As String)
-        _titleText = text
+    Private Sub SetMixTimeText(ByVal text As String)
+        _mixTimeText = text
         WaveformBox.Invalidate()
 
     End Sub
 
-    Private Sub SetArtist(ByVal text As String)
-        _artistText = text
+    Private Sub SetPositionText(ByVal text As String)
+        _positionText = text
         WaveformBox.Invalidate()
 
     End Sub
