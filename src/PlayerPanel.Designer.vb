@@ -24,14 +24,14 @@ Partial Class PlayerPanel
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(PlayerPanel))
-        Me.LoadButton = New System.Windows.Forms.Button()
-        Me.PlayButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
-        Me.PauseButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
-        Me.StopButton = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.PlayPauseButton = New System.Windows.Forms.Button()
+        Me.Cue3Button = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.Cue2Button = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.Cue1Button = New ComponentFactory.Krypton.Toolkit.KryptonButton()
         Me.ToolTipManager = New Infragistics.Win.UltraWinToolTip.UltraToolTipManager(Me.components)
         Me.WaveformBox = New System.Windows.Forms.PictureBox()
-        Me.CuePlayButton = New System.Windows.Forms.Button()
-        Me.SeekButton = New System.Windows.Forms.Button()
+        Me.StopButton = New System.Windows.Forms.Button()
+        Me.EjectButton = New System.Windows.Forms.Button()
         Me.ControlPanel = New System.Windows.Forms.Panel()
         Me.ViewToggleButton = New System.Windows.Forms.Button()
         Me.LeftLevelMeter = New PeakMeter()
@@ -45,44 +45,44 @@ Partial Class PlayerPanel
         Me.ControlPanel.SuspendLayout()
         Me.SuspendLayout()
         '
-        'LoadButton
+        'PlayPauseButton
         '
-        resources.ApplyResources(Me.LoadButton, "btnPlay")
-        Me.LoadButton.BackColor = System.Drawing.Color.Black
-        Me.LoadButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
-        Me.LoadButton.Image = ImageResources.btn_play_black
-        Me.LoadButton.Name = "btnPlay"
-        Me.LoadButton.UseVisualStyleBackColor = False
+        resources.ApplyResources(Me.PlayPauseButton, "btnPlay")
+        Me.PlayPauseButton.BackColor = System.Drawing.Color.Black
+        Me.PlayPauseButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.PlayPauseButton.Image = ImageResources.btn_play_black
+        Me.PlayPauseButton.Name = "btnPlay"
+        Me.PlayPauseButton.UseVisualStyleBackColor = False
         '
-        'PlayButton
+        'Cue3Button
         '
-        resources.ApplyResources(Me.PlayButton, "btnStop")
-        Me.PlayButton.Name = "btnStop"
-        Me.PlayButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
-        Me.PlayButton.StateCommon.Back.Color1 = System.Drawing.Color.GreenYellow
-        Me.PlayButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
-        Me.PlayButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
-        Me.PlayButton.Values.Text = resources.GetString("btnStop.Values.Text")
+        resources.ApplyResources(Me.Cue3Button, "btnStop")
+        Me.Cue3Button.Name = "btnStop"
+        Me.Cue3Button.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.Cue3Button.StateCommon.Back.Color1 = System.Drawing.Color.GreenYellow
+        Me.Cue3Button.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.Cue3Button.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.Cue3Button.Values.Text = resources.GetString("btnStop.Values.Text")
         '
-        'PauseButton
+        'Cue2Button
         '
-        resources.ApplyResources(Me.PauseButton, "btnPause")
-        Me.PauseButton.Name = "btnPause"
-        Me.PauseButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
-        Me.PauseButton.StateCommon.Back.Color1 = System.Drawing.Color.Aquamarine
-        Me.PauseButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
-        Me.PauseButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
-        Me.PauseButton.Values.Text = resources.GetString("btnPause.Values.Text")
+        resources.ApplyResources(Me.Cue2Button, "btnPause")
+        Me.Cue2Button.Name = "btnPause"
+        Me.Cue2Button.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.Cue2Button.StateCommon.Back.Color1 = System.Drawing.Color.Aquamarine
+        Me.Cue2Button.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.Cue2Button.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.Cue2Button.Values.Text = resources.GetString("btnPause.Values.Text")
         '
-        'StopButton
+        'Cue1Button
         '
-        resources.ApplyResources(Me.StopButton, "btnCue1")
-        Me.StopButton.Name = "btnCue1"
-        Me.StopButton.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
-        Me.StopButton.StateCommon.Back.Color1 = System.Drawing.Color.Fuchsia
-        Me.StopButton.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
-        Me.StopButton.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
-        Me.StopButton.Values.Text = resources.GetString("btnCue1.Values.Text")
+        resources.ApplyResources(Me.Cue1Button, "btnCue1")
+        Me.Cue1Button.Name = "btnCue1"
+        Me.Cue1Button.PaletteMode = CType(11, ComponentFactory.Krypton.Toolkit.PaletteMode)
+        Me.Cue1Button.StateCommon.Back.Color1 = System.Drawing.Color.Fuchsia
+        Me.Cue1Button.StateDisabled.Back.Color1 = System.Drawing.Color.Silver
+        Me.Cue1Button.StateDisabled.Back.Color2 = System.Drawing.Color.Silver
+        Me.Cue1Button.Values.Text = resources.GetString("btnCue1.Values.Text")
         '
         'ToolTipManager
         '
@@ -95,23 +95,23 @@ Partial Class PlayerPanel
         Me.WaveformBox.Name = "btnSwitch"
         Me.WaveformBox.TabStop = False
         '
-        'CuePlayButton
+        'StopButton
         '
-        resources.ApplyResources(Me.CuePlayButton, "btnEject")
-        Me.CuePlayButton.BackColor = System.Drawing.Color.Black
-        Me.CuePlayButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
-        Me.CuePlayButton.Image = ImageResources.btn_eject_black
-        Me.CuePlayButton.Name = "btnEject"
-        Me.CuePlayButton.UseVisualStyleBackColor = False
+        resources.ApplyResources(Me.StopButton, "btnEject")
+        Me.StopButton.BackColor = System.Drawing.Color.Black
+        Me.StopButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.StopButton.Image = ImageResources.btn_eject_black
+        Me.StopButton.Name = "btnEject"
+        Me.StopButton.UseVisualStyleBackColor = False
         '
-        'SeekButton
+        'EjectButton
         '
-        resources.ApplyResources(Me.SeekButton, "btnSync")
-        Me.SeekButton.BackColor = System.Drawing.Color.Black
-        Me.SeekButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
-        Me.SeekButton.Image = ImageResources.btn_sync_black
-        Me.SeekButton.Name = "btnSync"
-        Me.SeekButton.UseVisualStyleBackColor = False
+        resources.ApplyResources(Me.EjectButton, "btnSync")
+        Me.EjectButton.BackColor = System.Drawing.Color.Black
+        Me.EjectButton.FlatAppearance.BorderColor = System.Drawing.Color.DimGray
+        Me.EjectButton.Image = ImageResources.btn_sync_black
+        Me.EjectButton.Name = "btnSync"
+        Me.EjectButton.UseVisualStyleBackColor = False
         '
         'ControlPanel
         '
@@ -211,12 +211,12 @@ Partial Class PlayerPanel
         Me.Controls.Add(Me.ViewToggleButton)
         Me.Controls.Add(Me.RightLevelMeter)
         Me.Controls.Add(Me.ControlPanel)
-        Me.Controls.Add(Me.SeekButton)
-        Me.Controls.Add(Me.CuePlayButton)
-        Me.Controls.Add(Me.PlayButton)
-        Me.Controls.Add(Me.PauseButton)
-        Me.Controls.Add(Me.LoadButton)
+        Me.Controls.Add(Me.EjectButton)
         Me.Controls.Add(Me.StopButton)
+        Me.Controls.Add(Me.Cue3Button)
+        Me.Controls.Add(Me.Cue2Button)
+        Me.Controls.Add(Me.PlayPauseButton)
+        Me.Controls.Add(Me.Cue1Button)
         Me.Controls.Add(Me.WaveformBox)
         Me.Name = "PlayerPanel"
         CType(Me.WaveformBox, System.ComponentModel.ISupportInitialize).EndInit()
@@ -226,12 +226,12 @@ Partial Class PlayerPanel
     End Sub
     Friend WithEvents ToolTipManager As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
     Friend WithEvents WaveformBox As System.Windows.Forms.PictureBox
-    Friend WithEvents PlayButton As ComponentFactory.Krypton.Toolkit.KryptonButton
-    Friend WithEvents PauseButton As ComponentFactory.Krypton.Toolkit.KryptonButton
-    Friend WithEvents StopButton As ComponentFactory.Krypton.Toolkit.KryptonButton
-    Friend WithEvents LoadButton As System.Windows.Forms.Button
-    Friend WithEvents CuePlayButton As System.Windows.Forms.Button
-    Friend WithEvents SeekButton As System.Windows.Forms.Button
+    Friend WithEvents Cue3Button As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents Cue2Button As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents Cue1Button As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents PlayPauseButton As System.Windows.Forms.Button
+    Friend WithEvents StopButton As System.Windows.Forms.Button
+    Friend WithEvents EjectButton As System.Windows.Forms.Button
     Friend WithEvents VolumeSlider As Global.VolumeSlider
     Friend WithEvents ControlPanel As System.Windows.Forms.Panel
     Friend WithEvents ViewToggleButton As System.Windows.Forms.Button

@@ -1206,7 +1206,7 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     Public Sub OnPlayClicked(ByVal sender As Object, ByVal e As EventArgs)
-        CuePlayButton_Click(sender, e)
+        StopButton_Click(sender, e)
     End Sub
 
     Public Sub OnPauseClicked(ByVal sender As Object, ByVal e As EventArgs)
@@ -1264,12 +1264,12 @@ Public NotInheritable Class PlayerPanel
         ' A status message stays on the waveform for two seconds before MessageTimer clears it.
         MessageTimer.Interval = 2000
 
+        SetControlEnabled(Cue1Button, False)
+        SetControlEnabled(Cue2Button, False)
+        SetControlEnabled(Cue3Button, False)
         SetControlEnabled(StopButton, False)
-        SetControlEnabled(PauseButton, False)
-        SetControlEnabled(PlayButton, False)
-        SetControlEnabled(CuePlayButton, False)
-        SetControlEnabled(LoadButton, False)
-        SetControlEnabled(SeekButton, False)
+        SetControlEnabled(PlayPauseButton, False)
+        SetControlEnabled(EjectButton, False)
         PositionTimer.Enabled = False
         PositionTimer.Interval = 5
         CuePreviewTimer.Enabled = False
@@ -1323,13 +1323,13 @@ Public NotInheritable Class PlayerPanel
         _isPlaying = False
         _isStopped = False
 
-        SetControlProperty(LoadButton, "image", ImageResources.btn_play)
+        SetControlProperty(PlayPauseButton, "image", ImageResources.btn_play)
 
         _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerPausedColour)
         _waveForm.ColorLeft2 = AppSettings.Instance.playerPausedColour
 
         RenderWaveform()
-        SetControlEnabled(SeekButton, True)
+        SetControlEnabled(EjectButton, True)
 
     End Sub
 
@@ -1339,13 +1339,13 @@ Public NotInheritable Class PlayerPanel
         _isPlaying = True
         _isStopped = False
         _isPaused = False
-        SetControlEnabled(SeekButton, False)
-        SetControlEnabled(CuePlayButton, True)
+        SetControlEnabled(EjectButton, False)
+        SetControlEnabled(StopButton, True)
         _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerFinal10SecondColour)
         _waveForm.ColorLeft2 = AppSettings.Instance.playerFinal10SecondColour
         RenderWaveform()
 
-        SetControlProperty(LoadButton, "image", ImageResources.btn_pause)
+        SetControlProperty(PlayPauseButton, "image", ImageResources.btn_pause)
 
         _mixPointReached = False
         PositionTimer.Enabled = True
@@ -1383,11 +1383,11 @@ Public NotInheritable Class PlayerPanel
 
             RenderWaveform()
             DrawPositionMarker(Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _startPosition), Bass.BASS_ChannelGetLength(_tempoStream, BASSMode.BASS_POS_BYTES))
-            SetControlEnabled(CuePlayButton, False)
+            SetControlEnabled(StopButton, False)
 
-            SetControlEnabled(SeekButton, True)
+            SetControlEnabled(EjectButton, True)
 
-            SetControlProperty(LoadButton, "image", ImageResources.btn_play)
+            SetControlProperty(PlayPauseButton, "image", ImageResources.btn_play)
 
             ' Plays heard only in cue view are not recorded in the library.
             If Not _isCueView Then
@@ -1549,9 +1549,9 @@ Public NotInheritable Class PlayerPanel
                     BassMix.BASS_Mixer_StreamAddChannel(AsioOutputManager._mixerHandles(_channelSlot), _tempoStream, CType(BASSFlag.BASS_MIXER_PAUSE Or _streamFlags, BASSFlag))
             End Select
 
-            SetControlEnabled(SeekButton, True)
+            SetControlEnabled(EjectButton, True)
             SetControlEnabled(ViewToggleButton, True)
-            SetControlEnabled(LoadButton, True)
+            SetControlEnabled(PlayPauseButton, True)
             _mixPosition = _song.Mix
 
             _startPosition = _song.Start
@@ -1562,15 +1562,15 @@ Public NotInheritable Class PlayerPanel
             ' A cue position of 0 means no cue is set, so its jump button stays disabled.
             If _cue1Position <> 0 Then
 
-                SetControlEnabled(StopButton, True)
+                SetControlEnabled(Cue1Button, True)
             End If
             If _cue2Position <> 0 Then
 
-                SetControlEnabled(PauseButton, True)
+                SetControlEnabled(Cue2Button, True)
             End If
             If _cue3Position <> 0 Then
 
-                SetControlEnabled(PlayButton, True)
+                SetControlEnabled(Cue3Button, True)
             End If
             SetMessage(String.Format("{0} - {1}", _song.Title, _song.Artist))
             Dim level As Single = _song.LevelReference
@@ -1700,12 +1700,12 @@ Public NotInheritable Class PlayerPanel
         _cue2Position = 0.0
         _cue3Position = 0.0
 
+        SetControlEnabled(Cue1Button, False)
+        SetControlEnabled(Cue2Button, False)
+        SetControlEnabled(Cue3Button, False)
         SetControlEnabled(StopButton, False)
-        SetControlEnabled(PauseButton, False)
-        SetControlEnabled(PlayButton, False)
-        SetControlEnabled(CuePlayButton, False)
-        SetControlEnabled(LoadButton, False)
-        SetControlEnabled(SeekButton, False)
+        SetControlEnabled(PlayPauseButton, False)
+        SetControlEnabled(EjectButton, False)
         SetControlEnabled(ViewToggleButton, False)
 
         SetMixTimeTextSafe(Utils.FixTimespan(0.0, "ms"))
@@ -1749,48 +1749,48 @@ Public NotInheritable Class PlayerPanel
         WaveformBox.Width = Me.Width - ControlPanel.Width
         WaveformBox.Left = 0
 
-        SeekButton.Left = 2
-        SeekButton.Top = Me.Height - 32
+        EjectButton.Left = 2
+        EjectButton.Top = Me.Height - 32
 
-        CuePlayButton.Top = SeekButton.Top
+        StopButton.Top = EjectButton.Top
 
-        CuePlayButton.Left = SeekButton.Width + 3
+        StopButton.Left = EjectButton.Width + 3
 
-        LoadButton.Top = SeekButton.Top
+        PlayPauseButton.Top = EjectButton.Top
 
-        LoadButton.Left = CuePlayButton.Left + CuePlayButton.Width + 2
+        PlayPauseButton.Left = StopButton.Left + StopButton.Width + 2
 
-        ViewToggleButton.Top = SeekButton.Top
+        ViewToggleButton.Top = EjectButton.Top
 
-        ViewToggleButton.Left = LoadButton.Left + LoadButton.Width + 2
+        ViewToggleButton.Left = PlayPauseButton.Left + PlayPauseButton.Width + 2
 
-        StopButton.Top = SeekButton.Top
+        Cue1Button.Top = EjectButton.Top
 
-        PauseButton.Top = SeekButton.Top
+        Cue2Button.Top = EjectButton.Top
 
-        PlayButton.Top = SeekButton.Top
+        Cue3Button.Top = EjectButton.Top
 
-        StopButton.Left = ViewToggleButton.Left + ViewToggleButton.Width + 2
+        Cue1Button.Left = ViewToggleButton.Left + ViewToggleButton.Width + 2
 
-        PauseButton.Left = StopButton.Left + StopButton.Width + 1
+        Cue2Button.Left = Cue1Button.Left + Cue1Button.Width + 1
 
-        PlayButton.Left = PauseButton.Left + PauseButton.Width + 1
+        Cue3Button.Left = Cue2Button.Left + Cue2Button.Width + 1
 
         RightLevelMeter.Height = 13
 
         LeftLevelMeter.Height = 13
 
-        RightLevelMeter.Width = Me.Width - PlayButton.Left - PlayButton.Width - ControlPanel.Width
+        RightLevelMeter.Width = Me.Width - Cue3Button.Left - Cue3Button.Width - ControlPanel.Width
 
         RightLevelMeter.Width -= 6
 
         LeftLevelMeter.Width = RightLevelMeter.Width
 
-        RightLevelMeter.Left = PlayButton.Left + PlayButton.Width + 3
+        RightLevelMeter.Left = Cue3Button.Left + Cue3Button.Width + 3
 
         LeftLevelMeter.Left = RightLevelMeter.Left
         RightLevelMeter.Top = Me.Height - 32
-        LeftLevelMeter.Top = SeekButton.Top + SeekButton.Height - LeftLevelMeter.Height
+        LeftLevelMeter.Top = EjectButton.Top + EjectButton.Height - LeftLevelMeter.Height
 
         ControlPanel.Height = Me.Height
 
@@ -2104,10 +2104,10 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' StopButton jumps to cue 1, PauseButton to cue 2 and PlayButton to cue 3. The position is in
+    ''' Cue1Button jumps to cue 1, Cue2Button to cue 2 and Cue3Button to cue 3. The position is in
     ''' seconds, and the marker is redrawn at once, since PositionTimer may not be running.
     ''' </summary>
-    Private Sub JumpToCue1(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
+    Private Sub JumpToCue1(ByVal sender As Object, ByVal e As EventArgs) Handles Cue1Button.Click
 
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue1Position)
 
@@ -2115,7 +2115,7 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub JumpToCue2(ByVal sender As Object, ByVal e As EventArgs) Handles PauseButton.Click
+    Private Sub JumpToCue2(ByVal sender As Object, ByVal e As EventArgs) Handles Cue2Button.Click
 
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue2Position)
 
@@ -2123,50 +2123,50 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub JumpToCue3(ByVal sender As Object, ByVal e As EventArgs) Handles PlayButton.Click
+    Private Sub JumpToCue3(ByVal sender As Object, ByVal e As EventArgs) Handles Cue3Button.Click
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue3Position)
 
         Me.DrawPositionMarker(Bass.BASS_ChannelGetPosition(_tempoStream, BASSMode.BASS_POS_BYTES), Bass.BASS_ChannelGetLength(_tempoStream))
 
     End Sub
 
-    Private Sub CuePlayButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CuePlayButton.Click
+    Private Sub StopButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
         StopToCue()
     End Sub
 
-    Private Sub SeekButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SeekButton.Click
+    Private Sub EjectButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EjectButton.Click
         Me.EjectTrack()
     End Sub
 
-    Private Sub SeekButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SeekButton.EnabledChanged
+    Private Sub EjectButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EjectButton.EnabledChanged
 
-        If SeekButton.Enabled Then
-            SeekButton.Image = ImageResources.btn_sync
+        If EjectButton.Enabled Then
+            EjectButton.Image = ImageResources.btn_sync
         Else
-            SeekButton.Image = ImageResources.btn_sync
+            EjectButton.Image = ImageResources.btn_sync
         End If
     End Sub
 
-    Private Sub LoadButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.EnabledChanged
-        If LoadButton.Enabled Then
+    Private Sub PlayPauseButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PlayPauseButton.EnabledChanged
+        If PlayPauseButton.Enabled Then
             If _isPlaying Then
-                LoadButton.Image = ImageResources.btn_pause_enabled
+                PlayPauseButton.Image = ImageResources.btn_pause_enabled
             Else
-                LoadButton.Image = ImageResources.btn_play_enabled
+                PlayPauseButton.Image = ImageResources.btn_play_enabled
             End If
 
         Else
-            LoadButton.Image = ImageResources.btn_play_black
+            PlayPauseButton.Image = ImageResources.btn_play_black
 
         End If
     End Sub
 
-    Private Sub CuePlayButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CuePlayButton.EnabledChanged
+    Private Sub StopButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.EnabledChanged
 
-        If CuePlayButton.Enabled Then
-            CuePlayButton.Image = ImageResources.btn_eject
+        If StopButton.Enabled Then
+            StopButton.Image = ImageResources.btn_eject
         Else
-            CuePlayButton.Image = ImageResources.btn_eject_black
+            StopButton.Image = ImageResources.btn_eject_black
 
         End If
     End Sub
@@ -2432,7 +2432,7 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub LoadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.Click
+    Private Sub PlayPauseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PlayPauseButton.Click
 
         TogglePlayPause()
 
