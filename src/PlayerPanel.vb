@@ -18,23 +18,23 @@ Public NotInheritable Class PlayerPanel
     Public Delegate Sub ActionHandler()
     Public Delegate Sub VolumeChangedHandler(ByVal value As Integer)
     Public Delegate Sub PlayRequestedHandler(ByVal sender As Object)
-    Public Delegate Sub ViewToggledHandler(ByVal sender As Object)
+    Public Delegate Sub EmptyDeckClickedHandler(ByVal sender As Object)
     Public Delegate Sub PlaybackStoppedHandler(ByVal sender As Object, ByVal songId As Integer)
     Public Delegate Sub PlaybackPausedHandler(ByVal sender As Object)
-    Public Delegate Sub TrackLoadedHandler(ByVal sender As Object)
+    Public Delegate Sub MixPointReachedHandler(ByVal sender As Object)
     Public Delegate Sub PlaybackStartedHandler(ByVal sender As Object)
     Public Delegate Sub CommandHandler(ByVal command As String)
     Public Delegate Sub PropertyHandler(ByVal target As System.Windows.Forms.Control, ByVal propertyName As String, ByVal value As Object)
     Public Delegate Sub StateChangedHandler(ByVal sender As Object, ByVal state As Boolean)
-    Public Delegate Sub PositionProgressHandler(ByVal sender As Object, ByVal songId As Integer)
+    Public Delegate Sub TrackEjectedHandler(ByVal sender As Object, ByVal songId As Integer)
 
     Public Event PlayRequested As PlayRequestedHandler
 
-    Public Event TrackLoaded As TrackLoadedHandler
+    Public Event MixPointReached As MixPointReachedHandler
 
-    Public Event ViewToggled As ViewToggledHandler
+    Public Event EmptyDeckClicked As EmptyDeckClickedHandler
 
-    Public Event PositionProgress As PositionProgressHandler
+    Public Event TrackEjected As TrackEjectedHandler
 
     Public Event PlaybackStarted As PlaybackStartedHandler
 
@@ -339,15 +339,15 @@ Public NotInheritable Class PlayerPanel
         End If
 
         If command = ResourceStrings.GetString(320273799) Then
-            RaiseEvent TrackLoaded(Me)
+            RaiseEvent MixPointReached(Me)
         End If
 
         If command = ResourceStrings.GetString(320273811) Then
-            RaiseEvent ViewToggled(Me)
+            RaiseEvent EmptyDeckClicked(Me)
         End If
 
         If command = ResourceStrings.GetString(320273022) Then
-            RaiseEvent PositionProgress(Me, _songId)
+            RaiseEvent TrackEjected(Me, _songId)
         End If
 
         If command = ResourceStrings.GetString(320272973) Then
@@ -910,7 +910,7 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' Sync callback for the mix point. It runs on a BASS thread, so the work is handed to a new
     ''' thread and the callback returns at once. The new thread sets _mixPointReached and raises the
-    ''' command that RaiseCommand maps to TrackLoaded.
+    ''' command that RaiseCommand maps to MixPointReached.
     ''' </summary>
     Public Sub OnMixSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
 
@@ -966,7 +966,7 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' Sync callback for end of stream. OnStreamEnded raises the TrackLoaded command only if the
+    ''' Sync callback for end of stream. OnStreamEnded raises the MixPointReached command only if the
     ''' mix point was never reached, so a track announces it once. It records the play unless in cue
     ''' view, then unloads.
     ''' </summary>
@@ -2082,7 +2082,7 @@ Public NotInheritable Class PlayerPanel
 
     ''' <summary>
     ''' Acts only on a loaded track that is not playing. A paused one is first detached from the
-    ''' mixer. It then raises the command mapped to PositionProgress with the song id and unloads.
+    ''' mixer. It then raises the command mapped to TrackEjected with the song id and unloads.
     ''' </summary>
     Private Sub EjectTrack()
 

@@ -589,12 +589,12 @@ Partial Public Class frmAutoplusDJ
             ctrl.StreamIndex = AppSettings.GetSettings().PlayerPreviewDevice
 
 
-            AddHandler ctrl.PositionProgress, AddressOf InsertSongByMode
+            AddHandler ctrl.TrackEjected, AddressOf InsertSongByMode
             AddHandler ctrl.PlayRequested, AddressOf RemoveFirstIfAutoMode
-            AddHandler ctrl.ViewToggled, AddressOf SendToPlayer
+            AddHandler ctrl.EmptyDeckClicked, AddressOf SendToPlayer
             AddHandler ctrl.PlaybackStopped, AddressOf OnSongIdChanged
             AddHandler ctrl.PlaybackStarted, AddressOf OnDeckIdChanged
-            AddHandler ctrl.TrackLoaded, AddressOf TransferTopTrack
+            AddHandler ctrl.MixPointReached, AddressOf TransferTopTrack
 
             ' Column l1 - 1 puts deck 1 in column 0 and deck 2 in column 1.
             Me.GetLayoutTop.Controls.Add(ctrl, l1 - 1, 0)
