@@ -210,7 +210,7 @@ Public NotInheritable Class PlayerPanel
         End Set
     End Property
 
-    Public Sub ToggleWaveformView()
+    Public Sub ToggleCueView()
         _isCueView = Not _isCueView
 
         WaveformBox.Invalidate()
@@ -1205,15 +1205,15 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Public Sub OnPlayClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs)
         StopButton_Click(sender, e)
     End Sub
 
-    Public Sub OnPauseClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnJogForwardClicked(ByVal sender As Object, ByVal e As EventArgs)
         JogForward(sender, e)
     End Sub
 
-    Public Sub OnSeekClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnJogBackwardClicked(ByVal sender As Object, ByVal e As EventArgs)
         JogBackward(sender, e)
     End Sub
 

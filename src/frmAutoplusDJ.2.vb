@@ -201,22 +201,22 @@ Partial Public Class frmAutoplusDJ
                 Case "7" : MoveFirstRowToPlayer(3)
                 Case "8" : MoveFirstRowToPlayer(4)
                 Case "9"
-                    FindDeckPanel(1).OnPlayClicked(Sender, e)
+                    FindDeckPanel(1).OnStopClicked(Sender, e)
                 Case "10"
-                    FindDeckPanel(2).OnPlayClicked(Sender, e)
+                    FindDeckPanel(2).OnStopClicked(Sender, e)
                 Case "11"
-                    FindDeckPanel(3).OnPlayClicked(Sender, e)
+                    FindDeckPanel(3).OnStopClicked(Sender, e)
                 Case "12"
-                    FindDeckPanel(4).OnPlayClicked(Sender, e)
+                    FindDeckPanel(4).OnStopClicked(Sender, e)
 
                 Case ResourceStrings.GetString(320255296)
-                    FindDeckPanel(1).ToggleWaveformView()
+                    FindDeckPanel(1).ToggleCueView()
                 Case ResourceStrings.GetString(320255321)
-                    FindDeckPanel(2).ToggleWaveformView()
+                    FindDeckPanel(2).ToggleCueView()
                 Case ResourceStrings.GetString(320255278)
-                    FindDeckPanel(3).ToggleWaveformView()
+                    FindDeckPanel(3).ToggleCueView()
                 Case ResourceStrings.GetString(320255271)
-                    FindDeckPanel(4).ToggleWaveformView()
+                    FindDeckPanel(4).ToggleCueView()
 
                 Case "17"
                     FindDeckPanel(1).OnVolumeDownClicked(Sender, e)
@@ -237,22 +237,22 @@ Partial Public Class frmAutoplusDJ
                     FindDeckPanel(4).OnVolumeUpClicked(Sender, e)
 
                 Case "25"
-                    FindDeckPanel(1).OnPauseClicked(Sender, e)
+                    FindDeckPanel(1).OnJogForwardClicked(Sender, e)
                 Case "26"
-                    FindDeckPanel(2).OnPauseClicked(Sender, e)
+                    FindDeckPanel(2).OnJogForwardClicked(Sender, e)
                 Case "27"
-                    FindDeckPanel(3).OnPauseClicked(Sender, e)
+                    FindDeckPanel(3).OnJogForwardClicked(Sender, e)
                 Case "28"
-                    FindDeckPanel(4).OnPauseClicked(Sender, e)
+                    FindDeckPanel(4).OnJogForwardClicked(Sender, e)
 
                 Case ResourceStrings.GetString(320255440)
-                    FindDeckPanel(1).OnSeekClicked(Sender, e)
+                    FindDeckPanel(1).OnJogBackwardClicked(Sender, e)
                 Case ResourceStrings.GetString(320255401)
-                    FindDeckPanel(2).OnSeekClicked(Sender, e)
+                    FindDeckPanel(2).OnJogBackwardClicked(Sender, e)
                 Case ResourceStrings.GetString(320255422)
-                    FindDeckPanel(3).OnSeekClicked(Sender, e)
+                    FindDeckPanel(3).OnJogBackwardClicked(Sender, e)
                 Case ResourceStrings.GetString(320255415)
-                    FindDeckPanel(4).OnSeekClicked(Sender, e)
+                    FindDeckPanel(4).OnJogBackwardClicked(Sender, e)
 
                 Case ResourceStrings.GetString(320255372)
                     SwitchToPlayer(1)

@@ -150,7 +150,7 @@ Public Class DeckTests
             Assert.False(otherThread)
             ' In cue view the track's end records no play.
             deck.SetFilePath(shorter)
-            deck.ToggleWaveformView()
+            deck.ToggleCueView()
             deck.TogglePlayPause()
             PumpUntil(Function() Not deck.IsLoaded, 5)
             Assert.False(deck.IsLoaded)
