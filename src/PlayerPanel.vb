@@ -66,7 +66,7 @@ Public NotInheritable Class PlayerPanel
     Private _playWhenLoaded As Boolean = False
     Private _mixPointReached As Boolean = False
 
-    Private _cueIndex As Integer
+    Private _deckNumber As Integer
 
     Private _filePath As String = Nothing
     Private _mixTimeText As String = "SONG INFO"
@@ -1055,15 +1055,15 @@ Public NotInheritable Class PlayerPanel
 
     End Function
 
-    Public Function GetCueIndex() As Integer
-        Return _cueIndex
+    Public Function GetDeckNumber() As Integer
+        Return _deckNumber
     End Function
 
     ''' <summary>
     ''' Values of 0 or below are ignored and the previous index stays.
     ''' </summary>
-    Public Sub SetCueIndex(ByVal value As Integer)
-        If value > 0 Then _cueIndex = value
+    Public Sub SetDeckNumber(ByVal value As Integer)
+        If value > 0 Then _deckNumber = value
     End Sub
 
     Public Function GetFilePath() As String
@@ -1142,7 +1142,7 @@ Public NotInheritable Class PlayerPanel
         If _isLoaded Then 'Not playing already so lets play
 
             If Not Bass.BASS_ChannelSetPosition(_tempoStream, Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _startPosition), BASSMode.BASS_POS_BYTES) Then
-                LogFile.AppendToLog("failed to set position to cue " & _cueIndex & " position: " & Me.GetErrorText(Bass.BASS_ErrorGetCode()))
+                LogFile.AppendToLog("failed to set position to cue " & _deckNumber & " position: " & Me.GetErrorText(Bass.BASS_ErrorGetCode()))
             End If
             If Not Bass.BASS_ChannelPlay(_tempoStream, False) Then
                 Me.UnloadTrack()
@@ -1494,7 +1494,7 @@ Public NotInheritable Class PlayerPanel
         If System.IO.File.Exists(_filePath) = False Then
             _isLoading = False
             _playWhenLoaded = False
-            _log.Debug("cue-{0} - File does not exist. {1}", _cueIndex, _filePath)
+            _log.Debug("cue-{0} - File does not exist. {1}", _deckNumber, _filePath)
 
             Me.SetMessage("File does not exist")
             MessageTimer.Enabled = True

@@ -566,7 +566,7 @@ Partial Public Class frmAutoplusDJ
                 .Tag = l1,
                 .LabelFont = AppSettings.GetSettings().playerFont
             }
-            ctrl.SetCueIndex(l1)
+            ctrl.SetDeckNumber(l1)
             ctrl.Dock = DockStyle.Fill
             ctrl.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
 

@@ -335,17 +335,17 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnDeckIdChanged(ByVal deck As PlayerPanel)
-        Me._activeDeck = deck.GetCueIndex()
+        Me._activeDeck = deck.GetDeckNumber()
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing when no PlayerPanel in the layout has this cue index.
+    ''' Returns Nothing when no PlayerPanel in the layout has this deck number.
     ''' </summary>
     Private Function FindDeckPanel(deckId As Integer) As PlayerPanel
         For Each control As Control In Me.GetLayoutTop().Controls
             If TypeOf control Is PlayerPanel Then
                 Dim panel As PlayerPanel = DirectCast(control, PlayerPanel)
-                If panel.GetCueIndex() = deckId Then
+                If panel.GetDeckNumber() = deckId Then
                     Return panel
                 End If
             End If
@@ -362,7 +362,7 @@ Partial Public Class frmAutoplusDJ
         If Me._activeSide = DeckSide.one Then
             Dim id As Integer = -1
             Dim obj As PlayerPanel = Nothing
-            Select Case source.GetCueIndex()
+            Select Case source.GetDeckNumber()
                 Case 1
                     obj = Me.FindDeckPanel(2)
                 Case 2

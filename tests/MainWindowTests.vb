@@ -182,7 +182,7 @@ Public Class MainWindowTests
     Public Sub HotkeyIdsRegisteredForTheFirstDeckTurnItsVolumeDownAndUp()
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
-            Dim deck As PlayerPanel = window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().First(Function(p) p.GetCueIndex() = 1)
+            Dim deck As PlayerPanel = window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().First(Function(p) p.GetDeckNumber() = 1)
             Dim before As Integer = deck.VolumeSlider.KnobValue
             ' Windows posts WM_HOTKEY with the id given to RegisterHotKey: 17 is Alt+B, 21 is Alt+A.
             Dim wndProc As MethodInfo = GetType(frmAutoplusDJ).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
