@@ -179,7 +179,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub UpdateTotalDuration()
-        If _activeSide = DeckSide.RemainingTime Then
+        If _activeSide = DeckSide.Automatic Then
             Dim totalTime As Double = DateTime.Now.TimeOfDay.TotalSeconds
 
             For l1 As Integer = 1 To 2

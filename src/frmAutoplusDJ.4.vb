@@ -354,12 +354,12 @@ Partial Public Class frmAutoplusDJ
     End Function
 
     ''' <summary>
-    ''' Works only for DeckSide.one and targets the opposite deck: source 1 uses deck 2, source 2
+    ''' Works only for DeckSide.Automatic and targets the opposite deck: source 1 uses deck 2, source 2
     ''' uses deck 1. A loaded, idle deck is just started. An empty deck takes the queue's top id,
     ''' which is removed, and then starts. A loaded deck that is already playing is left alone.
     ''' </summary>
     Private Sub TransferTopTrack(source As Object)
-        If Me._activeSide = DeckSide.one Then
+        If Me._activeSide = DeckSide.Automatic Then
             Dim id As Integer = -1
             Dim obj As PlayerPanel = Nothing
             Select Case source.GetDeckNumber()

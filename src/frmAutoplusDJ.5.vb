@@ -291,13 +291,13 @@ Partial Public Class frmAutoplusDJ
             ButtonSpec.Text = My.Resources.ExpandedViewText
             ' Only the expanded view shows the extra column, so the total duration is only
             ' recalculated when expanding.
-            _activeSide = DeckSide.Right
+            _activeSide = DeckSide.Automatic
             DragTargetGrid.Cols(ResourceStrings.GetString(320254195)).Visible = True
             UpdateTotalDuration()
         Else
             ButtonSpec.Image = My.Resources.CollapsedViewImage
             ButtonSpec.Text = My.Resources.CollapsedViewText
-            _activeSide = DeckSide.Left
+            _activeSide = DeckSide.Manual
             DragTargetGrid.Cols(ResourceStrings.GetString(320254195)).Visible = False
         End If
     End Sub
