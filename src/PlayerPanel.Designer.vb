@@ -36,7 +36,7 @@ Partial Class PlayerPanel
         Me.ViewToggleButton = New System.Windows.Forms.Button()
         Me.LeftLevelMeter = New PeakMeter()
         Me.RightLevelMeter = New PeakMeter()
-        Me.VolumeSlider = New Global.VolumeSlider()
+        Me.TempoKnob = New Global.VolumeSlider()
         Me.GainMeterA = New PeakMeter()
         Me.GainMeterB = New PeakMeter()
         Me.GainMeterC = New PeakMeter()
@@ -116,7 +116,7 @@ Partial Class PlayerPanel
         'ControlPanel
         '
         Me.ControlPanel.BackColor = System.Drawing.Color.Black
-        Me.ControlPanel.Controls.Add(Me.VolumeSlider)
+        Me.ControlPanel.Controls.Add(Me.TempoKnob)
         resources.ApplyResources(Me.ControlPanel, "PictureBox2")
         Me.ControlPanel.Name = "PictureBox2"
         '
@@ -147,27 +147,27 @@ Partial Class PlayerPanel
         Me.RightLevelMeter.ValueDecibels = -999.0R
         Me.RightLevelMeter.Fraction = 0.0!
         '
-        'VolumeSlider
+        'TempoKnob
         '
-        Me.VolumeSlider.BackColor = System.Drawing.Color.Transparent
-        Me.VolumeSlider.ColorB = System.Drawing.Color.Black
-        Me.VolumeSlider.ColorT = System.Drawing.Color.Gray
-        Me.VolumeSlider.ControlSize = New System.Drawing.Size(8, 8)
-        Me.VolumeSlider.CausesValidation = False
-        resources.ApplyResources(Me.VolumeSlider, "Vol")
-        Me.VolumeSlider.DrawGlare = False
-        Me.VolumeSlider.GlareColor = System.Drawing.Color.Black
-        Me.VolumeSlider.KnobColor = System.Drawing.Color.Gray
-        Me.VolumeSlider.KnobStep = 5UI
-        Me.VolumeSlider.MaximumValue = 40
-        Me.VolumeSlider.MinimumValue = -40
-        Me.VolumeSlider.ScaleRange = 80
-        Me.VolumeSlider.Name = "Vol"
-        Me.VolumeSlider.NotchesInside = System.Windows.Forms.Orientation.Vertical
-        Me.VolumeSlider.NotchesThickness = 1UI
-        Me.VolumeSlider.NotchesToolTip = Nothing
-        Me.VolumeSlider.NotchesVisibility = New System.Drawing.Size(8, 8)
-        Me.VolumeSlider.KnobValue = 0
+        Me.TempoKnob.BackColor = System.Drawing.Color.Transparent
+        Me.TempoKnob.ColorB = System.Drawing.Color.Black
+        Me.TempoKnob.ColorT = System.Drawing.Color.Gray
+        Me.TempoKnob.ControlSize = New System.Drawing.Size(8, 8)
+        Me.TempoKnob.CausesValidation = False
+        resources.ApplyResources(Me.TempoKnob, "Vol")
+        Me.TempoKnob.DrawGlare = False
+        Me.TempoKnob.GlareColor = System.Drawing.Color.Black
+        Me.TempoKnob.KnobColor = System.Drawing.Color.Gray
+        Me.TempoKnob.KnobStep = 5UI
+        Me.TempoKnob.MaximumValue = 40
+        Me.TempoKnob.MinimumValue = -40
+        Me.TempoKnob.ScaleRange = 80
+        Me.TempoKnob.Name = "Vol"
+        Me.TempoKnob.NotchesInside = System.Windows.Forms.Orientation.Vertical
+        Me.TempoKnob.NotchesThickness = 1UI
+        Me.TempoKnob.NotchesToolTip = Nothing
+        Me.TempoKnob.NotchesVisibility = New System.Drawing.Size(8, 8)
+        Me.TempoKnob.KnobValue = 0
         '
         'GainMeterA
         '
@@ -232,7 +232,7 @@ Partial Class PlayerPanel
     Friend WithEvents PlayPauseButton As System.Windows.Forms.Button
     Friend WithEvents StopButton As System.Windows.Forms.Button
     Friend WithEvents EjectButton As System.Windows.Forms.Button
-    Friend WithEvents VolumeSlider As Global.VolumeSlider
+    Friend WithEvents TempoKnob As Global.VolumeSlider
     Friend WithEvents ControlPanel As System.Windows.Forms.Panel
     Friend WithEvents ViewToggleButton As System.Windows.Forms.Button
     Friend WithEvents GainMeterA As PeakMeter

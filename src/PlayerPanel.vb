@@ -16,7 +16,7 @@ Public NotInheritable Class PlayerPanel
     Public Delegate Sub TextChangedHandler(ByVal text As String)
 
     Public Delegate Sub ActionHandler()
-    Public Delegate Sub VolumeChangedHandler(ByVal value As Integer)
+    Public Delegate Sub TempoKnobChangedHandler(ByVal value As Integer)
     Public Delegate Sub PlayRequestedHandler(ByVal sender As Object)
     Public Delegate Sub EmptyDeckClickedHandler(ByVal sender As Object)
     Public Delegate Sub PlaybackStoppedHandler(ByVal sender As Object, ByVal songId As Integer)
@@ -383,8 +383,8 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Public Sub SetVolume(ByVal value As Integer)
-        VolumeSlider.KnobValue = value
+    Public Sub SetTempoKnob(ByVal value As Integer)
+        TempoKnob.KnobValue = value
     End Sub
 
     Private Sub SetControlEnabled(ByVal target As Control, ByVal enabled As Boolean)
@@ -414,15 +414,15 @@ Public NotInheritable Class PlayerPanel
         End If
     End Sub
 
-    Public Sub SetVolumeSafe(ByVal value As Integer)
-        If VolumeSlider.InvokeRequired Then
+    Public Sub SetTempoKnobSafe(ByVal value As Integer)
+        If TempoKnob.InvokeRequired Then
             Try
-                Dim d As New VolumeChangedHandler(AddressOf SetVolumeSafe)
+                Dim d As New TempoKnobChangedHandler(AddressOf SetTempoKnobSafe)
                 Me.Invoke(d, New Object() {value})
             Catch
             End Try
         Else
-            VolumeSlider.KnobValue = value
+            TempoKnob.KnobValue = value
         End If
 
     End Sub
@@ -1220,14 +1220,14 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' The ±40 clamps match the slider's MinimumValue and MaximumValue.
     ''' </summary>
-    Public Sub OnVolumeUpClicked(ByVal sender As Object, ByVal e As EventArgs)
-        If VolumeSlider.KnobValue < 40 Then VolumeSlider.KnobValue += 1
+    Public Sub OnTempoKnobUpClicked(ByVal sender As Object, ByVal e As EventArgs)
+        If TempoKnob.KnobValue < 40 Then TempoKnob.KnobValue += 1
 
     End Sub
 
-    Public Sub OnVolumeDownClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnTempoKnobDownClicked(ByVal sender As Object, ByVal e As EventArgs)
 
-        If VolumeSlider.KnobValue > -40 Then VolumeSlider.KnobValue -= 1
+        If TempoKnob.KnobValue > -40 Then TempoKnob.KnobValue -= 1
 
     End Sub
 
@@ -1685,7 +1685,7 @@ Public NotInheritable Class PlayerPanel
 
         PositionTimer.Enabled = False
         ' Resets the tempo knob to neutral for the next track.
-        SetVolumeSafe(0)
+        SetTempoKnobSafe(0)
         RightLevelMeter.Value = 0
         LeftLevelMeter.Value = 0
 
@@ -2004,8 +2004,8 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub VolumeSlider_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles VolumeSlider.DoubleClick
-        VolumeSlider.KnobValue = 0
+    Private Sub TempoKnob_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles TempoKnob.DoubleClick
+        TempoKnob.KnobValue = 0
     End Sub
 
     Private Sub MessageTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles MessageTimer.Tick
@@ -2442,9 +2442,9 @@ Public NotInheritable Class PlayerPanel
     ''' The knob runs -40..40 and is inverted and divided by 2.5, giving a tempo change of -16..+16
     ''' percent. Knob 10 gives -10 / 2.5 = -4 %.
     ''' </summary>
-    Private Sub VolumeSlider_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles VolumeSlider.ValueChanged
+    Private Sub TempoKnob_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TempoKnob.ValueChanged
         Dim ad As Integer
-        ad = VolumeSlider.KnobValue * -1
+        ad = TempoKnob.KnobValue * -1
 
         Try
 
@@ -2520,7 +2520,7 @@ Public NotInheritable Class PlayerPanel
         End If
     End Sub
 
-    Private Sub VolumeSlider_ValueScroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles VolumeSlider.ValueScroll
+    Private Sub TempoKnob_ValueScroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles TempoKnob.ValueScroll
 
     End Sub
 

@@ -219,22 +219,22 @@ Partial Public Class frmAutoplusDJ
                     FindDeckPanel(4).ToggleCueView()
 
                 Case "17"
-                    FindDeckPanel(1).OnVolumeDownClicked(Sender, e)
+                    FindDeckPanel(1).OnTempoKnobDownClicked(Sender, e)
                 Case "18"
-                    FindDeckPanel(2).OnVolumeDownClicked(Sender, e)
+                    FindDeckPanel(2).OnTempoKnobDownClicked(Sender, e)
                 Case "19"
-                    FindDeckPanel(3).OnVolumeDownClicked(Sender, e)
+                    FindDeckPanel(3).OnTempoKnobDownClicked(Sender, e)
                 Case "20"
-                    FindDeckPanel(4).OnVolumeDownClicked(Sender, e)
+                    FindDeckPanel(4).OnTempoKnobDownClicked(Sender, e)
 
                 Case "21"
-                    FindDeckPanel(1).OnVolumeUpClicked(Sender, e)
+                    FindDeckPanel(1).OnTempoKnobUpClicked(Sender, e)
                 Case "22"
-                    FindDeckPanel(2).OnVolumeUpClicked(Sender, e)
+                    FindDeckPanel(2).OnTempoKnobUpClicked(Sender, e)
                 Case "23"
-                    FindDeckPanel(3).OnVolumeUpClicked(Sender, e)
+                    FindDeckPanel(3).OnTempoKnobUpClicked(Sender, e)
                 Case "24"
-                    FindDeckPanel(4).OnVolumeUpClicked(Sender, e)
+                    FindDeckPanel(4).OnTempoKnobUpClicked(Sender, e)
 
                 Case "25"
                     FindDeckPanel(1).OnJogForwardClicked(Sender, e)

@@ -183,13 +183,13 @@ Public Class MainWindowTests
         Using window As New frmAutoplusDJ()
             OpenWindow(window)
             Dim deck As PlayerPanel = window.GetLayoutTop.Controls.OfType(Of PlayerPanel)().First(Function(p) p.GetDeckNumber() = 1)
-            Dim before As Integer = deck.VolumeSlider.KnobValue
+            Dim before As Integer = deck.TempoKnob.KnobValue
             ' Windows posts WM_HOTKEY with the id given to RegisterHotKey: 17 is Alt+B, 21 is Alt+A.
             Dim wndProc As MethodInfo = GetType(frmAutoplusDJ).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
             wndProc.Invoke(window, New Object() {Message.Create(window.Handle, frmAutoplusDJ.WM_HOTKEY, New IntPtr(17), IntPtr.Zero)})
-            Assert.Equal(before - 1, deck.VolumeSlider.KnobValue)
+            Assert.Equal(before - 1, deck.TempoKnob.KnobValue)
             wndProc.Invoke(window, New Object() {Message.Create(window.Handle, frmAutoplusDJ.WM_HOTKEY, New IntPtr(21), IntPtr.Zero)})
-            Assert.Equal(before, deck.VolumeSlider.KnobValue)
+            Assert.Equal(before, deck.TempoKnob.KnobValue)
             window.Close()
         End Using
     End Sub
