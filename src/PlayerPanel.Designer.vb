@@ -34,8 +34,8 @@ Partial Class PlayerPanel
         Me.EjectButton = New System.Windows.Forms.Button()
         Me.ControlPanel = New System.Windows.Forms.Panel()
         Me.ViewToggleButton = New System.Windows.Forms.Button()
-        Me.LeftLevelMeter = New PeakMeter()
-        Me.RightLevelMeter = New PeakMeter()
+        Me.RightChannelMeter = New PeakMeter()
+        Me.LeftChannelMeter = New PeakMeter()
         Me.TempoKnob = New Global.VolumeSlider()
         Me.GainMeterA = New PeakMeter()
         Me.GainMeterB = New PeakMeter()
@@ -129,23 +129,23 @@ Partial Class PlayerPanel
         Me.ViewToggleButton.Name = "btnFullScreen"
         Me.ViewToggleButton.UseVisualStyleBackColor = False
         '
-        'LeftLevelMeter
+        'RightChannelMeter
         '
-        resources.ApplyResources(Me.LeftLevelMeter, "Igrid_Level1")
-        Me.LeftLevelMeter.Name = "Igrid_Level1"
-        Me.LeftLevelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
-        Me.LeftLevelMeter.Preset = PeakMeter.PresetKind.Standard
-        Me.LeftLevelMeter.ValueDecibels = -999.0R
-        Me.LeftLevelMeter.Fraction = 0.0!
+        resources.ApplyResources(Me.RightChannelMeter, "Igrid_Level1")
+        Me.RightChannelMeter.Name = "Igrid_Level1"
+        Me.RightChannelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
+        Me.RightChannelMeter.Preset = PeakMeter.PresetKind.Standard
+        Me.RightChannelMeter.ValueDecibels = -999.0R
+        Me.RightChannelMeter.Fraction = 0.0!
         '
-        'RightLevelMeter
+        'LeftChannelMeter
         '
-        resources.ApplyResources(Me.RightLevelMeter, "Igrid_Level2")
-        Me.RightLevelMeter.Name = "Igrid_Level2"
-        Me.RightLevelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
-        Me.RightLevelMeter.Preset = PeakMeter.PresetKind.Standard
-        Me.RightLevelMeter.ValueDecibels = -999.0R
-        Me.RightLevelMeter.Fraction = 0.0!
+        resources.ApplyResources(Me.LeftChannelMeter, "Igrid_Level2")
+        Me.LeftChannelMeter.Name = "Igrid_Level2"
+        Me.LeftChannelMeter.Orientation = PeakMeter.OrientationKind.Horizontal
+        Me.LeftChannelMeter.Preset = PeakMeter.PresetKind.Standard
+        Me.LeftChannelMeter.ValueDecibels = -999.0R
+        Me.LeftChannelMeter.Fraction = 0.0!
         '
         'TempoKnob
         '
@@ -207,9 +207,9 @@ Partial Class PlayerPanel
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Black
-        Me.Controls.Add(Me.LeftLevelMeter)
+        Me.Controls.Add(Me.RightChannelMeter)
         Me.Controls.Add(Me.ViewToggleButton)
-        Me.Controls.Add(Me.RightLevelMeter)
+        Me.Controls.Add(Me.LeftChannelMeter)
         Me.Controls.Add(Me.ControlPanel)
         Me.Controls.Add(Me.EjectButton)
         Me.Controls.Add(Me.StopButton)
@@ -239,6 +239,6 @@ Partial Class PlayerPanel
     Friend WithEvents GainMeterB As PeakMeter
     Friend WithEvents GainMeterC As PeakMeter
     Friend WithEvents GainMeterD As PeakMeter
-    Friend WithEvents LeftLevelMeter As PeakMeter
-    Friend WithEvents RightLevelMeter As PeakMeter
+    Friend WithEvents RightChannelMeter As PeakMeter
+    Friend WithEvents LeftChannelMeter As PeakMeter
 End Class

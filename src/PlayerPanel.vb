@@ -1368,8 +1368,8 @@ Public NotInheritable Class PlayerPanel
             _isPaused = False
             PositionTimer.Enabled = False
 
-            RightLevelMeter.Value = 0
-            LeftLevelMeter.Value = 0
+            LeftChannelMeter.Value = 0
+            RightChannelMeter.Value = 0
             _lastLeftLevel = -1
             _lastRightLevel = -1
 
@@ -1686,8 +1686,8 @@ Public NotInheritable Class PlayerPanel
         PositionTimer.Enabled = False
         ' Resets the tempo knob to neutral for the next track.
         SetTempoKnobSafe(0)
-        RightLevelMeter.Value = 0
-        LeftLevelMeter.Value = 0
+        LeftChannelMeter.Value = 0
+        RightChannelMeter.Value = 0
 
         SetMessage(String.Empty)
         SetBpmTextSafe(String.Empty)
@@ -1737,7 +1737,8 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' The waveform fills all but the bottom 35 px and the right panel. Buttons run left to right
     ''' along the bottom. Both meters share the width left after the last button, minus 6 px: the
-    ''' right meter sits level with the button tops, the left meter level with their bottoms.
+    ''' left-channel meter sits level with the button tops, the right-channel meter level with
+    ''' their bottoms.
     ''' </summary>
     Private Sub PlayerPanel_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
 
@@ -1776,21 +1777,21 @@ Public NotInheritable Class PlayerPanel
 
         Cue3Button.Left = Cue2Button.Left + Cue2Button.Width + 1
 
-        RightLevelMeter.Height = 13
+        LeftChannelMeter.Height = 13
 
-        LeftLevelMeter.Height = 13
+        RightChannelMeter.Height = 13
 
-        RightLevelMeter.Width = Me.Width - Cue3Button.Left - Cue3Button.Width - ControlPanel.Width
+        LeftChannelMeter.Width = Me.Width - Cue3Button.Left - Cue3Button.Width - ControlPanel.Width
 
-        RightLevelMeter.Width -= 6
+        LeftChannelMeter.Width -= 6
 
-        LeftLevelMeter.Width = RightLevelMeter.Width
+        RightChannelMeter.Width = LeftChannelMeter.Width
 
-        RightLevelMeter.Left = Cue3Button.Left + Cue3Button.Width + 3
+        LeftChannelMeter.Left = Cue3Button.Left + Cue3Button.Width + 3
 
-        LeftLevelMeter.Left = RightLevelMeter.Left
-        RightLevelMeter.Top = Me.Height - 32
-        LeftLevelMeter.Top = EjectButton.Top + EjectButton.Height - LeftLevelMeter.Height
+        RightChannelMeter.Left = LeftChannelMeter.Left
+        LeftChannelMeter.Top = Me.Height - 32
+        RightChannelMeter.Top = EjectButton.Top + EjectButton.Height - RightChannelMeter.Height
 
         ControlPanel.Height = Me.Height
 
@@ -2529,8 +2530,8 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     Private Sub PeakMeter_Notification(ByVal sender As Object, ByVal e As EventArgs) Handles _peakMeter.Notification
-        RightLevelMeter.ValueDecibels = _peakMeter.LevelL_dBV
-        LeftLevelMeter.ValueDecibels = _peakMeter.LevelR_dBV
+        LeftChannelMeter.ValueDecibels = _peakMeter.LevelL_dBV
+        RightChannelMeter.ValueDecibels = _peakMeter.LevelR_dBV
 
     End Sub
 End Class

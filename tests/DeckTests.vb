@@ -44,8 +44,8 @@ Public Class DeckTests
     Public Sub DeckOpensWithItsMetersAndKnobAndStartsItsOutputMixer()
         Using form As New Form()
             Dim deck As PlayerPanel = ShowDeck(form)
-            Assert.True(deck.LeftLevelMeter.Visible AndAlso deck.RightLevelMeter.Visible AndAlso deck.TempoKnob.Visible)
-            Assert.True(deck.LeftLevelMeter.Width > deck.LeftLevelMeter.Height)
+            Assert.True(deck.RightChannelMeter.Visible AndAlso deck.LeftChannelMeter.Visible AndAlso deck.TempoKnob.Visible)
+            Assert.True(deck.RightChannelMeter.Width > deck.RightChannelMeter.Height)
             ' Stream mode 0 (the default) opens the WASAPI device of channel slot 0 on load.
             Assert.NotEqual(0, WasapiDevices._deviceMixerHandles(0))
         End Using
