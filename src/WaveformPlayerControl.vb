@@ -38,7 +38,7 @@ Public NotInheritable Class WaveformPlayerControl
     ''' <summary>
     ''' Kept in a field like endSyncProc, so the gain stays reachable while BASS still calls it.
     ''' </summary>
-    Private tmpDSPGain As Un4seen.Bass.Misc.DSP_Gain
+    Private dspGain As Un4seen.Bass.Misc.DSP_Gain
     Private waveFormRenderer As Un4seen.Bass.Misc.WaveForm
     ''' <summary>
     ''' The last waveform load's decode stream. It reads through slot 1, so the next load frees it
@@ -346,10 +346,10 @@ Public NotInheritable Class WaveformPlayerControl
     ''' reference 0.3 with amount 0.4 gives 0.7. Hue, saturation and alpha come from the target.
     ''' </summary>
     Public Shared Sub AdjustBrightness(ByRef targetColor As System.Drawing.Color, ByVal referenceColor As System.Drawing.Color, ByVal amount As Single)
-        Dim hue As Single
-        Dim hue2 As Single
+        Dim red As Single
+        Dim green As Single
 
-        Dim saturation As Single
+        Dim blue As Single
         Dim brightness As Single
         Dim brightness2 As Single
         Dim num2 As Single
@@ -371,8 +371,8 @@ Public NotInheritable Class WaveformPlayerControl
             End If
             ' The three ByRef outputs receive red, green and blue in the range 0..1, which are
             ' scaled to 0..255 on the next line.
-            HsvToRgb(targetColor.GetHue, targetColor.GetSaturation, brightness, hue, hue2, saturation)
-            targetColor = System.Drawing.Color.FromArgb(CInt(targetColor.A), CInt(Fix(Math.Floor(CDbl((hue * 255.0!))))), CInt(Fix(Math.Floor(CDbl((hue2 * 255.0!))))), CInt(Fix(Math.Floor(CDbl((saturation * 255.0!))))))
+            HsvToRgb(targetColor.GetHue, targetColor.GetSaturation, brightness, red, green, blue)
+            targetColor = System.Drawing.Color.FromArgb(CInt(targetColor.A), CInt(Fix(Math.Floor(CDbl((red * 255.0!))))), CInt(Fix(Math.Floor(CDbl((green * 255.0!))))), CInt(Fix(Math.Floor(CDbl((blue * 255.0!))))))
         End If
     End Sub
 
@@ -514,9 +514,9 @@ Public NotInheritable Class WaveformPlayerControl
 
     Private Sub DrawCaption(ByVal g As System.Drawing.Graphics)
         If Me.Enabled Then
-            Dim Seperator As String = String.Format(ResourceStrings.GetString(320244061), Me.title, Me.artist)
+            Dim caption As String = String.Format(ResourceStrings.GetString(320244061), Me.title, Me.artist)
             Dim MessageSize As New SizeF
-            MessageSize = g.MeasureString(Seperator, Me.captionFont)
+            MessageSize = g.MeasureString(caption, Me.captionFont)
 
 
             g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
@@ -527,7 +527,7 @@ Public NotInheritable Class WaveformPlayerControl
             g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAliasGridFit
             ' The text starts 5 px from the left with its top at half height.
             Dim rectangle As New System.Drawing.Rectangle(New System.Drawing.Point(5, CInt((Me.Height / 2))), New System.Drawing.Size(CInt(MessageSize.Width + 1), CInt(MessageSize.Height)))
-            g.DrawString(Seperator, Me.captionFont, New System.Drawing.SolidBrush(textColor), rectangle)
+            g.DrawString(caption, Me.captionFont, New System.Drawing.SolidBrush(textColor), rectangle)
 
             If Me.showBadge Then
 
@@ -631,13 +631,13 @@ Public NotInheritable Class WaveformPlayerControl
     ''' This and the next three methods are the BASS file callbacks. Clearing the slot lets
     ''' StartPlayback open the file again next time.
     ''' </summary>
-    Private Sub FileClose(ByVal b As System.IntPtr)
-        If Me.fileStreams(b.ToInt32) Is Nothing Then
+    Private Sub FileClose(ByVal user As System.IntPtr)
+        If Me.fileStreams(user.ToInt32) Is Nothing Then
             Return
         End If
 
-        Me.fileStreams(b.ToInt32).Close()
-        Me.fileStreams(b.ToInt32) = Nothing
+        Me.fileStreams(user.ToInt32).Close()
+        Me.fileStreams(user.ToInt32) = Nothing
     End Sub
 
     Private Function FileLength(ByVal user As System.IntPtr) As Long
@@ -746,7 +746,7 @@ Public NotInheritable Class WaveformPlayerControl
             Me.streamHandle = Un4seen.Bass.Bass.BASS_StreamCreateFileUser(Un4seen.Bass.BASSStreamSystem.STREAMFILE_NOBUFFER, Un4seen.Bass.BASSFlag.BASS_SAMPLE_FLOAT Or Un4seen.Bass.BASSFlag.BASS_STREAM_DECODE, Me.fileProcs, New System.IntPtr(0))
 
             If Not Me.streamHandle = 0 Then
-                Me.tmpDSPGain = New Un4seen.Bass.Misc.DSP_Gain(Me.streamHandle, 1)
+                Me.dspGain = New Un4seen.Bass.Misc.DSP_Gain(Me.streamHandle, 1)
                 If Me.endSyncProc IsNot Nothing Then
                     Me.endSyncProc = Nothing
                 End If
@@ -756,7 +756,7 @@ Public NotInheritable Class WaveformPlayerControl
                 Me.endSyncProc = AddressOf HandlePlaybackEnd
                 Me.syncHandle = Un4seen.Bass.Bass.BASS_ChannelSetSync(Me.streamHandle, Un4seen.Bass.BASSSync.BASS_SYNC_END, 0, Me.endSyncProc, IntPtr.Zero)
 
-                tmpDSPGain.Gain = CDbl(Me.gainFactor)
+                dspGain.Gain = CDbl(Me.gainFactor)
                 ' The Double overload takes seconds. It is applied before the stream joins the
                 ' mixer.
                 Un4seen.Bass.Bass.BASS_ChannelSetPosition(Me.streamHandle, Me.startPosition)
@@ -840,12 +840,12 @@ Public NotInheritable Class WaveformPlayerControl
         MyBase.ResumeLayout()
     End Sub
 
-    Private Sub WaveformPlayerControl_MouseUp(ByVal b As Object, ByVal e As MouseEventArgs) Handles Me.MouseUp
+    Private Sub WaveformPlayerControl_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseUp
         Me.isPressed = False
         Me.Invalidate()
     End Sub
 
-    Private Sub UpdateTimer_Tick(ByVal b As Object, ByVal e As EventArgs) Handles updateTimer.Tick
+    Private Sub UpdateTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles updateTimer.Tick
         Me.Invalidate()
     End Sub
 
