@@ -9,7 +9,7 @@ Imports RosiBass
 Module AsioOutputManager
     Private log As Logger = LogManager.GetLogger("PlaybackRoutines")
 
-    Private eZAsio() As EasyAudioPlayback = {}
+    Private _players() As EasyAudioPlayback = {}
 
     Public _mixerHandles() As Integer = {}
 
@@ -17,24 +17,24 @@ Module AsioOutputManager
         ' Arrays are sized to the ASIO device count on first use. Device must be below that count,
         ' or indexing throws.
         If UBound(_mixerHandles) = -1 Then
-            ReDim eZAsio(BassAsio.BASS_ASIO_GetDeviceCount() - 1)
+            ReDim _players(BassAsio.BASS_ASIO_GetDeviceCount() - 1)
             ReDim _mixerHandles(BassAsio.BASS_ASIO_GetDeviceCount() - 1)
         End If
         ' Calling again for a started device does nothing.
         If _mixerHandles(device) = 0 Then
             log.Debug(ResourceStrings.GetString(320271696), device)
-            eZAsio(device) = New EasyAudioPlayback()
-            eZAsio(device).Start_ASIO_Output(device, BassEngine.SampleRate)
-            _mixerHandles(device) = eZAsio(device).mixerHandle
+            _players(device) = New EasyAudioPlayback()
+            _players(device).Start_ASIO_Output(device, BassEngine.SampleRate)
+            _mixerHandles(device) = _players(device).mixerHandle
             log.Debug(ResourceStrings.GetString(320271630), _mixerHandles(device))
         End If
     End Sub
 
     Public Sub StopAsioOutputs()
         ' Before any start the arrays are empty and there is nothing to stop.
-        If UBound(eZAsio) < 0 Then Return
-        For t = 0 To UBound(eZAsio)
-            If _mixerHandles(t) <> 0 Then eZAsio(t).Stop_ASIO_Output()
+        If UBound(_players) < 0 Then Return
+        For t = 0 To UBound(_players)
+            If _mixerHandles(t) <> 0 Then _players(t).Stop_ASIO_Output()
         Next
 
         log.Debug("All playback devices destroyed")
