@@ -1087,7 +1087,7 @@ Public NotInheritable Class PlayerPanel
         _channelSlot = value
     End Sub
 
-    Public Function GetLoadedSlot() As Integer
+    Public Function GetSongId() As Integer
         Return _songId
     End Function
 
@@ -2338,10 +2338,10 @@ Public NotInheritable Class PlayerPanel
 
     Private Sub DrawInfoText(ByVal canvas As Graphics)
 
-        Dim artistVolume As String = String.Format("♪ {0}  ☼ {1}", _bpmText, _levelText)
+        Dim infoText As String = String.Format("♪ {0}  ☼ {1}", _bpmText, _levelText)
 
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(artistVolume, _labelFont)
+        songTextSize = canvas.MeasureString(infoText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(WaveformBox.Width / 2 - songTextSize.Width / 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
 
@@ -2354,7 +2354,7 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(WaveformBox.Width / 2 - songTextSize.Width / 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(artistVolume, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(infoText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
@@ -2444,14 +2444,14 @@ Public NotInheritable Class PlayerPanel
     ''' percent. Knob 10 gives -10 / 2.5 = -4 %.
     ''' </summary>
     Private Sub TempoKnob_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TempoKnob.ValueChanged
-        Dim ad As Integer
-        ad = TempoKnob.KnobValue * -1
+        Dim invertedKnobValue As Integer
+        invertedKnobValue = TempoKnob.KnobValue * -1
 
         Try
 
-            Bass.BASS_ChannelSetAttribute(_tempoStream, BASSAttribute.BASS_ATTRIB_TEMPO, ad / 2.5)
+            Bass.BASS_ChannelSetAttribute(_tempoStream, BASSAttribute.BASS_ATTRIB_TEMPO, invertedKnobValue / 2.5)
 
-            _levelText = String.Format("Level {0} dB", ad / 2.5)
+            _levelText = String.Format("Level {0} dB", invertedKnobValue / 2.5)
 
             ' BPM is re-translated only once Bpm is nonzero. Until then the BPM text is left as
             ' loaded.
