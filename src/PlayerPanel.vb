@@ -16,25 +16,25 @@ Public NotInheritable Class PlayerPanel
     Public Delegate Sub TextChangedHandler(ByVal text As String)
 
     Public Delegate Sub ActionHandler()
-    Public Delegate Sub VolumeChangedHandler(ByVal value As Integer)
+    Public Delegate Sub TempoKnobChangedHandler(ByVal value As Integer)
     Public Delegate Sub PlayRequestedHandler(ByVal sender As Object)
-    Public Delegate Sub ViewToggledHandler(ByVal sender As Object)
+    Public Delegate Sub EmptyDeckClickedHandler(ByVal sender As Object)
     Public Delegate Sub PlaybackStoppedHandler(ByVal sender As Object, ByVal songId As Integer)
     Public Delegate Sub PlaybackPausedHandler(ByVal sender As Object)
-    Public Delegate Sub TrackLoadedHandler(ByVal sender As Object)
+    Public Delegate Sub MixPointReachedHandler(ByVal sender As Object)
     Public Delegate Sub PlaybackStartedHandler(ByVal sender As Object)
     Public Delegate Sub CommandHandler(ByVal command As String)
     Public Delegate Sub PropertyHandler(ByVal target As System.Windows.Forms.Control, ByVal propertyName As String, ByVal value As Object)
     Public Delegate Sub StateChangedHandler(ByVal sender As Object, ByVal state As Boolean)
-    Public Delegate Sub PositionProgressHandler(ByVal sender As Object, ByVal songId As Integer)
+    Public Delegate Sub TrackEjectedHandler(ByVal sender As Object, ByVal songId As Integer)
 
     Public Event PlayRequested As PlayRequestedHandler
 
-    Public Event TrackLoaded As TrackLoadedHandler
+    Public Event MixPointReached As MixPointReachedHandler
 
-    Public Event ViewToggled As ViewToggledHandler
+    Public Event EmptyDeckClicked As EmptyDeckClickedHandler
 
-    Public Event PositionProgress As PositionProgressHandler
+    Public Event TrackEjected As TrackEjectedHandler
 
     Public Event PlaybackStarted As PlaybackStartedHandler
 
@@ -66,11 +66,11 @@ Public NotInheritable Class PlayerPanel
     Private _playWhenLoaded As Boolean = False
     Private _mixPointReached As Boolean = False
 
-    Private _cueIndex As Integer
+    Private _deckNumber As Integer
 
     Private _filePath As String = Nothing
-    Private _titleText As String = "SONG INFO"
-    Private _artistText As String = "SONG INFO"
+    Private _mixTimeText As String = "SONG INFO"
+    Private _positionText As String = "SONG INFO"
     Private _bpmText As String = "0"
     Private _levelText As String = "0"
     Private _waveForm As WaveForm = Nothing
@@ -210,7 +210,7 @@ Public NotInheritable Class PlayerPanel
         End Set
     End Property
 
-    Public Sub ToggleWaveformView()
+    Public Sub ToggleCueView()
         _isCueView = Not _isCueView
 
         WaveformBox.Invalidate()
@@ -339,15 +339,15 @@ Public NotInheritable Class PlayerPanel
         End If
 
         If command = ResourceStrings.GetString(320273799) Then
-            RaiseEvent TrackLoaded(Me)
+            RaiseEvent MixPointReached(Me)
         End If
 
         If command = ResourceStrings.GetString(320273811) Then
-            RaiseEvent ViewToggled(Me)
+            RaiseEvent EmptyDeckClicked(Me)
         End If
 
         If command = ResourceStrings.GetString(320273022) Then
-            RaiseEvent PositionProgress(Me, _songId)
+            RaiseEvent TrackEjected(Me, _songId)
         End If
 
         If command = ResourceStrings.GetString(320272973) Then
@@ -383,8 +383,8 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Public Sub SetVolume(ByVal value As Integer)
-        VolumeSlider.KnobValue = value
+    Public Sub SetTempoKnob(ByVal value As Integer)
+        TempoKnob.KnobValue = value
     End Sub
 
     Private Sub SetControlEnabled(ByVal target As Control, ByVal enabled As Boolean)
@@ -414,15 +414,15 @@ Public NotInheritable Class PlayerPanel
         End If
     End Sub
 
-    Public Sub SetVolumeSafe(ByVal value As Integer)
-        If VolumeSlider.InvokeRequired Then
+    Public Sub SetTempoKnobSafe(ByVal value As Integer)
+        If TempoKnob.InvokeRequired Then
             Try
-                Dim d As New VolumeChangedHandler(AddressOf SetVolumeSafe)
+                Dim d As New TempoKnobChangedHandler(AddressOf SetTempoKnobSafe)
                 Me.Invoke(d, New Object() {value})
             Catch
             End Try
         Else
-            VolumeSlider.KnobValue = value
+            TempoKnob.KnobValue = value
         End If
 
     End Sub
@@ -445,18 +445,18 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' _artistText is the bottom-left label and carries the start or elapsed time.
+    ''' _positionText is the bottom-left label and carries the start or elapsed time.
     ''' </summary>
-    Public Sub SetArtistSafe(ByVal text As String)
+    Public Sub SetPositionTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetArtistSafe)
+                Dim d As New TextChangedHandler(AddressOf SetPositionTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
         Else
             Try
-                SetArtist(text)
+                SetPositionText(text)
             Catch
             End Try
 
@@ -464,18 +464,18 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' _titleText is the bottom-right label and carries the mix or remaining time.
+    ''' _mixTimeText is the bottom-right label and carries the mix or remaining time.
     ''' </summary>
-    Public Sub SetTitleSafe(ByVal text As String)
+    Public Sub SetMixTimeTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetTitleSafe)
+                Dim d As New TextChangedHandler(AddressOf SetMixTimeTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
         Else
             Try
-                SetTitle(text)
+                SetMixTimeText(text)
             Catch
             End Try
 
@@ -483,12 +483,12 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this sets the ♪ text shown in the info line, which holds the BPM.
+    ''' Sets the ♪ text shown in the info line, which holds the BPM.
     ''' </summary>
-    Public Sub SetTimeTextSafe(ByVal text As String)
+    Public Sub SetBpmTextSafe(ByVal text As String)
         If WaveformBox.InvokeRequired Then
             Try
-                Dim d As New TextChangedHandler(AddressOf SetTimeTextSafe)
+                Dim d As New TextChangedHandler(AddressOf SetBpmTextSafe)
                 Me.Invoke(d, New Object() {text})
             Catch
             End Try
@@ -860,8 +860,8 @@ Public NotInheritable Class PlayerPanel
             End If
             PelsaNix.DataRoutines.UpdateSongRange(_songId, _startPosition, _mixPosition)
 
-            SetTitleSafe(Utils.FixTimespan(_mixPosition, "ms"))
-            SetArtistSafe(Utils.FixTimespan(_startPosition, "ms"))
+            SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition, "ms"))
+            SetPositionTextSafe(Utils.FixTimespan(_startPosition, "ms"))
 
         Else
             ' LoadTrack sets no warning sync, so both branches install it here once the waveform
@@ -910,9 +910,9 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' Sync callback for the mix point. It runs on a BASS thread, so the work is handed to a new
     ''' thread and the callback returns at once. The new thread sets _mixPointReached and raises the
-    ''' command that RaiseCommand maps to TrackLoaded.
+    ''' command that RaiseCommand maps to MixPointReached.
     ''' </summary>
-    Public Sub StopPlaybackThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnMixSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
 
         Dim runthread As New System.Threading.Thread(AddressOf OnMixPointReached)
         runthread.Priority = Threading.ThreadPriority.Highest
@@ -932,7 +932,7 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' Sync callback that jumps back to _loopPosition, but only while _isLooping is set.
     ''' </summary>
-    Public Sub SeekThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnLoopSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
 
         Dim runthread As New System.Threading.Thread(AddressOf ReturnToLoopStart)
         runthread.Priority = Threading.ThreadPriority.Highest
@@ -948,7 +948,7 @@ Public NotInheritable Class PlayerPanel
     ''' Sync callback for the warning point, turnPlayerRedSeconds before the mix. It raises the
     ''' command mapped to PlayRequested on a lowest-priority thread.
     ''' </summary>
-    Public Sub PauseThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnWarningSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf RequestPlay)
         runthread.Priority = Threading.ThreadPriority.Lowest
         runthread.Start()
@@ -966,11 +966,11 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' Sync callback for end of stream. OnStreamEnded raises the TrackLoaded command only if the
+    ''' Sync callback for end of stream. OnStreamEnded raises the MixPointReached command only if the
     ''' mix point was never reached, so a track announces it once. It records the play unless in cue
     ''' view, then unloads.
     ''' </summary>
-    Public Sub ResumeThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnEndSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf OnStreamEnded)
         runthread.Priority = Threading.ThreadPriority.Normal
         runthread.Start()
@@ -986,7 +986,7 @@ Public NotInheritable Class PlayerPanel
     ''' Sync callback for the end of an attribute slide. FadeOut's volume slide to 0 ends here, and
     ''' the track is then stopped and unloaded.
     ''' </summary>
-    Public Sub StopBassThread(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
+    Public Sub OnSlideSync(ByVal handle As Integer, ByVal channel As Integer, ByVal data As Integer, ByVal user As Integer)
         Dim runthread As New System.Threading.Thread(AddressOf StopStream)
         runthread.Priority = Threading.ThreadPriority.Normal
         runthread.Start()
@@ -1055,15 +1055,15 @@ Public NotInheritable Class PlayerPanel
 
     End Function
 
-    Public Function GetCueIndex() As Integer
-        Return _cueIndex
+    Public Function GetDeckNumber() As Integer
+        Return _deckNumber
     End Function
 
     ''' <summary>
     ''' Values of 0 or below are ignored and the previous index stays.
     ''' </summary>
-    Public Sub SetCueIndex(ByVal value As Integer)
-        If value > 0 Then _cueIndex = value
+    Public Sub SetDeckNumber(ByVal value As Integer)
+        If value > 0 Then _deckNumber = value
     End Sub
 
     Public Function GetFilePath() As String
@@ -1087,7 +1087,7 @@ Public NotInheritable Class PlayerPanel
         _channelSlot = value
     End Sub
 
-    Public Function GetLoadedSlot() As Integer
+    Public Function GetSongId() As Integer
         Return _songId
     End Function
 
@@ -1142,7 +1142,7 @@ Public NotInheritable Class PlayerPanel
         If _isLoaded Then 'Not playing already so lets play
 
             If Not Bass.BASS_ChannelSetPosition(_tempoStream, Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _startPosition), BASSMode.BASS_POS_BYTES) Then
-                LogFile.AppendToLog("failed to set position to cue " & _cueIndex & " position: " & Me.GetErrorText(Bass.BASS_ErrorGetCode()))
+                LogFile.AppendToLog("failed to set position to cue " & _deckNumber & " position: " & Me.GetErrorText(Bass.BASS_ErrorGetCode()))
             End If
             If Not Bass.BASS_ChannelPlay(_tempoStream, False) Then
                 Me.UnloadTrack()
@@ -1205,29 +1205,29 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Public Sub OnPlayClicked(ByVal sender As Object, ByVal e As EventArgs)
-        CuePlayButton_Click(sender, e)
+    Public Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs)
+        StopButton_Click(sender, e)
     End Sub
 
-    Public Sub OnPauseClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnJogForwardClicked(ByVal sender As Object, ByVal e As EventArgs)
         JogForward(sender, e)
     End Sub
 
-    Public Sub OnSeekClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnJogBackwardClicked(ByVal sender As Object, ByVal e As EventArgs)
         JogBackward(sender, e)
     End Sub
 
     ''' <summary>
     ''' The ±40 clamps match the slider's MinimumValue and MaximumValue.
     ''' </summary>
-    Public Sub OnVolumeUpClicked(ByVal sender As Object, ByVal e As EventArgs)
-        If VolumeSlider.KnobValue < 40 Then VolumeSlider.KnobValue += 1
+    Public Sub OnTempoKnobUpClicked(ByVal sender As Object, ByVal e As EventArgs)
+        If TempoKnob.KnobValue < 40 Then TempoKnob.KnobValue += 1
 
     End Sub
 
-    Public Sub OnVolumeDownClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnTempoKnobDownClicked(ByVal sender As Object, ByVal e As EventArgs)
 
-        If VolumeSlider.KnobValue > -40 Then VolumeSlider.KnobValue -= 1
+        If TempoKnob.KnobValue > -40 Then TempoKnob.KnobValue -= 1
 
     End Sub
 
@@ -1264,12 +1264,12 @@ Public NotInheritable Class PlayerPanel
         ' A status message stays on the waveform for two seconds before MessageTimer clears it.
         MessageTimer.Interval = 2000
 
+        SetControlEnabled(Cue1Button, False)
+        SetControlEnabled(Cue2Button, False)
+        SetControlEnabled(Cue3Button, False)
         SetControlEnabled(StopButton, False)
-        SetControlEnabled(PauseButton, False)
-        SetControlEnabled(PlayButton, False)
-        SetControlEnabled(CuePlayButton, False)
-        SetControlEnabled(LoadButton, False)
-        SetControlEnabled(SeekButton, False)
+        SetControlEnabled(PlayPauseButton, False)
+        SetControlEnabled(EjectButton, False)
         PositionTimer.Enabled = False
         PositionTimer.Interval = 5
         CuePreviewTimer.Enabled = False
@@ -1283,30 +1283,30 @@ Public NotInheritable Class PlayerPanel
         _fileProcs = New BASS_FILEPROCS(New FILECLOSEPROC(AddressOf Me.CloseFileStream), New FILELENPROC(AddressOf Me.GetFileStreamLength), New FILEREADPROC(AddressOf Me.ReadFileStream), New FILESEEKPROC(AddressOf Me.SeekFileStream))
 
         Try
-            _mixSyncProc = New SYNCPROC(AddressOf Me.StopPlaybackThread)
+            _mixSyncProc = New SYNCPROC(AddressOf Me.OnMixSync)
         Catch ex As Exception
             LogFile.AppendToLog("pos sync not set " & ex.Message)
         End Try
         Try
-            _endSyncProc = New SYNCPROC(AddressOf Me.ResumeThread)
+            _endSyncProc = New SYNCPROC(AddressOf Me.OnEndSync)
         Catch ex As Exception
             LogFile.AppendToLog("stopped sync not set " & ex.Message)
 
         End Try
         Try
-            _slideSyncProc = New SYNCPROC(AddressOf Me.StopBassThread)
+            _slideSyncProc = New SYNCPROC(AddressOf Me.OnSlideSync)
         Catch ex As Exception
             LogFile.AppendToLog("end sync not set " & ex.Message)
 
         End Try
         Try
-            _warningSyncProc = New SYNCPROC(AddressOf Me.PauseThread)
+            _warningSyncProc = New SYNCPROC(AddressOf Me.OnWarningSync)
         Catch ex As Exception
             LogFile.AppendToLog("rev 10 sync not set " & ex.Message)
 
         End Try
         Try
-            _loopSyncProc = New SYNCPROC(AddressOf Me.SeekThread)
+            _loopSyncProc = New SYNCPROC(AddressOf Me.OnLoopSync)
         Catch ex As Exception
             LogFile.AppendToLog("rev Volume sync not set " & ex.Message)
 
@@ -1323,13 +1323,13 @@ Public NotInheritable Class PlayerPanel
         _isPlaying = False
         _isStopped = False
 
-        SetControlProperty(LoadButton, "image", ImageResources.btn_play)
+        SetControlProperty(PlayPauseButton, "image", ImageResources.btn_play)
 
         _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerPausedColour)
         _waveForm.ColorLeft2 = AppSettings.Instance.playerPausedColour
 
         RenderWaveform()
-        SetControlEnabled(SeekButton, True)
+        SetControlEnabled(EjectButton, True)
 
     End Sub
 
@@ -1339,13 +1339,13 @@ Public NotInheritable Class PlayerPanel
         _isPlaying = True
         _isStopped = False
         _isPaused = False
-        SetControlEnabled(SeekButton, False)
-        SetControlEnabled(CuePlayButton, True)
+        SetControlEnabled(EjectButton, False)
+        SetControlEnabled(StopButton, True)
         _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerFinal10SecondColour)
         _waveForm.ColorLeft2 = AppSettings.Instance.playerFinal10SecondColour
         RenderWaveform()
 
-        SetControlProperty(LoadButton, "image", ImageResources.btn_pause)
+        SetControlProperty(PlayPauseButton, "image", ImageResources.btn_pause)
 
         _mixPointReached = False
         PositionTimer.Enabled = True
@@ -1368,26 +1368,26 @@ Public NotInheritable Class PlayerPanel
             _isPaused = False
             PositionTimer.Enabled = False
 
-            RightLevelMeter.Value = 0
-            LeftLevelMeter.Value = 0
+            LeftChannelMeter.Value = 0
+            RightChannelMeter.Value = 0
             _lastLeftLevel = -1
             _lastRightLevel = -1
 
             Dim streamratio As Single = BassFx.BASS_FX_TempoGetRateRatio(_tempoStream)
             If streamratio = 0 Then streamratio = 1
 
-            Me.SetArtistSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
-            Me.SetTitleSafe(Utils.FixTimespan(_mixPosition / streamratio, "ms"))
+            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
+            Me.SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition / streamratio, "ms"))
             _waveForm.ColorLeft = ControlPaint.Dark(AppSettings.Instance.playerWaveformColour1)
             _waveForm.ColorLeft2 = AppSettings.Instance.playerWaveformColour1
 
             RenderWaveform()
             DrawPositionMarker(Bass.BASS_ChannelSeconds2Bytes(_tempoStream, _startPosition), Bass.BASS_ChannelGetLength(_tempoStream, BASSMode.BASS_POS_BYTES))
-            SetControlEnabled(CuePlayButton, False)
+            SetControlEnabled(StopButton, False)
 
-            SetControlEnabled(SeekButton, True)
+            SetControlEnabled(EjectButton, True)
 
-            SetControlProperty(LoadButton, "image", ImageResources.btn_play)
+            SetControlProperty(PlayPauseButton, "image", ImageResources.btn_play)
 
             ' Plays heard only in cue view are not recorded in the library.
             If Not _isCueView Then
@@ -1494,7 +1494,7 @@ Public NotInheritable Class PlayerPanel
         If System.IO.File.Exists(_filePath) = False Then
             _isLoading = False
             _playWhenLoaded = False
-            _log.Debug("cue-{0} - File does not exist. {1}", _cueIndex, _filePath)
+            _log.Debug("cue-{0} - File does not exist. {1}", _deckNumber, _filePath)
 
             Me.SetMessage("File does not exist")
             MessageTimer.Enabled = True
@@ -1549,9 +1549,9 @@ Public NotInheritable Class PlayerPanel
                     BassMix.BASS_Mixer_StreamAddChannel(AsioOutputManager._mixerHandles(_channelSlot), _tempoStream, CType(BASSFlag.BASS_MIXER_PAUSE Or _streamFlags, BASSFlag))
             End Select
 
-            SetControlEnabled(SeekButton, True)
+            SetControlEnabled(EjectButton, True)
             SetControlEnabled(ViewToggleButton, True)
-            SetControlEnabled(LoadButton, True)
+            SetControlEnabled(PlayPauseButton, True)
             _mixPosition = _song.Mix
 
             _startPosition = _song.Start
@@ -1562,15 +1562,15 @@ Public NotInheritable Class PlayerPanel
             ' A cue position of 0 means no cue is set, so its jump button stays disabled.
             If _cue1Position <> 0 Then
 
-                SetControlEnabled(StopButton, True)
+                SetControlEnabled(Cue1Button, True)
             End If
             If _cue2Position <> 0 Then
 
-                SetControlEnabled(PauseButton, True)
+                SetControlEnabled(Cue2Button, True)
             End If
             If _cue3Position <> 0 Then
 
-                SetControlEnabled(PlayButton, True)
+                SetControlEnabled(Cue3Button, True)
             End If
             SetMessage(String.Format("{0} - {1}", _song.Title, _song.Artist))
             Dim level As Single = _song.LevelReference
@@ -1589,11 +1589,11 @@ Public NotInheritable Class PlayerPanel
             _peakMeter.DSPPriority = 5
             _peakMeter.Start()
 
-            Me.SetTitleSafe(Utils.FixTimespan(_mixPosition, "ms"))
+            Me.SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition, "ms"))
 
-            Me.SetArtistSafe(Utils.FixTimespan(_startPosition, "ms"))
+            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition, "ms"))
 
-            SetTimeTextSafe(String.Format("{0}bpm", _song.BPM))
+            SetBpmTextSafe(String.Format("{0}bpm", _song.BPM))
 
             _endSync = Bass.BASS_ChannelSetSync(_tempoStream, BASSSync.BASS_SYNC_END, 0, _endSyncProc, IntPtr.Zero)
 
@@ -1685,12 +1685,12 @@ Public NotInheritable Class PlayerPanel
 
         PositionTimer.Enabled = False
         ' Resets the tempo knob to neutral for the next track.
-        SetVolumeSafe(0)
-        RightLevelMeter.Value = 0
-        LeftLevelMeter.Value = 0
+        SetTempoKnobSafe(0)
+        LeftChannelMeter.Value = 0
+        RightChannelMeter.Value = 0
 
         SetMessage(String.Empty)
-        SetTimeTextSafe(String.Empty)
+        SetBpmTextSafe(String.Empty)
 
         ClearWaveformSafe()
 
@@ -1700,17 +1700,17 @@ Public NotInheritable Class PlayerPanel
         _cue2Position = 0.0
         _cue3Position = 0.0
 
+        SetControlEnabled(Cue1Button, False)
+        SetControlEnabled(Cue2Button, False)
+        SetControlEnabled(Cue3Button, False)
         SetControlEnabled(StopButton, False)
-        SetControlEnabled(PauseButton, False)
-        SetControlEnabled(PlayButton, False)
-        SetControlEnabled(CuePlayButton, False)
-        SetControlEnabled(LoadButton, False)
-        SetControlEnabled(SeekButton, False)
+        SetControlEnabled(PlayPauseButton, False)
+        SetControlEnabled(EjectButton, False)
         SetControlEnabled(ViewToggleButton, False)
 
-        SetTitleSafe(Utils.FixTimespan(0.0, "ms"))
+        SetMixTimeTextSafe(Utils.FixTimespan(0.0, "ms"))
 
-        Me.SetArtistSafe(Utils.FixTimespan(0.0, "ms"))
+        Me.SetPositionTextSafe(Utils.FixTimespan(0.0, "ms"))
 
         ' _song is cleared, so paint code checks it for Nothing before reading title or artist.
         _song = Nothing
@@ -1737,7 +1737,8 @@ Public NotInheritable Class PlayerPanel
     ''' <summary>
     ''' The waveform fills all but the bottom 35 px and the right panel. Buttons run left to right
     ''' along the bottom. Both meters share the width left after the last button, minus 6 px: the
-    ''' right meter sits level with the button tops, the left meter level with their bottoms.
+    ''' left-channel meter sits level with the button tops, the right-channel meter level with
+    ''' their bottoms.
     ''' </summary>
     Private Sub PlayerPanel_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
 
@@ -1749,48 +1750,48 @@ Public NotInheritable Class PlayerPanel
         WaveformBox.Width = Me.Width - ControlPanel.Width
         WaveformBox.Left = 0
 
-        SeekButton.Left = 2
-        SeekButton.Top = Me.Height - 32
+        EjectButton.Left = 2
+        EjectButton.Top = Me.Height - 32
 
-        CuePlayButton.Top = SeekButton.Top
+        StopButton.Top = EjectButton.Top
 
-        CuePlayButton.Left = SeekButton.Width + 3
+        StopButton.Left = EjectButton.Width + 3
 
-        LoadButton.Top = SeekButton.Top
+        PlayPauseButton.Top = EjectButton.Top
 
-        LoadButton.Left = CuePlayButton.Left + CuePlayButton.Width + 2
+        PlayPauseButton.Left = StopButton.Left + StopButton.Width + 2
 
-        ViewToggleButton.Top = SeekButton.Top
+        ViewToggleButton.Top = EjectButton.Top
 
-        ViewToggleButton.Left = LoadButton.Left + LoadButton.Width + 2
+        ViewToggleButton.Left = PlayPauseButton.Left + PlayPauseButton.Width + 2
 
-        StopButton.Top = SeekButton.Top
+        Cue1Button.Top = EjectButton.Top
 
-        PauseButton.Top = SeekButton.Top
+        Cue2Button.Top = EjectButton.Top
 
-        PlayButton.Top = SeekButton.Top
+        Cue3Button.Top = EjectButton.Top
 
-        StopButton.Left = ViewToggleButton.Left + ViewToggleButton.Width + 2
+        Cue1Button.Left = ViewToggleButton.Left + ViewToggleButton.Width + 2
 
-        PauseButton.Left = StopButton.Left + StopButton.Width + 1
+        Cue2Button.Left = Cue1Button.Left + Cue1Button.Width + 1
 
-        PlayButton.Left = PauseButton.Left + PauseButton.Width + 1
+        Cue3Button.Left = Cue2Button.Left + Cue2Button.Width + 1
 
-        RightLevelMeter.Height = 13
+        LeftChannelMeter.Height = 13
 
-        LeftLevelMeter.Height = 13
+        RightChannelMeter.Height = 13
 
-        RightLevelMeter.Width = Me.Width - PlayButton.Left - PlayButton.Width - ControlPanel.Width
+        LeftChannelMeter.Width = Me.Width - Cue3Button.Left - Cue3Button.Width - ControlPanel.Width
 
-        RightLevelMeter.Width -= 6
+        LeftChannelMeter.Width -= 6
 
-        LeftLevelMeter.Width = RightLevelMeter.Width
+        RightChannelMeter.Width = LeftChannelMeter.Width
 
-        RightLevelMeter.Left = PlayButton.Left + PlayButton.Width + 3
+        LeftChannelMeter.Left = Cue3Button.Left + Cue3Button.Width + 3
 
-        LeftLevelMeter.Left = RightLevelMeter.Left
-        RightLevelMeter.Top = Me.Height - 32
-        LeftLevelMeter.Top = SeekButton.Top + SeekButton.Height - LeftLevelMeter.Height
+        RightChannelMeter.Left = LeftChannelMeter.Left
+        LeftChannelMeter.Top = Me.Height - 32
+        RightChannelMeter.Top = EjectButton.Top + EjectButton.Height - RightChannelMeter.Height
 
         ControlPanel.Height = Me.Height
 
@@ -1819,14 +1820,14 @@ Public NotInheritable Class PlayerPanel
             Dim streamratio = BassFx.BASS_FX_TempoGetRateRatio(_tempoStream)
             If streamratio = 0 Then streamratio = 1
 
-            SetArtistSafe(Utils.FixTimespan(playPosition / streamratio, "ms"))
+            SetPositionTextSafe(Utils.FixTimespan(playPosition / streamratio, "ms"))
 
             ' Once the mix point has passed, the remaining time shows 0 rather than a negative
             ' value.
             If (playPosition < _mixPosition) Then
-                SetTitleSafe(Utils.FixTimespan(_mixPosition / streamratio - playPosition / streamratio, "ms"))
+                SetMixTimeTextSafe(Utils.FixTimespan(_mixPosition / streamratio - playPosition / streamratio, "ms"))
             Else
-                SetTitleSafe(Utils.FixTimespan(0, "ms"))
+                SetMixTimeTextSafe(Utils.FixTimespan(0, "ms"))
             End If
 
         Catch ex As Exception
@@ -1868,7 +1869,7 @@ Public NotInheritable Class PlayerPanel
 
         _log.Debug("determined BPM of {0}", Bpm)
 
-        SetTimeTextSafe(String.Format("{0}bpm", Bpm))
+        SetBpmTextSafe(String.Format("{0}bpm", Bpm))
 
         PelsaNix.DataRoutines.UpdateSongBpm(_songId, CDbl(Bpm))
 
@@ -2004,8 +2005,8 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub VolumeSlider_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles VolumeSlider.DoubleClick
-        VolumeSlider.KnobValue = 0
+    Private Sub TempoKnob_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles TempoKnob.DoubleClick
+        TempoKnob.KnobValue = 0
     End Sub
 
     Private Sub MessageTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles MessageTimer.Tick
@@ -2082,7 +2083,7 @@ Public NotInheritable Class PlayerPanel
 
     ''' <summary>
     ''' Acts only on a loaded track that is not playing. A paused one is first detached from the
-    ''' mixer. It then raises the command mapped to PositionProgress with the song id and unloads.
+    ''' mixer. It then raises the command mapped to TrackEjected with the song id and unloads.
     ''' </summary>
     Private Sub EjectTrack()
 
@@ -2104,10 +2105,10 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     ''' <summary>
-    ''' StopButton jumps to cue 1, PauseButton to cue 2 and PlayButton to cue 3. The position is in
+    ''' Cue1Button jumps to cue 1, Cue2Button to cue 2 and Cue3Button to cue 3. The position is in
     ''' seconds, and the marker is redrawn at once, since PositionTimer may not be running.
     ''' </summary>
-    Private Sub JumpToCue1(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
+    Private Sub JumpToCue1(ByVal sender As Object, ByVal e As EventArgs) Handles Cue1Button.Click
 
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue1Position)
 
@@ -2115,7 +2116,7 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub JumpToCue2(ByVal sender As Object, ByVal e As EventArgs) Handles PauseButton.Click
+    Private Sub JumpToCue2(ByVal sender As Object, ByVal e As EventArgs) Handles Cue2Button.Click
 
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue2Position)
 
@@ -2123,50 +2124,50 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub JumpToCue3(ByVal sender As Object, ByVal e As EventArgs) Handles PlayButton.Click
+    Private Sub JumpToCue3(ByVal sender As Object, ByVal e As EventArgs) Handles Cue3Button.Click
         Bass.BASS_ChannelSetPosition(_tempoStream, _cue3Position)
 
         Me.DrawPositionMarker(Bass.BASS_ChannelGetPosition(_tempoStream, BASSMode.BASS_POS_BYTES), Bass.BASS_ChannelGetLength(_tempoStream))
 
     End Sub
 
-    Private Sub CuePlayButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CuePlayButton.Click
+    Private Sub StopButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.Click
         StopToCue()
     End Sub
 
-    Private Sub SeekButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SeekButton.Click
+    Private Sub EjectButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EjectButton.Click
         Me.EjectTrack()
     End Sub
 
-    Private Sub SeekButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SeekButton.EnabledChanged
+    Private Sub EjectButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EjectButton.EnabledChanged
 
-        If SeekButton.Enabled Then
-            SeekButton.Image = ImageResources.btn_sync
+        If EjectButton.Enabled Then
+            EjectButton.Image = ImageResources.btn_sync
         Else
-            SeekButton.Image = ImageResources.btn_sync
+            EjectButton.Image = ImageResources.btn_sync
         End If
     End Sub
 
-    Private Sub LoadButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.EnabledChanged
-        If LoadButton.Enabled Then
+    Private Sub PlayPauseButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PlayPauseButton.EnabledChanged
+        If PlayPauseButton.Enabled Then
             If _isPlaying Then
-                LoadButton.Image = ImageResources.btn_pause_enabled
+                PlayPauseButton.Image = ImageResources.btn_pause_enabled
             Else
-                LoadButton.Image = ImageResources.btn_play_enabled
+                PlayPauseButton.Image = ImageResources.btn_play_enabled
             End If
 
         Else
-            LoadButton.Image = ImageResources.btn_play_black
+            PlayPauseButton.Image = ImageResources.btn_play_black
 
         End If
     End Sub
 
-    Private Sub CuePlayButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CuePlayButton.EnabledChanged
+    Private Sub StopButton_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StopButton.EnabledChanged
 
-        If CuePlayButton.Enabled Then
-            CuePlayButton.Image = ImageResources.btn_eject
+        If StopButton.Enabled Then
+            StopButton.Image = ImageResources.btn_eject
         Else
-            CuePlayButton.Image = ImageResources.btn_eject_black
+            StopButton.Image = ImageResources.btn_eject_black
 
         End If
     End Sub
@@ -2210,8 +2211,8 @@ Public NotInheritable Class PlayerPanel
 
         DrawSongTitle(e.Graphics)
         DrawSongArtist(e.Graphics)
-        DrawArtistText(e.Graphics)
-        DrawTitleText(e.Graphics)
+        DrawPositionText(e.Graphics)
+        DrawMixTimeText(e.Graphics)
         DrawInfoText(e.Graphics)
 
         If _renderProgress > 0 Or _bpmProgress > 0.0 Then
@@ -2313,10 +2314,10 @@ Public NotInheritable Class PlayerPanel
         End Select
     End Sub
 
-    Private Sub DrawTitleText(ByVal canvas As Graphics)
+    Private Sub DrawMixTimeText(ByVal canvas As Graphics)
 
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(_titleText, _labelFont)
+        songTextSize = canvas.MeasureString(_mixTimeText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(WaveformBox.Width - songTextSize.Width - 1, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
 
@@ -2329,7 +2330,7 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(WaveformBox.Width - songTextSize.Width - 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(_titleText, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(_mixTimeText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
@@ -2337,10 +2338,10 @@ Public NotInheritable Class PlayerPanel
 
     Private Sub DrawInfoText(ByVal canvas As Graphics)
 
-        Dim artistVolume As String = String.Format("♪ {0}  ☼ {1}", _bpmText, _levelText)
+        Dim infoText As String = String.Format("♪ {0}  ☼ {1}", _bpmText, _levelText)
 
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(artistVolume, _labelFont)
+        songTextSize = canvas.MeasureString(infoText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(WaveformBox.Width / 2 - songTextSize.Width / 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
 
@@ -2353,15 +2354,15 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(WaveformBox.Width / 2 - songTextSize.Width / 2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(artistVolume, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(infoText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
     End Sub
 
-    Private Sub DrawArtistText(ByVal canvas As Graphics)
+    Private Sub DrawPositionText(ByVal canvas As Graphics)
         Dim songTextSize As New SizeF()
-        songTextSize = canvas.MeasureString(_artistText, _labelFont)
+        songTextSize = canvas.MeasureString(_positionText, _labelFont)
 
         Dim songTextrect As New Rectangle(New Point(1, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 2, songTextSize.Height + 2))
         Dim bkcolor As New SolidBrush(Color.FromArgb(70, Color.Black))
@@ -2373,7 +2374,7 @@ Public NotInheritable Class PlayerPanel
         songTextrect = New Rectangle(New Point(2, WaveformBox.Height - songTextSize.Height - 4), New Size(songTextSize.Width + 1, songTextSize.Height))
         canvas.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAliasGridFit
         Dim textBrush As New SolidBrush(drawingcolor)
-        canvas.DrawString(_artistText, _labelFont, textBrush, songTextrect)
+        canvas.DrawString(_positionText, _labelFont, textBrush, songTextrect)
         textBrush.Dispose()
         songTextrect = Nothing
 
@@ -2432,7 +2433,7 @@ Public NotInheritable Class PlayerPanel
 
     End Sub
 
-    Private Sub LoadButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LoadButton.Click
+    Private Sub PlayPauseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PlayPauseButton.Click
 
         TogglePlayPause()
 
@@ -2442,15 +2443,15 @@ Public NotInheritable Class PlayerPanel
     ''' The knob runs -40..40 and is inverted and divided by 2.5, giving a tempo change of -16..+16
     ''' percent. Knob 10 gives -10 / 2.5 = -4 %.
     ''' </summary>
-    Private Sub VolumeSlider_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles VolumeSlider.ValueChanged
-        Dim ad As Integer
-        ad = VolumeSlider.KnobValue * -1
+    Private Sub TempoKnob_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TempoKnob.ValueChanged
+        Dim invertedKnobValue As Integer
+        invertedKnobValue = TempoKnob.KnobValue * -1
 
         Try
 
-            Bass.BASS_ChannelSetAttribute(_tempoStream, BASSAttribute.BASS_ATTRIB_TEMPO, ad / 2.5)
+            Bass.BASS_ChannelSetAttribute(_tempoStream, BASSAttribute.BASS_ATTRIB_TEMPO, invertedKnobValue / 2.5)
 
-            _levelText = String.Format("Level {0} dB", ad / 2.5)
+            _levelText = String.Format("Level {0} dB", invertedKnobValue / 2.5)
 
             ' BPM is re-translated only once Bpm is nonzero. Until then the BPM text is left as
             ' loaded.
@@ -2466,11 +2467,11 @@ Public NotInheritable Class PlayerPanel
                             If streamratio = 0 Then streamratio = 1
                             Dim position = _mixPosition
 
-                            Me.SetArtistSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
-                            Me.SetTitleSafe(Utils.FixTimespan(position / streamratio, "ms"))
+                            Me.SetPositionTextSafe(Utils.FixTimespan(_startPosition / streamratio, "ms"))
+                            Me.SetMixTimeTextSafe(Utils.FixTimespan(position / streamratio, "ms"))
                         End If
 
-                        SetTimeTextSafe(String.Format("{0}bpm", tempbpm))
+                        SetBpmTextSafe(String.Format("{0}bpm", tempbpm))
 
                         Bpm = tempbpm
 
@@ -2484,14 +2485,14 @@ Public NotInheritable Class PlayerPanel
         WaveformBox.Invalidate()
     End Sub
 
-    Private Sub SetTitle(ByVal text As String)
-        _titleText = text
+    Private Sub SetMixTimeText(ByVal text As String)
+        _mixTimeText = text
         WaveformBox.Invalidate()
 
     End Sub
 
-    Private Sub SetArtist(ByVal text As String)
-        _artistText = text
+    Private Sub SetPositionText(ByVal text As String)
+        _positionText = text
         WaveformBox.Invalidate()
 
     End Sub
@@ -2520,7 +2521,7 @@ Public NotInheritable Class PlayerPanel
         End If
     End Sub
 
-    Private Sub VolumeSlider_ValueScroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles VolumeSlider.ValueScroll
+    Private Sub TempoKnob_ValueScroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles TempoKnob.ValueScroll
 
     End Sub
 
@@ -2529,8 +2530,8 @@ Public NotInheritable Class PlayerPanel
     End Sub
 
     Private Sub PeakMeter_Notification(ByVal sender As Object, ByVal e As EventArgs) Handles _peakMeter.Notification
-        RightLevelMeter.ValueDecibels = _peakMeter.LevelL_dBV
-        LeftLevelMeter.ValueDecibels = _peakMeter.LevelR_dBV
+        LeftChannelMeter.ValueDecibels = _peakMeter.LevelL_dBV
+        RightChannelMeter.ValueDecibels = _peakMeter.LevelR_dBV
 
     End Sub
 End Class

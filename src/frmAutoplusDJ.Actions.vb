@@ -207,8 +207,8 @@ Partial Public Class frmAutoplusDJ
     Private Sub ClearQuickButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClearPadMenuItem.Click
 
         _contextTarget.SetSongIndex(0)
-        _contextTarget.SetTitleText(String.Empty)
-        _contextTarget.SetArtistName(String.Empty)
+        _contextTarget.SetArtist(String.Empty)
+        _contextTarget.SetTitle(String.Empty)
         _contextTarget.SetBadgeText(String.Empty)
         _contextTarget.SetFilePath(String.Empty)
         ' Tag holds the button number (1 to 20) set in CreateQuickButtons. -1 is stored as that
@@ -291,13 +291,13 @@ Partial Public Class frmAutoplusDJ
             ButtonSpec.Text = My.Resources.ExpandedViewText
             ' Only the expanded view shows the extra column, so the total duration is only
             ' recalculated when expanding.
-            _activeSide = DeckSide.Right
+            _activeSide = DeckSide.Automatic
             DragTargetGrid.Cols(ResourceStrings.GetString(320254195)).Visible = True
             UpdateTotalDuration()
         Else
             ButtonSpec.Image = My.Resources.CollapsedViewImage
             ButtonSpec.Text = My.Resources.CollapsedViewText
-            _activeSide = DeckSide.Left
+            _activeSide = DeckSide.Manual
             DragTargetGrid.Cols(ResourceStrings.GetString(320254195)).Visible = False
         End If
     End Sub

@@ -335,17 +335,17 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnDeckPlaybackStarted(ByVal deck As PlayerPanel)
-        Me._activeDeck = deck.GetCueIndex()
+        Me._activeDeck = deck.GetDeckNumber()
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing when no PlayerPanel in the layout has this cue index.
+    ''' Returns Nothing when no PlayerPanel in the layout has this deck number.
     ''' </summary>
     Private Function FindDeckPanel(deckId As Integer) As PlayerPanel
         For Each control As Control In Me.GetLayoutTop().Controls
             If TypeOf control Is PlayerPanel Then
                 Dim panel As PlayerPanel = DirectCast(control, PlayerPanel)
-                If panel.GetCueIndex() = deckId Then
+                If panel.GetDeckNumber() = deckId Then
                     Return panel
                 End If
             End If
@@ -354,15 +354,15 @@ Partial Public Class frmAutoplusDJ
     End Function
 
     ''' <summary>
-    ''' Works only for DeckSide.one and targets the opposite deck: source 1 uses deck 2, source 2
+    ''' Works only for DeckSide.Automatic and targets the opposite deck: source 1 uses deck 2, source 2
     ''' uses deck 1. A loaded, idle deck is just started. An empty deck takes the queue's top id,
     ''' which is removed, and then starts. A loaded deck that is already playing is left alone.
     ''' </summary>
     Private Sub TransferTopTrack(source As Object)
-        If Me._activeSide = DeckSide.one Then
+        If Me._activeSide = DeckSide.Automatic Then
             Dim id As Integer = -1
             Dim obj As PlayerPanel = Nothing
-            Select Case source.GetCueIndex()
+            Select Case source.GetDeckNumber()
                 Case 1
                     obj = Me.FindDeckPanel(2)
                 Case 2
@@ -487,8 +487,8 @@ Partial Public Class frmAutoplusDJ
             autoplusview.Enabled = False
             autoplusview.SetSongIndex(0)
             autoplusview.SetFilePath(String.Empty)
-            autoplusview.SetArtistName(String.Empty)
-            autoplusview.SetTitleText((String.Empty))
+            autoplusview.SetTitle(String.Empty)
+            autoplusview.SetArtist((String.Empty))
             autoplusview.SetBadgeText(String.Empty)
         Next
     End Sub

@@ -59,8 +59,8 @@ Partial Public Class frmAutoplusDJ
                         z.SetMixFlags(AppSettings.GetSettings.Palette_Flags)
                         z.SetPlayMode(AppSettings.GetSettings.Output_Type)
                         z.SetMixerSlot(AppSettings.GetSettings.QBDevice)
-                        z.SetArtistName(irow.Title)
-                        z.SetTitleText(irow.Artist)
+                        z.SetTitle(irow.Title)
+                        z.SetArtist(irow.Artist)
                         z.SetBadgeText(irow.DisplayDuration)
                         z.SetGainFactor(irow.LevelReference)
                         z.SetStartPosition(irow.Start)
@@ -116,8 +116,8 @@ Partial Public Class frmAutoplusDJ
             ' populate the item based on songid
             Dim irow As DataRoutines.Song = DataRoutines.LoadSongById(ctl.GetSongIndex)
 
-            ctl.SetArtistName(irow.Title)
-            ctl.SetTitleText(irow.Artist)
+            ctl.SetTitle(irow.Title)
+            ctl.SetArtist(irow.Artist)
             ctl.SetBadgeText(irow.DisplayDuration)
             ctl.SetGainFactor(irow.LevelReference)
             ctl.SetStartPosition(irow.Start)
@@ -179,7 +179,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub UpdateTotalDuration()
-        If _activeSide = DeckSide.RemainingTime Then
+        If _activeSide = DeckSide.Automatic Then
             Dim totalTime As Double = DateTime.Now.TimeOfDay.TotalSeconds
 
             For deckNumber As Integer = 1 To 2
@@ -566,7 +566,7 @@ Partial Public Class frmAutoplusDJ
                 .Tag = deckNumber,
                 .LabelFont = AppSettings.GetSettings().playerFont
             }
-            ctrl.SetCueIndex(deckNumber)
+            ctrl.SetDeckNumber(deckNumber)
             ctrl.Dock = DockStyle.Fill
             ctrl.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
 
@@ -589,12 +589,12 @@ Partial Public Class frmAutoplusDJ
             ctrl.StreamIndex = AppSettings.GetSettings().PlayerPreviewDevice
 
 
-            AddHandler ctrl.PositionProgress, AddressOf InsertSongByMode
+            AddHandler ctrl.TrackEjected, AddressOf InsertSongByMode
             AddHandler ctrl.PlayRequested, AddressOf RemoveFirstIfAutoMode
-            AddHandler ctrl.ViewToggled, AddressOf SendToPlayer
+            AddHandler ctrl.EmptyDeckClicked, AddressOf SendToPlayer
             AddHandler ctrl.PlaybackStopped, AddressOf OnDeckPlaybackStopped
             AddHandler ctrl.PlaybackStarted, AddressOf OnDeckPlaybackStarted
-            AddHandler ctrl.TrackLoaded, AddressOf TransferTopTrack
+            AddHandler ctrl.MixPointReached, AddressOf TransferTopTrack
 
             ' Column deckNumber - 1 puts deck 1 in column 0 and deck 2 in column 1.
             Me.GetLayoutTop.Controls.Add(ctrl, deckNumber - 1, 0)

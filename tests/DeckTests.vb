@@ -44,8 +44,8 @@ Public Class DeckTests
     Public Sub DeckOpensWithItsMetersAndKnobAndStartsItsOutputMixer()
         Using form As New Form()
             Dim deck As PlayerPanel = ShowDeck(form)
-            Assert.True(deck.LeftLevelMeter.Visible AndAlso deck.RightLevelMeter.Visible AndAlso deck.VolumeSlider.Visible)
-            Assert.True(deck.LeftLevelMeter.Width > deck.LeftLevelMeter.Height)
+            Assert.True(deck.RightChannelMeter.Visible AndAlso deck.LeftChannelMeter.Visible AndAlso deck.TempoKnob.Visible)
+            Assert.True(deck.RightChannelMeter.Width > deck.RightChannelMeter.Height)
             ' Stream mode 0 (the default) opens the WASAPI device of channel slot 0 on load.
             Assert.NotEqual(0, WasapiDevices._deviceMixerHandles(0))
         End Using
@@ -150,7 +150,7 @@ Public Class DeckTests
             Assert.False(otherThread)
             ' In cue view the track's end records no play.
             deck.SetFilePath(shorter)
-            deck.ToggleWaveformView()
+            deck.ToggleCueView()
             deck.TogglePlayPause()
             PumpUntil(Function() Not deck.IsLoaded, 5)
             Assert.False(deck.IsLoaded)
