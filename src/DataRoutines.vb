@@ -769,22 +769,22 @@ Module DataRoutines
         Return ret
     End Function
 
-    Public Function HasLabelEntry(filename As String, cartname As String) As Boolean
+    Public Function HasUser(userName As String, password As String) As Boolean
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320265498), Connection)
-        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265517), filename))
-        ' The cart name is sent in its TripleDesCipher.EncryptAlternate form, not as plain text.
+        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265517), userName))
+        ' The password is sent in its TripleDesCipher.EncryptAlternate form, not as plain text.
         ' Convert.ToInt16 throws OverflowException for a result above 32767.
-        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265684), TripleDesCipher.EncryptAlternate(cartname)))
+        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265684), TripleDesCipher.EncryptAlternate(password)))
         Dim test As Integer = Convert.ToInt16(cmdG.ExecuteScalar)
         cmdG.Dispose()
         Return Convert.ToBoolean(test)
     End Function
 
-    Public Function GetLabelEntryId(filename As String, cartname As String) As Integer
+    Public Function GetUserId(userName As String, password As String) As Integer
         Dim cmdG As New SQLite.SQLiteCommand(ResourceStrings.GetString(320265640), Connection)
-        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265517), filename))
-        ' The cart name is encrypted the same way as in HasLabelEntry.
-        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265684), TripleDesCipher.EncryptAlternate(cartname)))
+        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265517), userName))
+        ' The password is encrypted the same way as in HasUser.
+        cmdG.Parameters.Add(New SQLite.SQLiteParameter(ResourceStrings.GetString(320265684), TripleDesCipher.EncryptAlternate(password)))
         ' No matching row gives 0, since CInt(Nothing) is 0.
         Dim test As Integer = CInt(cmdG.ExecuteScalar)
         cmdG.Dispose()

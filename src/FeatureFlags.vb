@@ -5,12 +5,12 @@
 ''' </summary>
 Public NotInheritable Class FeatureFlags
 
-    Public Shared _autoStartEnabled As Boolean
-    Public Shared _telemetryEnabled As Boolean
-    Public Shared _cacheEnabled As Boolean
-    Public Shared _loggingEnabled As Boolean
-    Public Shared _notificationsEnabled As Boolean
-    Public Shared _storagePath As String = String.Empty
+    Public Shared _settingsAllowed As Boolean
+    Public Shared _openPlaylistFileAllowed As Boolean
+    Public Shared _savePlaylistFileAllowed As Boolean
+    Public Shared _newPlaylistAllowed As Boolean
+    Public Shared _deletePlaylistAllowed As Boolean
+    Public Shared _userName As String = String.Empty
 
     Public Shared Sub LoadFlags(ByVal userId As Integer)
         Dim rights As Integer = 0
@@ -33,11 +33,11 @@ Public NotInheritable Class FeatureFlags
     Friend Shared Sub ApplyRights(ByVal rights As Integer)
         Dim r As BitFlags = New BitFlags(0)
         r.SetBits(CULng(Math.Max(rights, 0)))
-        _autoStartEnabled = r.HasAnyFlag(BitFlags.BitFlag.Bit01)
-        _telemetryEnabled = r.HasAnyFlag(BitFlags.BitFlag.Bit02)
-        _cacheEnabled = r.HasAnyFlag(BitFlags.BitFlag.Bit03)
-        _loggingEnabled = r.HasAnyFlag(BitFlags.BitFlag.Bit04)
-        _notificationsEnabled = r.HasAnyFlag(BitFlags.BitFlag.Bit05)
+        _settingsAllowed = r.HasAnyFlag(BitFlags.BitFlag.Bit01)
+        _openPlaylistFileAllowed = r.HasAnyFlag(BitFlags.BitFlag.Bit02)
+        _savePlaylistFileAllowed = r.HasAnyFlag(BitFlags.BitFlag.Bit03)
+        _newPlaylistAllowed = r.HasAnyFlag(BitFlags.BitFlag.Bit04)
+        _deletePlaylistAllowed = r.HasAnyFlag(BitFlags.BitFlag.Bit05)
     End Sub
 
 End Class

@@ -4,9 +4,9 @@ Public Class Login
     ''' Enter also runs this, because LoginButton is the form's AcceptButton.
     ''' </summary>
     Private Sub LoginButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoginButton.Click
-        If DataRoutines.HasLabelEntry(UsernameTextBox.Text, PasswordTextBox.Text) Then
-            FeatureFlags.LoadFlags(DataRoutines.GetLabelEntryId(UsernameTextBox.Text, PasswordTextBox.Text))
-            FeatureFlags._storagePath = UsernameTextBox.Text
+        If DataRoutines.HasUser(UsernameTextBox.Text, PasswordTextBox.Text) Then
+            FeatureFlags.LoadFlags(DataRoutines.GetUserId(UsernameTextBox.Text, PasswordTextBox.Text))
+            FeatureFlags._userName = UsernameTextBox.Text
             Me.Close()
         Else
             MsgBox(ResourceStrings.GetString(320252808), MsgBoxStyle.Information, ResourceStrings.GetString(320252808))

@@ -223,7 +223,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnSettingsClick(sender As Object, e As EventArgs) Handles SettingsMenuItem.Click
-        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._autoStartEnabled Then
+        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._settingsAllowed Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
         End If
@@ -382,7 +382,7 @@ Partial Public Class frmAutoplusDJ
     Private Sub OnOpenPlaylistFileClick(sender As Object, e As EventArgs) Handles OpenPlaylistFileMenuItem.Click
         ' Each feature handler shows the same message and stops when IsFeatureLicensed returns
         ' True while that feature's flag is off.
-        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._telemetryEnabled Then
+        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._openPlaylistFileAllowed Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
         End If
@@ -391,7 +391,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnSavePlaylistFileClick(sender As Object, e As EventArgs) Handles SavePlaylistFileMenuItem.Click
-        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._cacheEnabled Then
+        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._savePlaylistFileAllowed Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
         End If
@@ -400,7 +400,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnNewPlaylistClick(sender As Object, e As EventArgs) Handles NewPlaylistPictureBox.Click
-        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._loggingEnabled Then
+        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._newPlaylistAllowed Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
         End If
@@ -415,7 +415,7 @@ Partial Public Class frmAutoplusDJ
     End Sub
 
     Private Sub OnDeletePlaylistClick(sender As Object, e As EventArgs) Handles DeletePlaylistPictureBox.Click
-        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._notificationsEnabled Then
+        If LicenseChecker.IsFeatureLicensed() AndAlso Not FeatureFlags._deletePlaylistAllowed Then
             MsgBox(ResourceStrings.GetString(320257294), MsgBoxStyle.Information, ResourceStrings.GetString(320257302))
             Return
         End If
