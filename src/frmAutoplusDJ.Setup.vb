@@ -22,7 +22,7 @@ Partial Public Class frmAutoplusDJ
         ' Load saved qb grid
         _currentPlaylistId = playlistNumber
         Dim d As New DataSet, qrystr As String, cmd As SQLiteCommand, da As SQLiteDataAdapter
-        Dim z As WaveformPlayerControl
+        Dim pad As WaveformPlayerControl
         qrystr = StringsPelsaNix.PelsaNix_002
 
         ' Pads are reset before the query, so songs from the previous set are not left behind when
@@ -46,31 +46,31 @@ Partial Public Class frmAutoplusDJ
                 ' slot order. Slot n is read from the column named by the prefix followed by n,
                 ' from 1 to 20.
                 For padIndex As Integer = 0 To 19
-                    z = Me.MainPanel.Controls(padIndex)
+                    pad = Me.MainPanel.Controls(padIndex)
                     ' A NULL slot column makes Convert.ToInt32 throw. An empty pad is stored as 0.
-                    z.SetSongIndex(Convert.ToInt32(d.Tables(0).Rows(0).Item(StringsPelsaNix.PelsaNix_004 & CStr(padIndex + 1))))
+                    pad.SetSongIndex(Convert.ToInt32(d.Tables(0).Rows(0).Item(StringsPelsaNix.PelsaNix_004 & CStr(padIndex + 1))))
 
                     ' populate the item based on songid
-                    If z.GetSongIndex <> 0 Then
-                        Dim irow As DataRoutines.Song = DataRoutines.LoadSongById(z.GetSongIndex)
+                    If pad.GetSongIndex <> 0 Then
+                        Dim song As DataRoutines.Song = DataRoutines.LoadSongById(pad.GetSongIndex)
 
                         ' Flags, play mode and device come from the global settings and are
                         ' applied only to pads that hold a song.
-                        z.SetMixFlags(AppSettings.GetSettings.Palette_Flags)
-                        z.SetPlayMode(AppSettings.GetSettings.Output_Type)
-                        z.SetMixerSlot(AppSettings.GetSettings.QBDevice)
-                        z.SetTitle(irow.Title)
-                        z.SetArtist(irow.Artist)
-                        z.SetBadgeText(irow.DisplayDuration)
-                        z.SetGainFactor(irow.LevelReference)
-                        z.SetStartPosition(irow.Start)
-                        z.SetFilePath(irow.Filename)
+                        pad.SetMixFlags(AppSettings.GetSettings.Palette_Flags)
+                        pad.SetPlayMode(AppSettings.GetSettings.Output_Type)
+                        pad.SetMixerSlot(AppSettings.GetSettings.QBDevice)
+                        pad.SetTitle(song.Title)
+                        pad.SetArtist(song.Artist)
+                        pad.SetBadgeText(song.DisplayDuration)
+                        pad.SetGainFactor(song.LevelReference)
+                        pad.SetStartPosition(song.Start)
+                        pad.SetFilePath(song.Filename)
                         ' Tag holds the 1-based slot number that a later drop passes to
                         ' UpdateRecordValue. It is set only for pads that hold a song.
-                        z.Tag = padIndex + 1
+                        pad.Tag = padIndex + 1
                     End If
 
-                    z.Enabled = True
+                    pad.Enabled = True
                 Next
 
             End If
