@@ -12,7 +12,7 @@ End Class
 
 Public NotInheritable Class AnalysisEnvelope
 
-    Public Property response() As PlaylistModel
+    Public Property response() As AnalysisResponse
 
 End Class
 

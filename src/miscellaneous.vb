@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
 
-Public NotInheritable Class PlaylistModel
+Public NotInheritable Class AnalysisResponse
     Public Property status As ResponseStatus
     Public Property songs As AnalyzedTrack()
 End Class
@@ -34,8 +34,7 @@ Public NotInheritable Class RandomStringGenerator
 
         Dim characterGroupsUsed As Integer()
 
-        ' Minimum and maximum length of each character 
-        ' group in the generated password
+        ' Minimum and maximum length of the generated string
         If minLength <= 0 Or
             maxLength <= 0 Or
             minLength > maxLength Then
